@@ -726,3 +726,100 @@ Public Class clsSourceParser2
         End If
     End Sub
 End Class
+
+''' <summary>
+''' One string literal or marked-string call found by clsSourceParser2. Text is the literal's body
+''' as written in the source; the inner points enclose it, the outer points the whole call.
+''' </summary>
+Public Class SubStringInfo
+    Public StringId As Integer = -1
+    Public IsSLiteral As Boolean
+    Public IsLLiteral As Boolean
+    Public IsVerbatim As Boolean
+    Public StringType As enumStringType = enumStringType.stOriginalString
+    Private mText As String
+    Private mInnerStart As EnvDTE.EditPoint
+    Private mInnerEnd As EnvDTE.EditPoint
+    Private mOuterStart As EnvDTE.EditPoint
+    Private mOuterEnd As EnvDTE.EditPoint
+    Private mLanguage As enumProgrammingLanguage
+
+    Public Sub New(ByVal Text As String, ByVal InnerStart As EnvDTE.EditPoint, ByVal InnerEnd As EnvDTE.EditPoint, ByVal Language As enumProgrammingLanguage)
+        mText = Text
+        mInnerStart = InnerStart
+        mInnerEnd = InnerEnd
+        mLanguage = Language
+    End Sub
+
+    ''' <summary>
+    ''' The parser passes its moving cursor as the end, so both points are copied.
+    ''' </summary>
+    Public Sub SetOuterPosStartEnd(ByVal StartPoint As EnvDTE.EditPoint, ByVal EndPoint As EnvDTE.EditPoint)
+        mOuterStart = StartPoint.CreateEditPoint
+        mOuterEnd = EndPoint.CreateEditPoint
+    End Sub
+
+    Public ReadOnly Property Text() As String
+        Get
+            Return mText
+        End Get
+    End Property
+
+    Public ReadOnly Property InnerEditPoint() As EnvDTE.EditPoint
+        Get
+            Return mInnerStart
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Start of the call name, or of the prefix or opening quote of a plain literal.
+    ''' </summary>
+    Public ReadOnly Property OuterEditPoint() As EnvDTE.EditPoint
+        Get
+            If mOuterStart Is Nothing Then
+                mOuterStart = mInnerStart.CreateEditPoint
+                mOuterStart.CharLeft(Prefix.Length + 1)
+                mOuterEnd = mInnerEnd.CreateEditPoint
+                mOuterEnd.CharRight(1)
+            End If
+            Return mOuterStart
+        End Get
+    End Property
+
+    Private ReadOnly Property Prefix() As String
+        Get
+            If IsVerbatim Then Return "@"
+            If IsSLiteral Then Return "S"
+            If IsLLiteral Then Return "L"
+            Return ""
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Replaces the literal's body in the source with NewText, written as source text.
+    ''' </summary>
+    Public Sub QuickUpdateString(ByVal NewText As String)
+        mInnerStart.ReplaceText(mInnerEnd, NewText, 0)
+        mText = NewText
+    End Sub
+
+    ''' <summary>
+    ''' Writes the literal as a marked-string call with the given ID, in the syntax the parser
+    ''' recognises for the language. ID -1 writes the plain literal instead, removing the call.
+    ''' </summary>
+    Public Sub QuickInsertMlString(ByVal Id As Integer)
+        Dim NewText As String = Prefix & """" & mText & """"
+
+        If Id <> -1 Then
+            Select Case mLanguage
+                Case enumProgrammingLanguage.clVisualBasic
+                    NewText = "ml_string(" & Id & ", " & NewText & ")"
+                Case enumProgrammingLanguage.clCSharp
+                    NewText = "ml.ml_string(" & Id & ", " & NewText & ")"
+                Case enumProgrammingLanguage.clCpp
+                    NewText = "ML_STRING(" & Id & ", " & NewText & ")"
+            End Select
+        End If
+        OuterEditPoint.ReplaceText(mOuterEnd, NewText, 0)
+    End Sub
+End Class

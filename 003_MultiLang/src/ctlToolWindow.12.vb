@@ -437,7 +437,6 @@ Exit_Sub:
     End Sub
 
     Private Sub RescanSourceSingleModule(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Value As Object
         Dim Index As Integer
         Dim ComponentName As String
         Dim Info As SourceNodeInfo
@@ -453,7 +452,7 @@ Exit_Sub:
             RescanSourceSingleComponent(Pit)
             ' Rows can move after the rescan, so the row for the component is looked up again by
             ' name before it is selected.
-            Value = IndexForComponentInSourceCodeTree(ComponentName, Index, js)
+            IndexForComponentInSourceCodeTree(ComponentName, Index, js)
             .Selected(Index) = True
             .MakeCellVisible(Index, 0)
 
@@ -542,7 +541,7 @@ Exit_Sub:
         End With
 
         If Not Complete Then
-            clsMessage.ShowMessage(ml_string(419, "No (more) missing translations found."), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            clsMessage.ShowMessage(ml_string(419, "No (more) missing translations found."), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         End If
 
     End Sub
@@ -620,7 +619,7 @@ Exit_Sub:
         End With
 
         If Not Complete Then
-            clsMessage.ShowMessage(ml_string(419, "No (more) missing translations found."), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            clsMessage.ShowMessage(ml_string(419, "No (more) missing translations found."), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         End If
 
     End Sub
@@ -644,7 +643,7 @@ Exit_Sub:
 
         BaseCultureInfo = CurrentProject.OriginalLanguage
         If BaseCultureInfo Is Nothing Then
-            clsMessage.ShowMessage(ml_string(420, "No original language!") & vbCrLf & ml_string(421, "Cannot search for conflicts"), vbOKOnly, Windows.Forms.MessageBoxIcon.Exclamation)
+            clsMessage.ShowMessage(ml_string(420, "No original language!") & vbCrLf & ml_string(421, "Cannot search for conflicts"), vbOKOnly, System.Windows.Forms.MessageBoxIcon.Exclamation)
             Exit Sub
         End If
         Complete = False
@@ -679,7 +678,7 @@ Exit_Sub:
         End With
 
         If Not Complete Then
-            clsMessage.ShowMessage(ml_string(422, "No (more) conflicts found."), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            clsMessage.ShowMessage(ml_string(422, "No (more) conflicts found."), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         End If
 
     End Sub
@@ -702,7 +701,7 @@ Exit_Sub:
 
         BaseCultureInfo = CurrentProject.OriginalLanguage
         If BaseCultureInfo Is Nothing Then
-            clsMessage.ShowMessage(ml_string(420, "No original language!") & vbCrLf & ml_string(421, "Cannot search for conflicts"), vbOKOnly, Windows.Forms.MessageBoxIcon.Exclamation)
+            clsMessage.ShowMessage(ml_string(420, "No original language!") & vbCrLf & ml_string(421, "Cannot search for conflicts"), vbOKOnly, System.Windows.Forms.MessageBoxIcon.Exclamation)
             Exit Sub
         End If
         Complete = False
@@ -738,7 +737,7 @@ Exit_Sub:
         End With
 
         If Not Complete Then
-            clsMessage.ShowMessage(ml_string(422, "No (more) conflicts found."), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            clsMessage.ShowMessage(ml_string(422, "No (more) conflicts found."), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         End If
 
     End Sub

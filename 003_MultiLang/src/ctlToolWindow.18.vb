@@ -223,7 +223,7 @@ Partial Public Class ctlToolWindow
                             iIndex = .InsertItem(iNode + 1, oCodeClass.Name)
 
                             ' Class rows are level 1 and their property rows are level 2.
-                            .ItemData(iIndex) = enumNodeType.ComponentNode
+                            .ItemData(iIndex) = enumNodeType.ntComponent
                             .ItemLevel(iIndex) = (1)
 
                             .ItemDataString(iIndex) = oCodeClass.Name
@@ -342,15 +342,11 @@ Partial Public Class ctlToolWindow
                                                           iChild, _
                                                           bNewProp)
 
-                                    ' The node type is stored as the sum of ContentsRootNode and a
-                                    ' new or identical marker, so code reading ItemData has to
-                                    ' compare against the same sums.
+                                    ' The node type follows the check box, as in AddPropertyNodes.
                                     If bNewProp Then
-                                        .ItemData(iChild) = enumControlsNodeType.ContentsRootNode _
-                                            + enumControlsNodeType.NewPropertyNode
+                                        .ItemData(iChild) = enumNodeType.ntSimpleProperty
                                     Else
-                                        .ItemData(iChild) = enumControlsNodeType.ContentsRootNode _
-                                            + enumControlsNodeType.IdenticalPropertyNode
+                                        .ItemData(iChild) = enumNodeType.ntSimplePropertyDisabled
                                     End If
                                 End If
                             Next iLine

@@ -142,7 +142,7 @@ Partial Public Class ctlToolWindow
 
                     ParentTypeNode = tree.InsertItem(ParentTypeNode + 1, PropName)
                     tree.ItemLevel(ParentTypeNode) = ParentLevel + 1S
-                    tree.ItemData(ParentTypeNode) = enumNodeType.ntStringArrayTitle
+                    tree.ItemData(ParentTypeNode) = enumNodeType.ntStringArrayObject
                     tree.ItemDataString(ParentTypeNode) = PropName
 
                     nci = ControlsInfoArray.AddNewForIndex(ParentTypeNode)
@@ -307,7 +307,7 @@ Partial Public Class ctlToolWindow
                                     ParentTypeNode = ParentIndex + tree.DependentCount(ParentIndex)
                                     ParentTypeNode = tree.InsertItem(ParentTypeNode + 1, collectionEntryPoint)
                                     tree.ItemLevel(ParentTypeNode) = ParentLevel + 1S
-                                    tree.ItemData(ParentTypeNode) = enumNodeType.ntVisualElement
+                                    tree.ItemData(ParentTypeNode) = enumNodeType.ntChildObject
 
                                     ' Fixed-width index, independent of the project brackets:
                                     ' "Items" with index 3 gives "Items(0003)".
@@ -373,7 +373,7 @@ Partial Public Class ctlToolWindow
                             ParentTypeNode = ParentIndex + tree.DependentCount(ParentIndex)
                             ParentTypeNode = tree.InsertItem(ParentTypeNode + 1, PropName)
                             tree.ItemLevel(ParentTypeNode) = ParentLevel + 1S
-                            tree.ItemData(ParentTypeNode) = enumNodeType.ntVisualElement
+                            tree.ItemData(ParentTypeNode) = enumNodeType.ntChildObject
 
                             tree.ItemDataString(ParentTypeNode) = PropName
 
@@ -487,7 +487,7 @@ Partial Public Class ctlToolWindow
             End If
             If Node = -1 Then
                 Node = .AddItem(RootName)
-                .ItemData(Node) = enumNodeType.ntTypeForest
+                .ItemData(Node) = enumNodeType.ntRootComponent
                 .ItemDataString(Node) = RootName
             End If
         End With
@@ -669,7 +669,7 @@ Partial Public Class ctlToolWindow
         Dim frm As frmAddLanguage
         Dim lcid As Integer
 
-        Dim dlgres As DialogResult = Windows.Forms.DialogResult.Cancel
+        Dim dlgres As DialogResult = System.Windows.Forms.DialogResult.Cancel
         Try
             frm = New frmAddLanguage
             dlgres = frm.AddLanguage(CurrentProject, lcid)

@@ -285,7 +285,7 @@ Partial Public Class ctlToolWindow
     Private Sub ContextMenuRemoveLanguage(ByVal sender As Object, ByVal e As EventArgs)
         Dim d As frmRemoveLanguage = Nothing
         Try
-            Dim DialogResult As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.No
+            Dim DialogResult As System.Windows.Forms.DialogResult = System.Windows.Forms.DialogResult.No
             Try
                 d = New frmRemoveLanguage
                 DialogResult = d.RemoveLanguage(MouseClickLang.CultureInfo.DisplayName)

@@ -28,6 +28,13 @@ Partial Public Class ctlToolWindow
 	'****************************************************************************************
 	'	Local variables
 	'****************************************************************************************
+    ' Columns of the controls tree.
+    Private Const stControls_COL_COMPONENT As Short = enumControlsColumns.ccName
+    Private Const stControls_COL_CONTROLTYPE As Short = enumControlsColumns.ccClassName
+    Private Const stControls_COL_STRINGID As Short = enumControlsColumns.ccId
+    Private Const stControls_COL_ORIGINIALTEXT As Short = enumControlsColumns.ccText
+    ' Bit 1 of the shift mask is the Shift key.
+    Private Const SHIFT_MASK As Short = 1
 
 #End Region
 
@@ -217,14 +224,14 @@ Partial Public Class ctlToolWindow
 	End Sub
 
 
-	Private Function UpdateLanguageStringControls(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As Windows.Forms.DialogResult
+	Private Function UpdateLanguageStringControls(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As System.Windows.Forms.DialogResult
 		'****************************************************************************************
 		'	Description	: Update the text for a translated language in a property
 		'	Parameters	: Index = the index of the string in the Language control
 		'****************************************************************************************
 		Dim LanguageObj As MyCultureInfo
 
-		Dim ReturnCode As Windows.Forms.DialogResult
+		Dim ReturnCode As System.Windows.Forms.DialogResult
 		Dim ControlsNodeInfo As ControlsNodeInfo
 		Dim ComponentName As String
 		Dim PropertyName As String
@@ -343,13 +350,13 @@ Partial Public Class ctlToolWindow
 
 	End Function
 
-    Private Function UpdateAllLanguageStringsControls(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As Windows.Forms.DialogResult
+    Private Function UpdateAllLanguageStringsControls(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As System.Windows.Forms.DialogResult
         '****************************************************************************************
         '	Description	: Update the text for a property in all languages (sourcecode changed)
         '	Parameters	: Index = the index of the string in the Source control
         '****************************************************************************************
         Dim LanguageObj As MyCultureInfo
-        Dim ReturnCode As Windows.Forms.DialogResult
+        Dim ReturnCode As System.Windows.Forms.DialogResult
         Dim ControlsNodeInfo As ControlsNodeInfo
         Dim ComponentName As String
         Dim PropertyName As String
@@ -428,7 +435,7 @@ Partial Public Class ctlToolWindow
 			Dim Index As Integer = e.index
 			Dim OldText As String
 			Dim StringID As Integer
-			Dim MultipleUsesChoice As Windows.Forms.DialogResult
+			Dim MultipleUsesChoice As System.Windows.Forms.DialogResult
 			Dim OldTranslationContainedEscapes As Boolean
 			Dim NewTranslationContainsEscapes As Boolean
 
@@ -720,7 +727,7 @@ Partial Public Class ctlToolWindow
                                          ByVal EditedIndex As Integer, _
                                          ByVal NewText As String, _
                                          Optional ByVal AllowPersitant As Boolean = False, _
-                                         Optional ByVal TranslationRemoved As Boolean = False) As Windows.Forms.DialogResult
+                                         Optional ByVal TranslationRemoved As Boolean = False) As System.Windows.Forms.DialogResult
         '****************************************************************************************
 		'	Description	: Check if a stringID is used multiple times
 		'	Parameters	: StringID - StringID to be checked
