@@ -241,12 +241,12 @@ Partial Public Class ctlToolWindow
     ''' text row. For example, 1 row is deleted, while 3 rows (e.g. two translations) are kept.
     ''' </summary>
     Private Sub RemoveStringIdIfUnused(ByVal StringID As Integer, ByVal Strict As Boolean)
-        Dim UsageCount As Integer
+        Dim DisabledUsageCount As Integer
         Dim rs As ADODB.Recordset
         Dim DeleteOrphaned As Boolean = Strict
 
         '- First check if the string ID is still used
-        If GetUsageCount(StringID, UsageCount) = 0 Then
+        If GetUsageCount(StringID, DisabledUsageCount) = 0 Then
             '- It's an orphaned string ID
             If Not Strict Then
                 '- If delete orphaned translations then we delete the string ID in any case
@@ -262,9 +262,9 @@ Partial Public Class ctlToolWindow
                 CurrentProject.Pdb.Execute("DELETE FROM GeneralTexts WHERE StringID = " & StringID)
                 CurrentProject.Pdb.Execute("DELETE FROM GeneralIds   WHERE StringID = " & StringID)
             End If
-            ' UsageCount above zero means entries still list the ID even though it is no longer in
-            ' use. Those tree rows must be reset.
-            If UsageCount > 0 Then
+            ' Disabled rows still list the ID even though it is no longer in use. Those tree rows
+            ' must be reset.
+            If DisabledUsageCount > 0 Then
                 '- But the string ID has been removed from the source code
                 UnusedStringIdRemoved(StringID)
             End If

@@ -10,6 +10,14 @@ Partial Public Class ctlToolWindow
     Inherits System.Windows.Forms.UserControl
 
 #Region " Windows Form Designer generated code "
+    Public Sub New()
+        InitializeComponent()
+        Parser2 = New clsSourceParser2
+        DelimiterDot = New Char() {"."c}
+        AddHandler MLRuntime.MlRuntime.LanguageChanged, AddressOf LanguageChangedHandler
+        AddHandler Resize, AddressOf ctlToolWindow_Resize
+    End Sub
+
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.

@@ -306,8 +306,8 @@ Partial Public Class ctlToolWindow
 							StoreSingleStringToDesigner(Index, LanguageObj.CultureInfo, NewText)
 
 						End If
-						' Retry comes from CheckForMultipleUse when the ID has one use but a
-						' representative ID exists. It is propagated like Yes.
+						' Retry comes from CheckForMultipleUse when the ID has one use but
+						' disabled rows share it. It is propagated like Yes.
 						If (ReturnCode = MsgBoxResult.Yes OrElse ReturnCode = MsgBoxResult.Retry) Then
 							UpdateMultipleOccurrences(StringID, True, Index, LanguageObj, NewText, False, 0)
 						End If
@@ -719,8 +719,8 @@ Partial Public Class ctlToolWindow
     End Function
 
     ''' <summary>
-    ''' Possible results are Ignore (single use), Retry (single use with a representative ID), Yes
-    ''' (everywhere), No (here only) and Cancel.
+    ''' Possible results are Ignore (single use), Retry (single use, with disabled rows sharing the
+    ''' ID), Yes (everywhere), No (here only) and Cancel.
     ''' </summary>
     Private Function CheckForMultipleUse(ByVal EditedStringID As Integer, _
                                          ByVal IsProperty As Boolean, _
@@ -747,8 +747,8 @@ Partial Public Class ctlToolWindow
 		MultiUseInfo.Action = enumMultipleUsage.muSingleUse
 
 		'*** Read the Usage count from the database
-		Dim RepresentiveStringId As Integer
-		MultiUseInfo.UsageCount = GetUsageCount(EditedStringID, RepresentiveStringId)
+		Dim DisabledUsageCount As Integer
+		MultiUseInfo.UsageCount = GetUsageCount(EditedStringID, DisabledUsageCount)
 
 		If MultiUseInfo.UsageCount > 1 Then
 			'*** MANY usages - Prompt user for solution
@@ -847,7 +847,7 @@ Partial Public Class ctlToolWindow
 					frmMultipleUsage.Dispose()
 				End Try
             End If
-        ElseIf RepresentiveStringId > 0 Then
+        ElseIf DisabledUsageCount > 0 Then
             ReturnCode = MsgBoxResult.Retry
         End If
 

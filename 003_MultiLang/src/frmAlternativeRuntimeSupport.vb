@@ -16,6 +16,7 @@ Public Class frmAlternativeRuntimeSupport
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandler MLRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
     End Sub
 #End Region 
 

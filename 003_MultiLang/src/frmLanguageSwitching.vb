@@ -92,6 +92,7 @@ Public Class frmLanguageSwitching
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandler MLRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
 
     End Sub
 

@@ -81,12 +81,12 @@ Partial Public Class frmOriginalLanguage
         Return Response
     End Function
 
-    Private Sub LangList_CultureChanged(ByVal sender As ctlLanguageList2, ByVal e As System.EventArgs)
+    Private Sub LangList_CultureChanged(ByVal sender As ctlLanguageList2, ByVal e As System.EventArgs) Handles LangList.CultureChanged
         ' OK is only clickable while a culture is selected.
         btOk.Enabled = Not (LangList.SelectedCulture Is Nothing)
     End Sub
 
-    Private Sub LangList_DoubleClick(ByVal sender As ctlLanguageList2, ByVal e As System.EventArgs)
+    Private Sub LangList_DoubleClick(ByVal sender As ctlLanguageList2, ByVal e As System.EventArgs) Handles LangList.DoubleClick
         Response = DialogResult.OK
         Me.Close()
     End Sub
