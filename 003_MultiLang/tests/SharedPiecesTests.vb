@@ -8,7 +8,7 @@ Public Class SharedPiecesTests
         Dim Shown As String = Nothing
         Dim Closer As New Timer With {.Interval = 200}
         AddHandler Closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                         If TypeOf f Is frmError Then
                                             Shown = f.Text & "|" & f.Controls(0).Text
                                             f.Close()
