@@ -70,15 +70,15 @@ Module modGlobal
         End Sub
 
         Shared Function ToOLEPic(ByVal i As System.Drawing.Image) As stdole.StdPicture
-            Return CType(System.Windows.Forms.AxHost.GetIPictureDispFromPicture(i), stdole.StdPicture)
+            Return New AxSftTree.OlePicture(i)
         End Function
 
         Shared Function ToOLEFont(ByVal f As System.Drawing.Font) As stdole.StdFont
-            Return CType(System.Windows.Forms.AxHost.GetIFontFromFont(f), stdole.StdFont)
+            Return New AxSftTree.OleFont(f)
         End Function
 
         Shared Function ToOleColor(ByVal c As System.Drawing.Color) As UInt32
-            Return CType(System.Windows.Forms.AxHost.GetOleColorFromColor(c), UInt32)
+            Return CUInt(System.Drawing.ColorTranslator.ToOle(c) And &HFFFFFFFFL)
         End Function
 
     End Class
@@ -110,6 +110,20 @@ Public Enum enumActionType As Integer
     atUnhookFilterService = 20
     atQuickExportProperties = 21
     atSetLocalizableTrue = 22
+End Enum
+
+' The part of a tree cell that ItemClick reports: 10 is the cell picture (the check box).
+Public Enum enumAreaType As Integer
+    AreaHideShowColumn = 0
+    atIndexIndicator = 0
+    atIndexArea = 4
+    AreaTextCell = 5
+    AreaSimpleTextColumn = 5
+    AreaTextEditCell = 5
+    atTextArea = 5
+    atSectionText = 5
+    AreaCheckboxLine = 10
+    atCollapsedSection = 10
 End Enum
 
 Public Enum enumControlsColumns As Integer
