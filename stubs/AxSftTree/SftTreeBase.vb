@@ -705,7 +705,13 @@ Namespace AxSftTree
                 RaiseEvent ToolTipCell(Me, t)
                 text = t.text
             End If
-            mTip.SetToolTip(Me, text)
+            If text = "" Then mTip.Hide(Me) Else mTip.Show(text, Me, e.X, e.Y + 20)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            mTipKey = Nothing
+            mTip.Hide(Me)
         End Sub
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
