@@ -43,7 +43,8 @@ namespace ADODB
                 if (key.Equals("Data Source", StringComparison.OrdinalIgnoreCase)) file = val;
                 else if (key.Equals("Mode", StringComparison.OrdinalIgnoreCase)) readOnly = val.Equals("Read", StringComparison.OrdinalIgnoreCase);
             }
-            var db = new SqliteConnection("Data Source=" + file + ";FailIfMissing=True" + (readOnly ? ";Read Only=True" : ""));
+            // The full path: under MONO_IOMAP a Windows-style path maps as in the rest of the runtime.
+            var db = new SqliteConnection("Data Source=" + System.IO.Path.GetFullPath(file) + ";FailIfMissing=True" + (readOnly ? ";Read Only=True" : ""));
             db.Open();
             Db = db;
             try
