@@ -223,8 +223,20 @@ namespace ADODB
             pos = view.Count - 1;
         }
 
-        // Immediate mode writes the current row; batch mode keeps it for UpdateBatch.
-        public void Update() { if (lockType != LockTypeEnum.adLockBatchOptimistic) Write(Current); }
+        // Immediate mode writes the current row; batch mode keeps it for UpdateBatch. A failed
+        // write drops the pending change (a new row is removed) before the error is raised.
+        public void Update()
+        {
+            if (lockType == LockTypeEnum.adLockBatchOptimistic) return;
+            Row r = Current;
+            try { Write(r); }
+            catch
+            {
+                if (r.New) { all.Remove(r); view.Remove(r); }
+                else { Array.Clear(r.Set, 0, r.Set.Length); Reload(r); }
+                throw;
+            }
+        }
 
         public void UpdateBatch() { foreach (Row r in all) Write(r); }
 
@@ -269,7 +281,12 @@ namespace ADODB
             }
             r.New = false;
             Array.Clear(r.Set, 0, r.Set.Length);
-            List<object[]> back = cn.Query("SELECT * FROM [" + t + "] WHERE rowid = ?", new List<object> { r.Id }, out _);
+            Reload(r);
+        }
+
+        void Reload(Row r)
+        {
+            List<object[]> back = cn.Query("SELECT * FROM [" + table + "] WHERE rowid = ?", new List<object> { r.Id }, out _);
             if (back.Count == 1 && back[0].Length == r.V.Length) r.V = back[0];
         }
 
