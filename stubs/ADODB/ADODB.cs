@@ -132,7 +132,6 @@ namespace ADODB
         List<Row> all, view;
         int pos;
         LockTypeEnum lockType;
-        string filter;
 
         public Fields Fields { get; private set; }
 
@@ -149,7 +148,7 @@ namespace ADODB
         // "SELECT *" opened updatable also reads each row's rowid, which Update and Delete use.
         internal Recordset Load(Connection c, string sql, List<object> args, LockTypeEnum lk)
         {
-            cn = c; lockType = lk; filter = "";
+            cn = c; lockType = lk;
             Match m = Regex.Match(sql, @"^\s*SELECT\s+\*\s+FROM\s+(\w+)\s*(?:WHERE\b|ORDER\b|$)", RegexOptions.IgnoreCase);
             table = m.Success && lk != LockTypeEnum.adLockReadOnly ? m.Groups[1].Value : null;
             string q = Connection.Translate(sql);
@@ -193,12 +192,10 @@ namespace ADODB
         // Criteria: "Field = literal [AND Field = literal ...]"; text compares without regard to case.
         public string Filter
         {
-            get { return filter; }
             set
             {
                 Flush();
                 var crit = Parse(value);
-                filter = value;
                 view = all.FindAll(r => Matches(r, crit));
                 pos = 0;
             }
