@@ -1,0 +1,8 @@
+#pragma once
+
+class Greeter
+{
+public:
+	const TCHAR* Hello();
+	const TCHAR* Bye();
+};
