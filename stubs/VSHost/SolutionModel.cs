@@ -7,6 +7,8 @@ using System.Linq;
 using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Text.RegularExpressions;
+using System.Text;
+using System.Xml;
 using System.Xml.Linq;
 using EnvDTE;
 using VSLangProj;
@@ -26,6 +28,13 @@ namespace VSHost
         {
             var rel = new Uri(dir.TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar).MakeRelativeUri(new Uri(path));
             return Uri.UnescapeDataString(rel.ToString()).Replace('/', '\\');
+        }
+        /// <summary>Adds the element after the parent's last child element, indented like that one.</summary>
+        public static void Append(XElement parent, XElement el)
+        {
+            var last = parent.Elements().LastOrDefault();
+            if (last == null) parent.Add(el);
+            else last.AddAfterSelf(new XText((last.PreviousNode as XText)?.Value ?? ""), el);
         }
         public static bool SamePath(string a, string b) => string.Equals(a, b, StringComparison.OrdinalIgnoreCase);
         /// <summary>The class that carries this ProgId among the assemblies' types, or null.</summary>
@@ -72,6 +81,7 @@ namespace VSHost
         {
             if (!IsOpen) return;
             if (SaveFirst) dte.ExecuteCommand("File.SaveAll", "");
+            foreach (var w in Shell.DocumentWindows.ToList()) w.Close(vsSaveChanges.vsSaveChangesNo);
             List.Clear(); lines.Clear(); FullName = "";
             dte.SolutionEvents.RaiseAfterClosing();
             dte.Changed();
@@ -164,7 +174,7 @@ namespace VSHost
         public ProjectImpl(SolutionImpl sln, string path, string slnName)
         {
             Sln = sln; FullName = path;
-            Xml = XDocument.Load(path);
+            Xml = XDocument.Load(path, LoadOptions.PreserveWhitespace);
             var root = Xml.Root;
             Lang = (string)root.Attribute("ProjectType") == "Visual C++" ? null : root.Elements().First();
             var settings = Lang?.Element("Build")?.Element("Settings");
@@ -204,7 +214,11 @@ namespace VSHost
 
         internal string Dir => Path.GetDirectoryName(FullName);
         internal string Guid { get; }
-        internal void Save() => Xml.Save(FullName);
+        internal void Save()
+        {
+            using (var w = XmlWriter.Create(FullName, new XmlWriterSettings { OmitXmlDeclaration = Xml.Declaration == null, Encoding = new UTF8Encoding(false) }))
+                Xml.Save(w);
+        }
 
         public string Name
         {
@@ -286,13 +300,13 @@ namespace VSHost
                 if (Owner is ItemImpl p && p.Kind == ItemImpl.File) el.SetAttributeValue("DependentUpon", p.Name);
                 var include = Proj.Lang.Element("Files")?.Element("Include");
                 if (include == null) Proj.Lang.Add(new XElement("Files", include = new XElement("Include")));
-                include.Add(el);
+                Append(include, el);
             }
             else
             {
                 el = new XElement("File", new XAttribute("RelativePath", ".\\" + Relative(Proj.Dir, path)));
                 var filter = Owner as ItemImpl;
-                ((filter?.Kind == ItemImpl.Filter ? filter.El : null) ?? Proj.Xml.Root.Element("Files") ?? Proj.Xml.Root).Add(el);
+                Append((filter?.Kind == ItemImpl.Filter ? filter.El : null) ?? Proj.Xml.Root.Element("Files") ?? Proj.Xml.Root, el);
             }
             Proj.Save();
             var item = Add(new ItemImpl(Proj, this, el, path, ItemImpl.File));
@@ -459,7 +473,7 @@ namespace VSHost
             var el = proj.Lang != null
                 ? new XElement("Reference", new XAttribute("Name", p.Name), new XAttribute("Project", p.Guid), new XAttribute("Package", p.Kind))
                 : new XElement("ProjectReference", new XAttribute("ReferencedProjectIdentifier", p.Guid), new XAttribute("Name", p.Name));
-            parent.Add(el);
+            Append(parent, el);
             proj.Save();
             return new ReferenceImpl(proj, el);
         }
