@@ -45,9 +45,9 @@ namespace VSHost
                 if (!loading && e.Member != null && e.Member.Name != "Language" && e.Component is IComponent c) Changes.Add(Tuple.Create(c, e.Member.Name));
             };
             if (!LastLanguage.TryGetValue(path, out language)) language = CultureInfo.InvariantCulture;
+            surface.Loaded += (s, e) => ShowView();
             try { surface.BeginLoad(new Loader(this)); }
             catch (Exception) { surface.Dispose(); throw; }
-            ShowView();
             document = new DesignerDocument(this);
             Shell.AddWindow(this, view, Path.GetFileName(path) + " [Design]");
         }
@@ -103,7 +103,6 @@ namespace VSHost
             host.Reload();
             foreach (var c in old) c.Dispose();
             Load();
-            ShowView();
         }
 
         internal string ResxPath(CultureInfo c) => reader.ResxPath(c);
@@ -195,22 +194,22 @@ namespace VSHost
         public void Detach() => throw new NotSupportedException();
         public void SetKind(EnvDTE.vsWindowType eKind) => throw new NotSupportedException();
         public void SetSelectionContainer(ref object[] Objects) => throw new NotSupportedException();
-        public bool AutoHides { get => false; set => throw new NotSupportedException(); }
+        public bool AutoHides { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
         public EnvDTE.Windows Collection => throw new NotSupportedException();
         public EnvDTE.ContextAttributes ContextAttributes => throw new NotSupportedException();
         public object get_DocumentData(string bstrWhichData = "") => throw new NotSupportedException();
-        public int Height { get => view.Height; set => throw new NotSupportedException(); }
+        public int Height { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
         public IntPtr HWnd => throw new NotSupportedException();
-        public bool IsFloating { get => false; set => throw new NotSupportedException(); }
-        public int Left { get => view.Left; set => throw new NotSupportedException(); }
-        public bool Linkable { get => false; set => throw new NotSupportedException(); }
+        public bool IsFloating { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
+        public int Left { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
+        public bool Linkable { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
         public EnvDTE.Window LinkedWindowFrame => throw new NotSupportedException();
         public EnvDTE.LinkedWindows LinkedWindows => throw new NotSupportedException();
         public string ObjectKind => throw new NotSupportedException();
         public object Selection => throw new NotSupportedException();
-        public int Top { get => view.Top; set => throw new NotSupportedException(); }
-        public int Width { get => view.Width; set => throw new NotSupportedException(); }
-        public EnvDTE.vsWindowState WindowState { get => EnvDTE.vsWindowState.vsWindowStateNormal; set => throw new NotSupportedException(); }
+        public int Top { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
+        public int Width { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
+        public EnvDTE.vsWindowState WindowState { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
 
         // ---- the root's extender properties Language and Localizable --------------------------
 
@@ -272,7 +271,6 @@ namespace VSHost
         public string Path => System.IO.Path.GetDirectoryName(w.FullName) + System.IO.Path.DirectorySeparatorChar;
         public bool Saved { get => w.Changes.Count == 0; set { if (value) w.Changes.Clear(); } }
         public object Object(string ModelKind = "") => null;
-        public string Kind => "{00000000-0000-0000-0000-000000000000}";
 
         public void ClearBookmarks() => throw new NotSupportedException();
         public bool MarkText(string Pattern, int Flags = 0) => throw new NotSupportedException();
@@ -287,8 +285,9 @@ namespace VSHost
         public string ExtenderCATID => throw new NotSupportedException();
         public object ExtenderNames => throw new NotSupportedException();
         public int IndentSize => throw new NotSupportedException();
+        public string Kind => throw new NotSupportedException();
         public string Language { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
-        public bool ReadOnly { get => false; set => throw new NotSupportedException(); }
+        public bool ReadOnly { get => throw new NotSupportedException(); set => throw new NotSupportedException(); }
         public object Selection => throw new NotSupportedException();
         public int TabSize => throw new NotSupportedException();
         public string Type => throw new NotSupportedException();
