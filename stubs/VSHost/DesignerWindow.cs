@@ -49,7 +49,7 @@ namespace VSHost
             try { surface.BeginLoad(new Loader(this)); }
             catch (Exception) { surface.Dispose(); throw; }
             document = new DesignerDocument(this);
-            Shell.AddWindow(this, view, Path.GetFileName(path) + " [Design]");
+            Shell.AddWindow(this, view, Caption);
         }
 
         sealed class Loader : DesignerLoader
@@ -87,7 +87,7 @@ namespace VSHost
             {
                 value = value ?? CultureInfo.InvariantCulture;
                 if (value.Equals(language)) return;
-                if (Changes.Count > 0) Save();
+                Save();
                 LastLanguage[path] = language = value;
                 var t = new Timer { Interval = 1 };
                 t.Tick += (s, e) => { t.Dispose(); Reload(); };
@@ -117,8 +117,9 @@ namespace VSHost
         /// localizable: to the culture's resx those that differ from the default language (dropping those
         /// that don't), to the form's resx the ones read from it.
         /// </summary>
-        void Save()
+        internal void Save()
         {
+            if (Changes.Count == 0) return;
             bool neutral = language.Equals(CultureInfo.InvariantCulture);
             string file = ResxPath(language);
             bool existed = File.Exists(file), changed = false;
@@ -180,7 +181,7 @@ namespace VSHost
         public void Close(EnvDTE.vsSaveChanges SaveChanges = EnvDTE.vsSaveChanges.vsSaveChangesNo)
         {
             if (closed) return;
-            if (SaveChanges == EnvDTE.vsSaveChanges.vsSaveChangesYes && Changes.Count > 0) Save();
+            if (SaveChanges == EnvDTE.vsSaveChanges.vsSaveChangesYes) Save();
             closed = true;
             Shell.RemoveWindow(this);
             var old = host.Container.Components.Cast<IComponent>().ToArray();
@@ -278,7 +279,7 @@ namespace VSHost
         public void PrintOut() => throw new NotSupportedException();
         public bool Redo() => throw new NotSupportedException();
         public bool ReplaceText(string FindText, string ReplaceText, int Flags = 0) => throw new NotSupportedException();
-        public EnvDTE.vsSaveStatus Save(string FileName = "") => throw new NotSupportedException();
+        public EnvDTE.vsSaveStatus Save(string FileName = "") { w.Save(); return EnvDTE.vsSaveStatus.vsSaveSucceeded; }
         public bool Undo() => throw new NotSupportedException();
         public EnvDTE.Documents Collection => throw new NotSupportedException();
         public object get_Extender(string ExtenderName) => throw new NotSupportedException();
