@@ -381,7 +381,7 @@ namespace VSHost
         {
             if (ViewKind == Constants.vsViewKindDesigner)
                 return Windows.FirstOrDefault(w => w.Object is System.ComponentModel.Design.IDesignerHost)
-                    ?? throw NS(); // joined on merge: new DesignerWindow(this)
+                    ?? new DesignerWindow(this);
             return Windows.FirstOrDefault(w => w.Object is TextWindow) ?? throw NS(); // joined on merge: new TextEditorWindow(this, Path)
         }
 
