@@ -1,0 +1,50 @@
+Partial Class frmSelectProject
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblInfo = New System.Windows.Forms.Label
+        Me.lstProjects = New System.Windows.Forms.ListBox
+        Me.btOk = New System.Windows.Forms.Button
+        Me.btCancel = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        Me.lblInfo.Location = New System.Drawing.Point(12, 9)
+        Me.lblInfo.Size = New System.Drawing.Size(300, 20)
+        Me.lblInfo.Name = "lblInfo"
+        Me.lstProjects.Location = New System.Drawing.Point(12, 32)
+        Me.lstProjects.Size = New System.Drawing.Size(300, 160)
+        Me.lstProjects.Name = "lstProjects"
+        Me.lstProjects.TabIndex = 0
+        Me.btOk.Location = New System.Drawing.Point(132, 202)
+        Me.btOk.Size = New System.Drawing.Size(87, 24)
+        Me.btOk.Name = "btOk"
+        Me.btOk.TabIndex = 1
+        Me.btCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btCancel.Location = New System.Drawing.Point(225, 202)
+        Me.btCancel.Size = New System.Drawing.Size(87, 24)
+        Me.btCancel.Name = "btCancel"
+        Me.btCancel.TabIndex = 2
+        Me.AcceptButton = Me.btOk
+        Me.CancelButton = Me.btCancel
+        Me.ClientSize = New System.Drawing.Size(324, 238)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblInfo, Me.lstProjects, Me.btOk, Me.btCancel})
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmSelectProject"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.ResumeLayout(False)
+    End Sub
+    Friend WithEvents lblInfo As System.Windows.Forms.Label
+    Friend WithEvents lstProjects As System.Windows.Forms.ListBox
+    Friend WithEvents btOk As System.Windows.Forms.Button
+    Friend WithEvents btCancel As System.Windows.Forms.Button
+End Class
