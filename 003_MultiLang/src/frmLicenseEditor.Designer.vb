@@ -36,13 +36,13 @@ Partial Class frmLicenseEditor
         Me.txtKey.Size = New System.Drawing.Size(254, 20)
         Me.txtKey.Name = "txtKey"
         Me.txtKey.TabIndex = 1
-        Me.btOk.Location = New System.Drawing.Point(166, 126)
+        Me.btOk.Location = New System.Drawing.Point(132, 126)
         Me.btOk.Size = New System.Drawing.Size(100, 24)
         Me.btOk.Name = "btOk"
         Me.btOk.TabIndex = 2
         Me.btCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btCancel.Location = New System.Drawing.Point(272, 126)
-        Me.btCancel.Size = New System.Drawing.Size(100, 24)
+        Me.btCancel.Location = New System.Drawing.Point(238, 126)
+        Me.btCancel.Size = New System.Drawing.Size(134, 24)
         Me.btCancel.Name = "btCancel"
         Me.btCancel.TabIndex = 3
         Me.AcceptButton = Me.btOk
