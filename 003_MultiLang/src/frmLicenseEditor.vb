@@ -27,6 +27,8 @@ Public Class frmLicenseEditor
             Count = CalcLicenseCount(Owner, UnformatKey(Key))
         Catch ex As InvalidCastException
             Count = 0
+        Catch ex As OverflowException
+            Count = 0
         End Try
         If Count <= 0 Then Return False
 

@@ -9,6 +9,7 @@ Public Class DialogTests
         Dim f As New frmLicenseEditor
         Assert.False(f.TryLicense("Jane Example", "12-345"))
         Assert.False(f.TryLicense("Jane Example", "ab-cd"))
+        Assert.False(f.TryLicense("Jane Example", "99999999999-1"))
         Assert.False(IsLicensed)
         Assert.Equal(0, mLicenseCount)
         f.Dispose()
