@@ -94,6 +94,7 @@ Partial Class frmSearch
         Me.btOk.Size = New System.Drawing.Size(87, 24)
         Me.btOk.Name = "btOk"
         Me.btOk.TabIndex = 7
+        Me.btCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btCancel.Location = New System.Drawing.Point(313, 306)
         Me.btCancel.Size = New System.Drawing.Size(87, 24)
         Me.btCancel.Name = "btCancel"

@@ -77,10 +77,9 @@ Public Class frmSearch
         DialogResult = DialogResult.OK
     End Sub
 
-    Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
+    Private Sub frmSearch_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
         ' The caller searches after the dialog whenever Valid is set; Cancel searches nothing.
-        SearchInfo.Valid = False
-        DialogResult = DialogResult.Cancel
+        If DialogResult <> DialogResult.OK Then SearchInfo.Valid = False
     End Sub
 
     Private Sub rbSelectedLanguage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbSelectedLanguage.CheckedChanged
