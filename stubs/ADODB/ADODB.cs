@@ -11,7 +11,7 @@ namespace ADODB
     public enum CursorTypeEnum { adOpenKeyset = 1, adOpenDynamic = 2, adOpenStatic = 3 }
     public enum LockTypeEnum { adLockReadOnly = 1, adLockOptimistic = 3, adLockBatchOptimistic = 4 }
     public enum CursorLocationEnum { adUseClient = 3 }
-    public enum DataTypeEnum { adVarWChar = 202 }
+    public enum DataTypeEnum { adInteger = 3, adVarWChar = 202 }
     public enum ParameterDirectionEnum { adParamInput = 1 }
 
     // Jet compares text without regard to case, beyond ASCII too; text columns are declared COLLATE NOCASE.
