@@ -199,19 +199,30 @@ namespace VSHost
             int a = Index(anchor), c = Index(active);
             w.View.Select(Math.Min(a, c), Math.Abs(c - a));
         }
-        int Index(EditPointImpl p) => w.View.GetFirstCharIndexFromLine(p.Line - 1) + p.LineCharOffset - 1;
+        /// <summary>Index in the view's text of a point (the view shows each line break as CR LF).</summary>
+        int Index(EditPointImpl p)
+        {
+            string t = w.View.Text;
+            int i = 0;
+            for (int o = 0; o < p.Offset && i < t.Length; o++) i += Step(t, i);
+            return i;
+        }
+        static int Step(string t, int i) => t[i] == '\r' && i + 1 < t.Length && t[i + 1] == '\n' ? 2 : 1;
 
-        /// <summary>Takes the caret and selection the user set in the view.</summary>
+        /// <summary>Takes the caret and selection the user set in the view (if it changed there).</summary>
         void Take()
         {
-            int s = w.View.SelectionStart, e = s + w.View.SelectionLength;
+            int s = w.View.SelectionStart, e = s + w.View.SelectionLength, a = Index(anchor), c = Index(active);
+            if (Math.Min(a, c) == s && Math.Max(a, c) == e) return;
             Set(anchor, s);
             Set(active, e);
         }
         void Set(EditPointImpl p, int index)
         {
-            int line = w.View.GetLineFromCharIndex(index) + 1;
-            p.MoveToLineAndOffset(line, index - w.View.GetFirstCharIndexFromLine(line - 1) + 1);
+            string t = w.View.Text;
+            int o = 0;
+            for (int i = 0; i < index && i < t.Length; i += Step(t, i)) o++;
+            p.Offset = Math.Min(o, w.Buffer.Length);
         }
         void Moved(bool extend)
         {
