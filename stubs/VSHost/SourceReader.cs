@@ -219,7 +219,7 @@ namespace VSHost
             }
             if (at >= h.Length) return null;
             int start = offs[at];
-            h = h.Substring(at).Trim();
+            h = Regex.Replace(h.Substring(at).Trim(), @"^template\s*<[^>]*>\s*", "");
             var m = Regex.Match(h, @"^namespace\s+([\w.:]+)");
             if (m.Success) return Add(roots, open, Kind.vsCMElementNamespace, m.Groups[1].Value, "namespace", start, sep);
             int paren = h.IndexOf('(');
@@ -240,7 +240,7 @@ namespace VSHost
             }
             if (paren > 0 && !before.Contains("=") && !before.Contains("\""))
             {
-                var name = Regex.Match(before, @"([~\w]+)\s*$").Groups[1].Value;
+                var name = Regex.Match(Regex.Replace(before, "<[^<>]*>", ""), @"([~\w]+)\s*$").Groups[1].Value;
                 if (name.Length > 0 && !notFunctions.Contains(name))
                     return Add(roots, open, Kind.vsCMElementFunction, name, "", start, sep);
             }

@@ -18,6 +18,7 @@ namespace VSHost
         static readonly Dictionary<string, TextBuffer> buffers = new Dictionary<string, TextBuffer>();
         readonly List<WeakReference<EditPointImpl>> points = new List<WeakReference<EditPointImpl>>();
         int[] lineStarts;
+        int pruneAt = 4096;
         internal TextDocumentImpl textDocument;
 
         public string FullName { get; }
@@ -71,6 +72,11 @@ namespace VSHost
 
         public EditPointImpl Point(int offset, bool movesWithInsert = false)
         {
+            if (points.Count >= pruneAt)
+            {
+                points.RemoveAll(w => !w.TryGetTarget(out _));
+                pruneAt = Math.Max(4096, 2 * points.Count);
+            }
             var p = new EditPointImpl(this, offset) { MovesWithInsert = movesWithInsert };
             points.Add(new WeakReference<EditPointImpl>(p));
             return p;

@@ -170,7 +170,7 @@ namespace VSHost
         public EnvDTE.Document Parent => Window?.Document;
         public EnvDTE.TextSelection Selection => (EnvDTE.TextSelection)Window?.Selection;
         public EnvDTE.TextPoint StartPoint => b.Point(0);
-        public EnvDTE.TextPoint EndPoint => b.Point(b.Length);
+        public EnvDTE.TextPoint EndPoint => b.Point(b.Length, true);
         public EnvDTE.EditPoint CreateEditPoint(EnvDTE.TextPoint TextPoint = null) => TextPoint == null ? b.Point(0) : TextPoint.CreateEditPoint();
         public EnvDTE.DTE DTE => Shell.Dte;
 
