@@ -21,7 +21,7 @@ namespace VSHost
     }
 
     /// <summary>
-    /// Reads namespaces, classes (nested), functions, properties and Imports/using statements from
+    /// Reads namespaces, classes (nested), functions, Imports/using and C++ #include statements from
     /// source text whose line breaks are single '\n' characters. No compiler: declarations are found by
     /// their keywords (VB) or by the text before each brace (C#, C++).
     /// </summary>
@@ -150,7 +150,16 @@ namespace VSHost
                 if (char.IsWhiteSpace(c)) { if (head.Length > 0) put(" ", i); continue; }
                 bool wasLineStart = lineStart;
                 lineStart = false;
-                if ((c == '#' && wasLineStart) || (c == '/' && next == '/')) { int eol = s.IndexOf('\n', i); i = (eol < 0 ? s.Length : eol) - 1; continue; }
+                if ((c == '#' && wasLineStart) || (c == '/' && next == '/'))
+                {
+                    int eol = s.IndexOf('\n', i);
+                    eol = eol < 0 ? s.Length : eol;
+                    var inc = Regex.Match(s.Substring(i, eol - i), @"^#\s*include\s*[<""]([^>""]+)");
+                    if (c == '#' && lang == SourceLanguage.Cpp && inc.Success)
+                        Add(roots, open, Kind.vsCMElementIncludeStmt, inc.Groups[1].Value, "#include", i, sep).End = eol;
+                    i = eol - 1;
+                    continue;
+                }
                 if (c == '/' && next == '*') { i = Skip(s, i + 2, "*/") - 1; continue; }
                 if (c == '"' || (c == '@' && next == '"' && lang == SourceLanguage.CSharp))
                 {
