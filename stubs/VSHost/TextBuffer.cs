@@ -19,6 +19,7 @@ namespace VSHost
         readonly List<WeakReference<EditPointImpl>> points = new List<WeakReference<EditPointImpl>>();
         int[] lineStarts;
         int pruneAt = 4096;
+        DateTime stamp;
         internal TextDocumentImpl textDocument;
 
         public string FullName { get; }
@@ -32,11 +33,12 @@ namespace VSHost
         public static string Normalize(string path) =>
             Path.GetFullPath(Path.DirectorySeparatorChar == '/' ? path.Replace('\\', '/') : path);
 
-        /// <summary>The buffer of a file, read from disk when first asked for.</summary>
+        /// <summary>The buffer of a file, read from disk when first asked for and again when the file changed on disk (unless edited here).</summary>
         public static TextBuffer For(string path)
         {
             path = Normalize(path);
             if (!buffers.TryGetValue(path, out var b)) buffers[path] = b = new TextBuffer(path);
+            else if (!b.Dirty && b.stamp != File.GetLastWriteTimeUtc(path)) b.Load();
             return b;
         }
 
@@ -48,9 +50,15 @@ namespace VSHost
         {
             Set(0, Text?.Length ?? 0, ToLogical(File.Exists(FullName) ? File.ReadAllText(FullName) : ""), null);
             Dirty = false;
+            stamp = File.GetLastWriteTimeUtc(FullName);
         }
 
-        public void Save() { File.WriteAllText(FullName, ToFile(Text)); Dirty = false; }
+        public void Save()
+        {
+            File.WriteAllText(FullName, ToFile(Text));
+            Dirty = false;
+            stamp = File.GetLastWriteTimeUtc(FullName);
+        }
 
         public TextDocumentImpl TextDocument => textDocument ?? (textDocument = new TextDocumentImpl(this));
 
