@@ -50,17 +50,16 @@ namespace VSHost
             : d.Kind == EnvDTE.vsCMElement.vsCMElementNamespace ? (Lang == SourceLanguage.Cpp ? new CppNamespace(this, d) : new CodeNamespaceImpl(this, d))
             : new CodeElem(this, d);
 
-        internal CodeElems Elements(IEnumerable<Declaration> ds, object parent) => new CodeElems(ds.Select(Make), parent);
+        internal CodeElems Elements(IEnumerable<Declaration> ds) => new CodeElems(ds.Select(Make));
 
         /// <summary>The namespaces the file imports (Imports / using).</summary>
         internal IEnumerable<string> Imports =>
             All(Declarations).Where(d => d.Kind == EnvDTE.vsCMElement.vsCMElementImportStmt).Select(d => d.Name.Split('=').Last().Trim());
 
         public EnvDTE.ProjectItem Parent { get; }
-        public EnvDTE.CodeElements CodeElements => Elements(Declarations, this);
-        public string Language => Lang == SourceLanguage.VB ? EnvDTE.CodeModelLanguageConstants.vsCMLanguageVB
-            : Lang == SourceLanguage.CSharp ? EnvDTE.CodeModelLanguageConstants.vsCMLanguageCSharp : EnvDTE.CodeModelLanguageConstants.vsCMLanguageVC;
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public EnvDTE.CodeElements CodeElements => Elements(Declarations);
+        public string Language => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
 
         public EnvDTE.CodeElement CodeElementFromPoint(EnvDTE.TextPoint Point, EnvDTE.vsCMElement Scope) => throw NS();
         public EnvDTE.CodeNamespace AddNamespace(string Name, object Position) => throw NS();
@@ -94,11 +93,10 @@ namespace VSHost
 
         public EnvDTE.Project Parent { get; }
         public EnvDTE.CodeElements CodeElements =>
-            new CodeElems(Files(Parent.ProjectItems).SelectMany(f => f.CodeElements.Cast<EnvDTE.CodeElement>()), this);
-        public string Language => Parent.Kind == VSLangProj.PrjKind.prjKindVBProject ? EnvDTE.CodeModelLanguageConstants.vsCMLanguageVB
-            : Parent.Kind == VSLangProj.PrjKind.prjKindCSharpProject ? EnvDTE.CodeModelLanguageConstants.vsCMLanguageCSharp : EnvDTE.CodeModelLanguageConstants.vsCMLanguageVC;
-        public bool IsCaseSensitive => Parent.Kind != VSLangProj.PrjKind.prjKindVBProject;
-        public EnvDTE.DTE DTE => Shell.Dte;
+            new CodeElems(Files(Parent.ProjectItems).SelectMany(f => f.CodeElements.Cast<EnvDTE.CodeElement>()));
+        public string Language => throw NS();
+        public bool IsCaseSensitive => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
 
         public EnvDTE.CodeType CodeTypeFromFullName(string Name) => throw NS();
         public EnvDTE.CodeNamespace AddNamespace(string Name, object Location, object Position) => throw NS();
@@ -119,13 +117,13 @@ namespace VSHost
     public sealed class CodeElems : EnvDTE.CodeElements
     {
         readonly List<EnvDTE.CodeElement> items;
-        internal CodeElems(IEnumerable<EnvDTE.CodeElement> elements, object parent) { items = elements.ToList(); Parent = parent; }
-        public object Parent { get; }
+        internal CodeElems(IEnumerable<EnvDTE.CodeElement> elements) { items = elements.ToList(); }
         public int Count => items.Count;
         public IEnumerator GetEnumerator() => items.GetEnumerator();
         public EnvDTE.CodeElement Item(object index) =>
             index is string name ? items.First(e => e.Name == name) : items[Convert.ToInt32(index) - 1];
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public object Parent => throw new NotSupportedException();
+        public EnvDTE.DTE DTE => throw new NotSupportedException();
         public void Reserved1(object Element) => throw new NotSupportedException();
         public bool CreateUniqueID(string Prefix, ref string NewName) => throw new NotSupportedException();
     }
@@ -161,13 +159,12 @@ namespace VSHost
         public EnvDTE.TextPoint GetEndPoint(EnvDTE.vsCMPart Part = EnvDTE.vsCMPart.vsCMPartWholeWithAttributes) =>
             Part == EnvDTE.vsCMPart.vsCMPartBody ? BodyEnd : End;
         /// <summary>The elements declared inside, as the text reads now.</summary>
-        public EnvDTE.CodeElements Children => File.Elements(File.Current(this)?.Children ?? new List<Declaration>(), this);
-        public EnvDTE.ProjectItem ProjectItem => File.Parent;
-        public string Language => File.Language;
-        public bool IsCodeType => Kind == EnvDTE.vsCMElement.vsCMElementClass || Kind == EnvDTE.vsCMElement.vsCMElementStruct
-            || Kind == EnvDTE.vsCMElement.vsCMElementInterface || Kind == EnvDTE.vsCMElement.vsCMElementModule;
-        public EnvDTE.vsCMInfoLocation InfoLocation => EnvDTE.vsCMInfoLocation.vsCMInfoLocationProject;
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public EnvDTE.CodeElements Children => File.Elements(File.Current(this)?.Children ?? new List<Declaration>());
+        public EnvDTE.ProjectItem ProjectItem => throw NS();
+        public string Language => throw NS();
+        public bool IsCodeType => throw NS();
+        public EnvDTE.vsCMInfoLocation InfoLocation => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
         public EnvDTE.CodeElements Collection => throw NS();
         public object ExtenderNames => throw NS();
         public object get_Extender(string ExtenderName) => throw NS();
@@ -179,7 +176,7 @@ namespace VSHost
     {
         internal CodeNamespaceImpl(FileCodeModelImpl file, Declaration d) : base(file, d) { }
         public EnvDTE.CodeElements Members => Children;
-        public object Parent => File;
+        public object Parent => throw NS();
         public string DocComment { get => throw NS(); set => throw NS(); }
         public string Comment { get => throw NS(); set => throw NS(); }
         public EnvDTE.CodeNamespace AddNamespace(string Name, object Position) => throw NS();
@@ -197,10 +194,10 @@ namespace VSHost
         internal CodeClassImpl(FileCodeModelImpl file, Declaration d) : base(file, d) { }
 
         public EnvDTE.CodeElements Members => Children;
-        public object Parent => File;
+        public object Parent => throw NS();
         /// <summary>The base types named in the declaration (and in other parts of a partial class).</summary>
         public EnvDTE.CodeElements Bases => new CodeElems(Parts().SelectMany(p => p.Item1.Bases.Select(b =>
-            (EnvDTE.CodeElement)new CodeElem(p.Item2, new Declaration { Kind = EnvDTE.vsCMElement.vsCMElementClass, Name = b.Split('.').Last(), FullName = b }))), this);
+            (EnvDTE.CodeElement)new CodeElem(p.Item2, new Declaration { Kind = EnvDTE.vsCMElement.vsCMElementClass, Name = b.Split('.').Last(), FullName = b }))));
 
         /// <summary>The declarations of this class in its project's files (or in its own file without a project).</summary>
         IEnumerable<Tuple<Declaration, FileCodeModelImpl>> Parts() =>

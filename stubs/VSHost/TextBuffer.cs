@@ -158,15 +158,9 @@ namespace VSHost
         int Other(object pointOrCount) =>
             pointOrCount is EnvDTE.TextPoint p ? Of(p) : Math.Max(0, Math.Min(b.Length, Offset + Convert.ToInt32(pointOrCount)));
 
-        public EnvDTE.TextDocument Parent => b.TextDocument;
         public int Line => b.LineOf(Offset);
         public int LineCharOffset => Offset - b.LineStart(Line) + 1;
-        public int AbsoluteCharOffset => Offset + 1;
-        public int DisplayColumn => LineCharOffset;
-        public int VirtualCharOffset => LineCharOffset;
-        public int VirtualDisplayColumn => LineCharOffset;
         public bool AtEndOfDocument => Offset == b.Length;
-        public bool AtStartOfDocument => Offset == 0;
         public bool AtEndOfLine => Offset == b.LineEnd(Line);
         public bool AtStartOfLine => Offset == b.LineStart(Line);
         public int LineLength => b.LineEnd(Line) - b.LineStart(Line);
@@ -198,7 +192,6 @@ namespace VSHost
                 throw new ArgumentException("Line or offset out of range.");
             this.Offset = b.LineStart(Line) + Offset - 1;
         }
-        public void MoveToAbsoluteOffset(int Offset) => this.Offset = Math.Max(0, Math.Min(b.Length, Offset - 1));
 
         /// <summary>A count reads that many characters forward (negative: backward); a point, the text between.</summary>
         public string GetText(object PointOrCount) => b.Get(Offset, Other(PointOrCount));
@@ -229,7 +222,14 @@ namespace VSHost
             return true;
         }
 
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public EnvDTE.DTE DTE => throw NS();
+        public EnvDTE.TextDocument Parent => throw NS();
+        public int AbsoluteCharOffset => throw NS();
+        public int DisplayColumn => throw NS();
+        public int VirtualCharOffset => throw NS();
+        public int VirtualDisplayColumn => throw NS();
+        public bool AtStartOfDocument => throw NS();
+        public void MoveToAbsoluteOffset(int Offset) => throw NS();
         EnvDTE.CodeElement EnvDTE.TextPoint.get_CodeElement(EnvDTE.vsCMElement Scope) => throw NS();
         EnvDTE.CodeElement EnvDTE.EditPoint.get_CodeElement(EnvDTE.vsCMElement Scope) => throw NS();
         EnvDTE.CodeElement EnvDTE.VirtualPoint.get_CodeElement(EnvDTE.vsCMElement Scope) => throw NS();

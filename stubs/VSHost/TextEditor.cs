@@ -26,10 +26,10 @@ namespace VSHost
             ProjectItem = item;
             Caption = Path.GetFileName(Buffer.FullName);
             document = new DocumentImpl(this);
-            textWindow = new TextWindowImpl(this);
+            textWindow = new TextWindowImpl();
             View = new TextBox
             {
-                Multiline = true, WordWrap = false, ScrollBars = ScrollBars.Both, AcceptsTab = true,
+                Multiline = true, WordWrap = false, ScrollBars = ScrollBars.Both, AcceptsTab = true, HideSelection = false,
                 Font = new Font(FontFamily.GenericMonospace, 9f), Dock = DockStyle.Fill
             };
             ShowText();
@@ -61,16 +61,12 @@ namespace VSHost
         public EnvDTE.ProjectItem ProjectItem { get; }
         public EnvDTE.Project Project => ProjectItem?.ContainingProject;
         public EnvDTE.Document Document => document;
+        internal TextSelectionImpl TextSelection => document.Selection;
         public object Object => textWindow;
-        public object Selection => document.Selection;
         public string Caption { get; set; }
-        public string Kind => "Document";
         public string ObjectKind => EnvDTE.Constants.vsViewKindTextView;
-        public EnvDTE.vsWindowType Type => EnvDTE.vsWindowType.vsWindowTypeCodeWindow;
-        public EnvDTE.DTE DTE => Shell.Dte;
         public bool Visible { get => !closed; set { if (value && !closed) Activate(); } }
         public void Activate() { if (!closed) Shell.ActivateWindow(this); }
-        public void SetFocus() => Activate();
 
         /// <summary>Closes the window (again is harmless); saves with Yes, otherwise drops unsaved changes.</summary>
         public void Close(EnvDTE.vsSaveChanges SaveChanges = EnvDTE.vsSaveChanges.vsSaveChangesNo)
@@ -83,6 +79,11 @@ namespace VSHost
             Shell.RemoveWindow(this);
         }
 
+        public object Selection => throw NS();
+        public string Kind => throw NS();
+        public EnvDTE.vsWindowType Type => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
+        public void SetFocus() => throw NS();
         public EnvDTE.Windows Collection => throw NS();
         public int Left { get => throw NS(); set => throw NS(); }
         public int Top { get => throw NS(); set => throw NS(); }
@@ -113,18 +114,13 @@ namespace VSHost
         internal DocumentImpl(TextEditorWindow w) { window = w; Selection = new TextSelectionImpl(w); }
 
         public string FullName => window.Buffer.FullName;
-        public string Name => System.IO.Path.GetFileName(FullName);
-        public string Path => System.IO.Path.GetDirectoryName(FullName) + System.IO.Path.DirectorySeparatorChar;
         public EnvDTE.ProjectItem ProjectItem => window.ProjectItem;
         public EnvDTE.Window ActiveWindow => window;
         public EnvDTE.Windows Windows => new WindowList(window);
         public bool Saved { get => !window.Buffer.Dirty; set => window.Buffer.Dirty = !value; }
         object EnvDTE.Document.Selection => Selection;
-        public string Kind => "{8E7B96A8-E33D-11D0-A6D5-00C04FB67F6A}";
-        public EnvDTE.DTE DTE => Shell.Dte;
         /// <summary>The TextDocument, whatever model kind is asked for ("" or "TextDocument").</summary>
         public object Object(string ModelKind = "") => window.Buffer.TextDocument;
-        public void Activate() => window.Activate();
         /// <summary>Writes the file (to FileName when given).</summary>
         public EnvDTE.vsSaveStatus Save(string FileName = "")
         {
@@ -134,6 +130,11 @@ namespace VSHost
         }
         public void Close(EnvDTE.vsSaveChanges Save = EnvDTE.vsSaveChanges.vsSaveChangesPrompt) => window.Close(Save);
 
+        public string Name => throw NS();
+        public string Path => throw NS();
+        public string Kind => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
+        public void Activate() => throw NS();
         public EnvDTE.Documents Collection => throw NS();
         public bool ReadOnly { get => throw NS(); set => throw NS(); }
         public object get_Extender(string ExtenderName) => throw NS();
@@ -167,12 +168,12 @@ namespace VSHost
                 return null;
             }
         }
-        public EnvDTE.Document Parent => Window?.Document;
-        public EnvDTE.TextSelection Selection => (EnvDTE.TextSelection)Window?.Selection;
+        public EnvDTE.TextSelection Selection => Window?.TextSelection;
         public EnvDTE.TextPoint StartPoint => b.Point(0);
         public EnvDTE.TextPoint EndPoint => b.Point(b.Length, true);
         public EnvDTE.EditPoint CreateEditPoint(EnvDTE.TextPoint TextPoint = null) => TextPoint == null ? b.Point(0) : TextPoint.CreateEditPoint();
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public EnvDTE.Document Parent => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
 
         public string Language { get => throw NS(); set => throw NS(); }
         public string Type => throw NS();
@@ -231,12 +232,6 @@ namespace VSHost
         }
 
         public EnvDTE.VirtualPoint ActivePoint { get { Take(); return active; } }
-        public EnvDTE.VirtualPoint AnchorPoint { get { Take(); return anchor; } }
-        public int CurrentLine => ActivePoint.Line;
-        public int CurrentColumn => ActivePoint.LineCharOffset;
-        public string Text { get => anchor.GetText(ActivePoint); set => throw NS(); }
-        public EnvDTE.TextDocument Parent => w.Buffer.TextDocument;
-        public EnvDTE.DTE DTE => Shell.Dte;
         /// <summary>Offset 0 is taken as the first column.</summary>
         public void MoveToLineAndOffset(int Line, int Offset, bool Extend = false)
         {
@@ -244,7 +239,6 @@ namespace VSHost
             active.MoveToLineAndOffset(Line, Math.Max(1, Offset));
             Moved(Extend);
         }
-        public void MoveToPoint(EnvDTE.TextPoint Point, bool Extend = false) { Take(); active.MoveToPoint(Point); Moved(Extend); }
         public void EndOfLine(bool Extend = false) { Take(); active.EndOfLine(); Moved(Extend); }
         public void StartOfLine(EnvDTE.vsStartOfLineOptions Where = EnvDTE.vsStartOfLineOptions.vsStartOfLineOptionsFirstText, bool Extend = false)
         {
@@ -254,15 +248,15 @@ namespace VSHost
                 while (!active.AtEndOfLine && char.IsWhiteSpace(active.GetText(1)[0])) active.CharRight();
             Moved(Extend);
         }
-        /// <summary>Caret to the start of the line; with Select the whole line is selected.</summary>
-        public void GotoLine(int Line, bool Select = false)
-        {
-            active.MoveToLineAndOffset(Line, 1);
-            anchor.MoveToPoint(active);
-            if (Select) active.LineDown();
-            Show();
-        }
 
+        public EnvDTE.VirtualPoint AnchorPoint => throw NS();
+        public int CurrentLine => throw NS();
+        public int CurrentColumn => throw NS();
+        public string Text { get => throw NS(); set => throw NS(); }
+        public EnvDTE.TextDocument Parent => throw NS();
+        public EnvDTE.DTE DTE => throw NS();
+        public void MoveToPoint(EnvDTE.TextPoint Point, bool Extend) => throw NS();
+        public void GotoLine(int Line, bool Select) => throw NS();
         public int AnchorColumn => throw NS();
         public int BottomLine => throw NS();
         public EnvDTE.VirtualPoint BottomPoint => throw NS();
@@ -323,11 +317,9 @@ namespace VSHost
     /// <summary>The Object of a code editor window.</summary>
     public sealed class TextWindowImpl : EnvDTE.TextWindow
     {
-        readonly TextEditorWindow w;
-        internal TextWindowImpl(TextEditorWindow window) { w = window; }
-        public EnvDTE.Window Parent => w;
-        public EnvDTE.TextSelection Selection => (EnvDTE.TextSelection)w.Selection;
-        public EnvDTE.DTE DTE => Shell.Dte;
+        public EnvDTE.Window Parent => throw new NotSupportedException();
+        public EnvDTE.TextSelection Selection => throw new NotSupportedException();
+        public EnvDTE.DTE DTE => throw new NotSupportedException();
         public EnvDTE.TextPane ActivePane => throw new NotSupportedException();
         public EnvDTE.TextPanes Panes => throw new NotSupportedException();
     }
@@ -340,8 +332,8 @@ namespace VSHost
         public int Count => items.Length;
         public EnvDTE.Window Item(object index) => items[Convert.ToInt32(index) - 1];
         public IEnumerator GetEnumerator() => items.GetEnumerator();
-        public EnvDTE.DTE DTE => Shell.Dte;
-        public EnvDTE.DTE Parent => Shell.Dte;
+        public EnvDTE.DTE DTE => throw new NotSupportedException();
+        public EnvDTE.DTE Parent => throw new NotSupportedException();
         public EnvDTE.Window CreateToolWindow(EnvDTE.AddIn AddInInst, string ProgID, string Caption, string GuidPosition, ref object DocObj) => throw new NotSupportedException();
         public EnvDTE.Window CreateLinkedWindowFrame(EnvDTE.Window Window1, EnvDTE.Window Window2, EnvDTE.vsLinkedWindowType Link) => throw new NotSupportedException();
     }
