@@ -83,6 +83,7 @@ namespace VSHost
                 case "File.OpenFile": OpenFile(arg); break;
                 case "File.SaveAll":
                     foreach (var d in Shell.DocumentWindows.Select(w => w.Document).Where(d => d != null && !d.Saved).Distinct().ToList()) d.Save("");
+                    TextBuffer.SaveAll();
                     break;
                 case "Build.Cancel":
                     if (!building) throw new COMException("Command \"Build.Cancel\" is not available.");
@@ -100,7 +101,7 @@ namespace VSHost
             path = FullPath(path);
             var w = Shell.DocumentWindows.FirstOrDefault(x => x.Object is TextWindow && SamePath(x.Document?.FullName, path));
             if (w == null)
-                throw NS(); // joined on merge: new TextEditorWindow(FindItem(path), path)
+                w = new TextEditorWindow(FindItem(path), path);
             w.Activate();
             return w;
         }

@@ -234,7 +234,7 @@ namespace VSHost
         public object Object => this;
         public DTE DTE => Sln.DTE;
         public Projects Collection => Sln.Projects;
-        public CodeModel CodeModel => throw NS(); // joined on merge: new ProjectCodeModelImpl(this)
+        public CodeModel CodeModel => new ProjectCodeModelImpl(this);
 
         // VSLangProj.VSProject: the project's references.
         public References References => new ReferencesImpl(this);
@@ -369,7 +369,7 @@ namespace VSHost
         ProjectItems ProjectItem.Collection => Collection;
         public Project ContainingProject => Proj;
         public DTE DTE => Proj.DTE;
-        public FileCodeModel FileCodeModel => IsCode ? throw NS() : (FileCodeModel)null; // joined on merge: new FileCodeModelImpl(this)
+        public FileCodeModel FileCodeModel => IsCode ? new FileCodeModelImpl(this) : null;
 
         IEnumerable<Window> Windows => Shell.DocumentWindows.Where(w => w.ProjectItem == this);
         public bool get_IsOpen(string ViewKind) => ViewKind == Constants.vsViewKindDesigner
@@ -382,7 +382,7 @@ namespace VSHost
             if (ViewKind == Constants.vsViewKindDesigner)
                 return Windows.FirstOrDefault(w => w.Object is System.ComponentModel.Design.IDesignerHost)
                     ?? new DesignerWindow(this);
-            return Windows.FirstOrDefault(w => w.Object is TextWindow) ?? throw NS(); // joined on merge: new TextEditorWindow(this, Path)
+            return Windows.FirstOrDefault(w => w.Object is TextWindow) ?? new TextEditorWindow(this, Path);
         }
 
         /// <summary>Removes the item from the project.</summary>
