@@ -20,7 +20,7 @@ Partial Public Class ctlToolWindow
     ''' -----------------------------------------------------------------------------
     Public Sub InitAddInWindow(ByVal newVal As EnvDTE.DTE)
 
-        oOutputPane = GetOutputWindoWPane(MLString.ml_string(368, "Multi-Language"), True)
+        oOutputPane = GetOutputWindoWPane(MLString.ml_string(65, "Multi-Language"), True)
 
         ' Gives modControlsTreeUtil access to the controls tree.
         modControlsTreeUtil.stControlsGlobal = stControls
