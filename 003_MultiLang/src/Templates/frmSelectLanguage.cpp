@@ -1,0 +1,3 @@
+// frmSelectLanguage.cpp: the form is all in frmSelectLanguage.h.
+#include "stdafx.h"
+#include "frmSelectLanguage.h"
