@@ -1,10 +1,10 @@
-' Stands in for OLE's picture and font objects (stdole.StdPicture, stdole.StdFont): they hold a System.Drawing Image or Font.
+' Stands in for OLE's picture and font objects (stdole.StdPicture and IPictureDisp, stdole.StdFont): they hold a System.Drawing Image or Font.
 Imports System.Drawing
 
 Namespace AxSftTree
 
     Public Class OlePicture
-        Implements stdole.StdPicture
+        Implements stdole.StdPicture, stdole.IPictureDisp
 
         Public ReadOnly Image As Image
 
@@ -12,27 +12,27 @@ Namespace AxSftTree
             Image = img
         End Sub
 
-        Private ReadOnly Property Handle As Integer Implements stdole.Picture.Handle
+        Private ReadOnly Property Handle As Integer Implements stdole.Picture.Handle, stdole.IPictureDisp.Handle
             Get
                 Throw New NotSupportedException()
             End Get
         End Property
-        Private ReadOnly Property Height As Integer Implements stdole.Picture.Height
+        Private ReadOnly Property Height As Integer Implements stdole.Picture.Height, stdole.IPictureDisp.Height
             Get
                 Throw New NotSupportedException()
             End Get
         End Property
-        Private ReadOnly Property Width As Integer Implements stdole.Picture.Width
+        Private ReadOnly Property Width As Integer Implements stdole.Picture.Width, stdole.IPictureDisp.Width
             Get
                 Throw New NotSupportedException()
             End Get
         End Property
-        Private ReadOnly Property Type As Short Implements stdole.Picture.Type
+        Private ReadOnly Property Type As Short Implements stdole.Picture.Type, stdole.IPictureDisp.Type
             Get
                 Throw New NotSupportedException()
             End Get
         End Property
-        Private Property hPal As Integer Implements stdole.Picture.hPal
+        Private Property hPal As Integer Implements stdole.Picture.hPal, stdole.IPictureDisp.hPal
             Get
                 Throw New NotSupportedException()
             End Get
@@ -40,7 +40,7 @@ Namespace AxSftTree
                 Throw New NotSupportedException()
             End Set
         End Property
-        Private Sub Render(ByVal hdc As Integer, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal cxSrc As Integer, ByVal cySrc As Integer, ByVal prcWBounds As IntPtr) Implements stdole.Picture.Render
+        Private Sub Render(ByVal hdc As Integer, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal cxSrc As Integer, ByVal cySrc As Integer, ByVal prcWBounds As IntPtr) Implements stdole.Picture.Render, stdole.IPictureDisp.Render
             Throw New NotSupportedException()
         End Sub
     End Class

@@ -1,0 +1,106 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Test helper: the add-in as the Visual Studio stand-in starts it, on a copy of the sample
+''' solution in a temporary folder, unlicensed, with the templates beside the add-in, and with the
+''' modal dialogs it shows answered by the test. A dialog or message box that no answer fits is
+''' cancelled and kept in Unanswered (the error dialog among them).
+''' </summary>
+Friend NotInheritable Class AddInSession
+    Implements IDisposable
+
+    Public Shared ReadOnly Here As String = AppDomain.CurrentDomain.BaseDirectory
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mltest-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Dte As New VSHost.DteImpl
+    Public ReadOnly AddIn As New Connect
+    Public ReadOnly Unanswered As New List(Of String)
+    Private ReadOnly Answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+    Private WithEvents Watch As New Timer With {.Interval = 50}
+    Private Custom As Array = New Object() {}
+
+    Public Sub New(Optional ByVal Settings As Action(Of clsAddInSettings) = Nothing)
+        FileIO.FileSystem.CopyDirectory(Path.Combine(Here, "Sample"), Folder)
+        Dim s As New clsAddInSettings
+        s.LicenseOwner = ""
+        s.LicenseKey = ""
+        s.UiLanguageMode = clsAddInSettings.enumStartupMode.UseDefaultCulture
+        s.PdbTemplate = Path.Combine(Here, "Templates", "Template.mdb")
+        s.VBMlStringTemplate = Path.Combine(Here, "Templates", "MlString.vb")
+        s.CSMlStringTemplate = Path.Combine(Here, "Templates", "MlString.cs")
+        s.CPPMlStringTemplate_cpp = Path.Combine(Here, "Templates", "MlString.cpp")
+        s.CPPMlStringTemplate_h = Path.Combine(Here, "Templates", "MlString.h")
+        If Not Settings Is Nothing Then Settings(s)
+        s.SaveToRegistry()
+        Watch.Start()
+        Answer(Of frmLicenseEditor)(Sub(f) f.DialogResult = DialogResult.Cancel)
+        VSHost.Shell.Dte = Dte
+        Dte.Solution.Open(Path.Combine(Folder, "Sample.sln"))
+        AddIn.OnConnection(Dte, Extensibility.ext_ConnectMode.ext_cm_AfterStartup, New VSHost.AddInImpl(Dte, "MultiLangVS2002.Connect", AddIn), Custom)
+        AddIn.OnStartupComplete(Custom)
+    End Sub
+
+    ''' <summary>The add-in's control in its tool window.</summary>
+    Public ReadOnly Property Tool() As ctlToolWindow
+        Get
+            Return CType(CType(AddInToolWindow.Object, Control).Controls(0), ctlToolWindow)
+        End Get
+    End Property
+
+    ''' <summary>Answers the next dialog of type T.</summary>
+    Public Sub Answer(Of T As Form)(ByVal Reply As Action(Of T))
+        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) Reply(CType(f, T))))
+    End Sub
+
+    ''' <summary>Answers the next message box whose text holds Part.</summary>
+    Public Sub AnswerMessage(ByVal Part As String, ByVal Result As DialogResult)
+        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) If(MessageText(f), "").Contains(Part), Sub(f) f.DialogResult = Result))
+    End Sub
+
+    Private Shared Function MessageText(ByVal f As Form) As String
+        Dim Field As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(Field Is Nothing, Nothing, CStr(Field.GetValue(f)))
+    End Function
+
+    Private Sub Watch_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watch.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Not f.Modal OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None Then Continue For
+            Dim i As Integer = Answers.FindIndex(Function(a) a.Key(f))
+            If i >= 0 Then
+                Dim Reply As Action(Of Form) = Answers(i).Value
+                Answers.RemoveAt(i)
+                Reply(f)
+            Else
+                Unanswered.Add(f.Text & ": " & If(MessageText(f), If(TypeOf f Is frmError, f.Controls(0).Text, f.GetType().Name)))
+                f.DialogResult = DialogResult.Cancel
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Fails with the texts of the dialogs that no answer fitted.</summary>
+    Public Sub Check()
+        If Unanswered.Count > 0 Then Throw New Xunit.Sdk.XunitException(String.Join(vbLf, Unanswered))
+    End Sub
+
+    ''' <summary>Runs the message loop until Done holds; fails after the given seconds.</summary>
+    Public Sub WaitUntil(ByVal Done As Func(Of Boolean), Optional ByVal Seconds As Integer = 30)
+        Dim Limit As Date = Now.AddSeconds(Seconds)
+        Do Until Done()
+            If Now > Limit Then Throw New TimeoutException(String.Join(" | ", Unanswered))
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AddIn.OnBeginShutdown(Custom)
+        AddIn.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, Custom)
+        Watch.Dispose()
+        For Each w As EnvDTE.Window In VSHost.Shell.DocumentWindows.ToArray()
+            VSHost.Shell.RemoveWindow(w)
+        Next
+        CurrentProject = Nothing
+        Directory.Delete(Folder, True)
+    End Sub
+
+End Class
