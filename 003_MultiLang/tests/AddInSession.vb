@@ -47,6 +47,18 @@ Friend NotInheritable Class AddInSession
         End Get
     End Property
 
+    ''' <summary>
+    ''' Selects the project in the tool window's list as the user does, answers the original-language
+    ''' dialog of a new project database with its default (English), and waits until the add-in has
+    ''' scanned the project and enabled its window again.
+    ''' </summary>
+    Public Sub OpenProject(ByVal Name As String)
+        Answer(Of frmOriginalLanguage)(Sub(f) f.DialogResult = DialogResult.OK)
+        Tool.cboProjects.SelectedItem = Tool.cboProjects.Items.Cast(Of Object)().First(Function(p) p.ToString() = Name)
+        WaitUntil(Function() Tool.tbMain.Enabled AndAlso Not Tool.ActionTimer.Enabled, 120)
+        Check()
+    End Sub
+
     ''' <summary>Answers the next dialog of type T.</summary>
     Public Sub Answer(Of T As Form)(ByVal Reply As Action(Of T))
         Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) Reply(CType(f, T))))
