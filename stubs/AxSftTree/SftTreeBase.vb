@@ -664,7 +664,7 @@ Namespace AxSftTree
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             Focus()
-            Dim i As Integer, c As Short, a = AreaAt(e.Location, i, c), old = mSel
+            Dim i As Integer, c As Short, a = AreaAt(e.Location, i, c)
             mDragCol = BorderAt(e.Location)
             If a = -2 Then Return
             RaiseEvent MouseDownEvent(Me, New _DSftTreeEvents_MouseDownEvent With {.x = e.X, .y = e.Y})
@@ -673,10 +673,29 @@ Namespace AxSftTree
                 Changed()
                 Return
             End If
-            If i >= 0 Then mSel = Rows(i) : Invalidate()
-            If mSel IsNot old Then RaiseEvent ClickEvent(Me, EventArgs.Empty)
-            RaiseEvent ItemClick(Me, New _DSftTreeEvents_ItemClickEvent With {.index = i, .colNum = c, .areaType = a, .button = If(e.Button = MouseButtons.Right, 2S, If(e.Button = MouseButtons.Middle, 4S, 1S))})
+            PerformItemClick(i, c, a, If(e.Button = MouseButtons.Right, 2S, If(e.Button = MouseButtons.Middle, 4S, 1S)))
         End Sub
+
+        ''' <summary>
+        ''' A click on a cell's area as the mouse gives it (like Button.PerformClick): selects the row,
+        ''' raises ClickEvent when the selection changed, then ItemClick. Button 1 is left, 2 right.
+        ''' </summary>
+        Public Sub PerformItemClick(ByVal index As Integer, ByVal colNum As Short, ByVal areaType As Short, Optional ByVal button As Short = 1)
+            Dim old = mSel
+            If index >= 0 AndAlso index < Rows.Count Then mSel = Rows(index) : Invalidate()
+            If mSel IsNot old Then RaiseEvent ClickEvent(Me, EventArgs.Empty)
+            RaiseEvent ItemClick(Me, New _DSftTreeEvents_ItemClickEvent With {.index = index, .colNum = colNum, .areaType = areaType, .button = button})
+        End Sub
+
+        ''' <summary>The text of the open in-place editor, Nothing when no cell is edited; setting it types into it.</summary>
+        Public Property EditText() As String
+            Get
+                Return If(mEdit Is Nothing, Nothing, mEdit.Text)
+            End Get
+            Set(ByVal value As String)
+                mEdit.Text = value
+            End Set
+        End Property
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
