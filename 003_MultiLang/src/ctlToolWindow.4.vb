@@ -81,11 +81,12 @@ Partial Public Class ctlToolWindow
             dlgResult = DialogResult.Cancel
         End If
 
-        ' These three calls run even when setup was cancelled above. CurrentProject is only
-        ' cleared further down, so they act on the project that was just chosen.
+        ' These three calls need the open, writable database, so a cancelled setup skips them.
+        If dlgResult = DialogResult.OK Then
         CurrentProject.CheckDatabaseVersion() 'checks version and alerts if irreconcilable
         CurrentProject.CreateToolboxBitmapCache()
         Parser2.MlHideString = CurrentProject.MlHideCommentString
+        End If
 
         If dlgResult = DialogResult.OK Then
             Dim ProjectKind As String = CurrentProject.Project.Kind
