@@ -76,28 +76,27 @@ Public Class DialogTests
 
     <Fact>
     Public Sub ChangingTheOriginalLanguageMovesItsRowsAndAttribute()
-        Dim Pdb As New ADODB.Connection
-        Pdb.Open(MakeConnectString(IO.Path.GetTempFileName()))
-        Pdb.Execute("CREATE TABLE GeneralAttributes (Name VARCHAR(255) NOT NULL PRIMARY KEY, TextValue VARCHAR(255), NumValue INT)")
-        Pdb.Execute("CREATE TABLE GeneralTexts (StringID INT NOT NULL, LanguageID INT NOT NULL, LanguageText TEXT)")
-        Pdb.Execute("CREATE TABLE Languages (LanguageID INT NOT NULL PRIMARY KEY, LanguageName VARCHAR(255))")
-        Pdb.Execute("INSERT INTO Languages VALUES (1031, 'German')")
-        Pdb.Execute("INSERT INTO Languages VALUES (1033, 'English')")
-        Pdb.Execute("INSERT INTO GeneralTexts VALUES (1, 1031, 'Hallo')")
-        Pdb.Execute("INSERT INTO GeneralTexts VALUES (1, 1033, 'Hello')")
-        Pdb.Execute("INSERT INTO GeneralAttributes VALUES ('OriginalLanguage', 'German', 1031)")
-        Dim Lang As New MyCultureInfo(New CultureInfo(1031))
-        Dim Austrian As New CultureInfo(3079)
+        Using s As New AddInSession
+            ProjectDatabaseTests.OpenTemplateCopy(s)
+            Dim Pdb As ADODB.Connection = CurrentProject.Pdb
+            Pdb.Execute("INSERT INTO Languages VALUES (1031, 'German')")
+            Pdb.Execute("INSERT INTO Languages VALUES (1033, 'English')")
+            Pdb.Execute("INSERT INTO GeneralTexts VALUES (1, 1031, 'Hallo')")
+            Pdb.Execute("INSERT INTO GeneralTexts VALUES (1, 1033, 'Hello')")
+            Pdb.Execute("INSERT INTO GeneralAttributes VALUES ('OriginalLanguage', 'German', 1031)")
+            Dim Lang As New MyCultureInfo(New CultureInfo(1031))
+            Dim Austrian As New CultureInfo(3079)
 
-        frmChangeLanguage.ChangeLanguageInPdb(Pdb, Lang, Austrian, True)
+            frmChangeLanguage.ChangeLanguageInPdb(Pdb, Lang, Austrian, True)
 
-        Assert.Same(Austrian, Lang.CultureInfo)
-        Assert.Equal(Austrian.DisplayName, Pdb.Execute("SELECT LanguageName FROM Languages WHERE LanguageID = 3079").Fields("LanguageName").Value)
-        Assert.Equal("Hallo", Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE LanguageID = 3079").Fields("LanguageText").Value)
-        Assert.True(Pdb.Execute("SELECT * FROM Languages WHERE LanguageID = 1031").EOF)
-        Assert.Equal("Hello", Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE LanguageID = 1033").Fields("LanguageText").Value)
-        Assert.Equal(3079, CInt(Pdb.Execute("SELECT NumValue FROM GeneralAttributes WHERE Name = 'OriginalLanguage'").Fields("NumValue").Value))
-        Pdb.Close()
+            Assert.Same(Austrian, Lang.CultureInfo)
+            Assert.Equal(Austrian.DisplayName, Pdb.Execute("SELECT LanguageName FROM Languages WHERE LanguageID = 3079").Fields("LanguageName").Value)
+            Assert.Equal("Hallo", Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE LanguageID = 3079").Fields("LanguageText").Value)
+            Assert.True(Pdb.Execute("SELECT * FROM Languages WHERE LanguageID = 1031").EOF)
+            Assert.Equal("Hello", Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE LanguageID = 1033").Fields("LanguageText").Value)
+            Assert.Equal(3079, CInt(Pdb.Execute("SELECT NumValue FROM GeneralAttributes WHERE Name = 'OriginalLanguage'").Fields("NumValue").Value))
+            CurrentProject.CloseDatabase()
+        End Using
     End Sub
 
 End Class

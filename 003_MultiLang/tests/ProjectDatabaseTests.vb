@@ -1,0 +1,97 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+
+' The project database through clsProject, on a sample project opened by the Visual Studio stand-in.
+Public Class ProjectDatabaseTests
+
+    ''' <summary>
+    ''' Makes VBApp the current project with a copy of the shipped template as its database, opened and
+    ''' converted by clsProject as selecting the project does, without the scan.
+    ''' </summary>
+    Friend Shared Sub OpenTemplateCopy(ByVal s As AddInSession)
+        Dim Db As String = Path.Combine(s.Folder, "VBApp", "VBApp_ml.mdb")
+        File.Copy(Path.Combine(AddInSession.Here, "Templates", "Template.mdb"), Db)
+        CurrentProject = New clsProject(s.Dte.Solution.Projects.Item(1))
+        CurrentProject.Project.ProjectItems.AddFromFile(Db)
+        Assert.True(CurrentProject.OpenExistingDatabase())
+        CurrentProject.CheckDatabaseVersion()
+    End Sub
+
+    Private Shared Function Scalar(ByVal Sql As String) As Object
+        Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
+    End Function
+
+    <Fact>
+    Public Sub TheTemplateIsConvertedToVersion9AndKeepsTextsAndIds()
+        Using s As New AddInSession
+            OpenTemplateCopy(s)
+            Assert.Equal(9, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
+            For Each Table As String In {"SourceScanResults", "ControlsScanResults", "ToolboxBitmapCache"}
+                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM " & Table)))
+            Next
+            CurrentProject.Languages.AddToPdb(New MyCultureInfo(New CultureInfo(1031)), CurrentProject.Pdb)
+            Assert.Equal("German (Germany)", Scalar("SELECT LanguageName FROM Languages WHERE LanguageID = 1031"))
+
+            Dim Id As Integer = CurrentProject.GetNewStringID(True)
+            Assert.True(CurrentProject.IdContainsEscape(Id))
+            Assert.False(CurrentProject.IdContainsEscape(CurrentProject.GetNewStringID(False)))
+            CurrentProject.StoreText(Id, 1031, "Hallo")
+            CurrentProject.StoreText(Id, 1031, "Hallo Welt")
+            CurrentProject.StoreStringIdForProperty("Form1.vb", "Button1.Text", "Button1.Text", Id)
+            Dim Copy As Integer = CurrentProject.CloneStringId(Id)
+            CurrentProject.DropText(Id, 1031)
+            Assert.Equal("Hallo Welt", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Copy))
+            Assert.True(CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts WHERE StringID = " & Id).EOF)
+            Assert.Equal(Id, CInt(Scalar("SELECT StringID FROM Properties WHERE Name = 'Button1.Text'")))
+
+            CurrentProject.CloseDatabase()
+            Assert.True(CurrentProject.OpenExistingDatabase())
+            Assert.True(CurrentProject.Dirty)
+            CurrentProject.CloseDatabase()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedEditsStopAt50Translations()
+        Using s As New AddInSession
+            OpenTemplateCopy(s)
+            s.Answer(Of frmOriginalLanguage)(Sub(f)
+                                                  f.LangList.SelectedLcId = 1033
+                                                  f.btOk.PerformClick()
+                                              End Sub)
+            CurrentProject.InitAttributes()
+            Dim OnEdit As MethodInfo = GetType(ctlToolWindow).GetMethod("CheckLicenseOnEdit", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim ForRuntime As MethodInfo = GetType(ctlToolWindow).GetMethod("CheckLicenseForRuntimeSupport", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Id As Integer = 1 To 50
+                CurrentProject.StoreText(Id, 1033, "Text")
+                If Id < 50 Then CurrentProject.StoreText(Id, 1031, "Text")
+            Next
+            Assert.True(CBool(OnEdit.Invoke(s.Tool, Nothing)))
+            CurrentProject.StoreText(50, 1031, "Text")
+            s.AnswerMessage("limited to 50 translations", DialogResult.OK)
+            Assert.False(CBool(OnEdit.Invoke(s.Tool, Nothing)))
+            Assert.True(CBool(ForRuntime.Invoke(s.Tool, Nothing)))
+            CurrentProject.StoreText(51, 1031, "Text")
+            s.AnswerMessage("The current number of translations is", DialogResult.OK)
+            Assert.False(CBool(ForRuntime.Invoke(s.Tool, Nothing)))
+            s.Check()
+            CurrentProject.CloseDatabase()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNoDatabaseFailsToOpenWithTheCodesMessage()
+        Using s As New AddInSession
+            Dim Db As String = Path.Combine(s.Folder, "VBApp", "VBApp_ml.mdb")
+            File.WriteAllText(Db, "no database")
+            CurrentProject = New clsProject(s.Dte.Solution.Projects.Item(1))
+            CurrentProject.Project.ProjectItems.AddFromFile(Db)
+            s.AnswerMessage("Failed to open project Database", DialogResult.OK)
+            Assert.False(CurrentProject.OpenExistingDatabase())
+            s.Check()
+            CurrentProject.CloseDatabase()
+        End Using
+    End Sub
+
+End Class
