@@ -37,9 +37,15 @@ namespace VSHost
             toolsMenu.DropDownOpening += (s, e) => FillTools();
             menu.Items.AddRange(new ToolStripItem[] { file, build, toolsMenu });
 
+            // Solution Explorer has a frame of its own above the tool windows: activating it hides none of
+            // them, as in Visual Studio, where a frame out of sight leaves its hosted controls Visible.
             var explorerPage = new TabPage("Solution Explorer");
             explorerPage.Controls.Add(explorer);
-            tools.TabPages.Add(explorerPage);
+            var explorerTabs = new TabControl { Dock = DockStyle.Fill };
+            explorerTabs.TabPages.Add(explorerPage);
+            var left = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
+            left.Panel1.Controls.Add(explorerTabs);
+            left.Panel2.Controls.Add(tools);
             var outputPanel = new Panel { Dock = DockStyle.Fill };
             outputPanel.Controls.Add(output);
             outputPanel.Controls.Add(panes);
@@ -47,12 +53,12 @@ namespace VSHost
             right.Panel1.Controls.Add(docs);
             right.Panel2.Controls.Add(outputPanel);
             var main = new SplitContainer { Dock = DockStyle.Fill };
-            main.Panel1.Controls.Add(tools);
+            main.Panel1.Controls.Add(left);
             main.Panel2.Controls.Add(right);
             Controls.Add(main);
             Controls.Add(menu);
             MainMenuStrip = menu;
-            Load += (s, e) => { main.SplitterDistance = 340; right.SplitterDistance = right.Height - 200; };
+            Load += (s, e) => { main.SplitterDistance = 340; left.SplitterDistance = 200; right.SplitterDistance = right.Height - 200; };
 
             var explorerMenu = new ContextMenuStrip();
             explorerMenu.Items.Add("&Remove", null, (s, e) => Try(() => dte.Solution.Remove((Project)Selected.Target)));
@@ -134,7 +140,6 @@ namespace VSHost
         {
             if (w.View == null)
             {
-                if (w == dte.WindowsImpl.SolutionExplorer) tools.SelectedIndex = 0;
                 return;
             }
             if (!pages.TryGetValue(w, out var page))
