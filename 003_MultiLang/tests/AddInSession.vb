@@ -30,6 +30,7 @@ Friend NotInheritable Class AddInSession
         s.CSMlStringTemplate = Path.Combine(Here, "Templates", "MlString.cs")
         s.CPPMlStringTemplate_cpp = Path.Combine(Here, "Templates", "MlString.cpp")
         s.CPPMlStringTemplate_h = Path.Combine(Here, "Templates", "MlString.h")
+        s.PropertiesDglForNewProjects = False
         If Not Settings Is Nothing Then Settings(s)
         s.SaveToRegistry()
         Watch.Start()

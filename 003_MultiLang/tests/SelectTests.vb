@@ -106,12 +106,24 @@ Public Class SelectTests
             Assert.Equal(1031, CInt(Scalar("SELECT LanguageID FROM Languages")))
             Assert.Equal(0, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'AlwaysRescanControls'")))
         End Using
+        Using s As New AddInSession
+            s.Answer(Of frmOriginalLanguage)(Sub(f) f.btCancel.PerformClick())
+            s.OpenProject("VBApp")
+            Assert.Equal(-1, CurrentProject.OriginalLanguageID)
+            Assert.True(CurrentProject.Pdb.Execute("SELECT * FROM Languages").EOF)
+        End Using
     End Sub
 
     <Fact>
     Public Sub ProjectPropertiesAreSavedToTheDatabaseOnOk()
-        Using s As New AddInSession
+        Using s As New AddInSession(Sub(t) t.PropertiesDglForNewProjects = True)
+            Dim ShownForNewDatabase As Boolean
+            s.Answer(Of frmProjectProperties)(Sub(f)
+                                                   ShownForNewDatabase = True
+                                                   f.DialogResult = DialogResult.Cancel
+                                               End Sub)
             s.OpenProject("VBApp")
+            Assert.True(ShownForNewDatabase)
             s.Answer(Of frmProjectProperties)(Sub(f)
                                                    f.tbMlHide.Text = "NOLOC"
                                                    f.chkAlwaysScanSourceCode.Checked = False
@@ -126,7 +138,7 @@ Public Class SelectTests
 
     <Fact>
     Public Sub SetupSavesOnOkAndKeepsTheSettingsOnCancel()
-        Using s As New AddInSession
+        Using s As New AddInSession(Sub(t) t.ShowIdsInControlsTab = True)
             s.Answer(Of frmSetup)(Sub(f)
                                       f.cbShowIDsInControlsTab.Checked = False
                                       f.DialogResult = DialogResult.OK
