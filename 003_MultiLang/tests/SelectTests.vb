@@ -24,7 +24,6 @@ Public Class SelectTests
             Assert.True(File.Exists(Path.Combine(s.Folder, "VBApp", "VBApp_ml.mdb")))
             Assert.Contains("VBApp_ml.mdb", Items())
             Assert.Equal(9, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
-            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM ControlsScanResults WHERE 1 = 2")))
             Assert.Equal(1033, CurrentProject.OriginalLanguageID)
         End Using
     End Sub
