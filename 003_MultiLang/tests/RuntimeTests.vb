@@ -1,0 +1,96 @@
+Imports System.IO
+Imports System.Reflection
+
+' Runtime support in the user's project (jobs.md I1-I3) and the Help menu (J1).
+Public Class RuntimeTests
+
+    ' The language-select and MLRuntime templates, which AddInSession leaves unset.
+    Private Shared Sub Templates(ByVal s As clsAddInSettings)
+        Dim t As String = Path.Combine(AddInSession.Here, "Templates")
+        s.VBLangSelectTemplate = Path.Combine(t, "frmSelectLanguage.vb")
+        s.CSLangSelectTemplate = Path.Combine(t, "frmSelectLanguage.cs")
+        s.CPPLangSelectTemplate_cpp = Path.Combine(t, "frmSelectLanguage.cpp")
+        s.CPPLangSelectTemplate_h = Path.Combine(t, "frmSelectLanguage.h")
+        s.CPPLangSelectTemplate_resx = Path.Combine(t, "frmSelectLanguage.resx")
+        s.CS2003MLRuntimeTemplate = Path.Combine(AddInSession.Here, "MLRuntime", "MLRuntime.csproj")
+        s.VB2003MLRuntimeTemplate = s.CS2003MLRuntimeTemplate
+    End Sub
+
+    ' A private handler of the tool window, called as its toolbar button or menu item calls it.
+    Private Shared Sub Handler(ByVal s As AddInSession, ByVal Name As String, ByVal Sender As Object, ByVal e As EventArgs)
+        GetType(ctlToolWindow).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool, {Sender, e})
+    End Sub
+
+    Private Shared Sub MenuItem(ByVal s As AddInSession, ByVal Name As String, ByVal Key As String)
+        Handler(s, Name, New ImageMenuItem(Key, Nothing, Nothing, 0) With {.Key = Key}, EventArgs.Empty)
+    End Sub
+
+    Private Shared Sub AddDialog(ByVal s As AddInSession)
+        Handler(s, "tbMain_ButtonClick", s.Tool.tbMain, New ToolBarButtonClickEventArgs(s.Tool.tbAddDialog))
+    End Sub
+
+    ' The project's files as saved.
+    Private Shared Function Saved(ByVal s As AddInSession, ByVal ParamArray Parts() As String) As String
+        s.Dte.ExecuteCommand("File.SaveAll")
+        Return File.ReadAllText(Path.Combine(s.Folder, Path.Combine(Parts)))
+    End Function
+
+    <Theory>
+    <InlineData("VBApp", "frmSelectLanguage.vb")>
+    <InlineData("CppApp", "frmSelectLanguage.h|frmSelectLanguage.cpp|frmSelectLanguage.resx")>
+    Public Sub LanguageSelectDialogIsAddedFromItsTemplates(ByVal Project As String, ByVal Files As String)
+        Using s As New AddInSession(AddressOf Templates)
+            s.OpenProject(Project)
+            s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
+            AddDialog(s)
+            s.Check()
+            For Each f As String In Files.Split("|"c)
+                Assert.Equal(File.ReadAllText(Path.Combine(AddInSession.Here, "Templates", f)), Saved(s, Project, f))
+                Assert.Contains(f, Saved(s, Project, Project & If(Project = "CppApp", ".vcproj", ".vbproj")))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LanguageSelectDialogIsRefusedForAClassLibrary()
+        Using s As New AddInSession(AddressOf Templates)
+            Dim Prj As String = Path.Combine(s.Folder, "VBApp", "VBApp.vbproj")
+            File.WriteAllText(Prj, File.ReadAllText(Prj).Replace("OutputType=""WinExe""", "OutputType=""Library"""))
+            s.Dte.Solution.Open(Path.Combine(s.Folder, "Sample.sln"))
+            s.OpenProject("VBApp")
+            s.AnswerMessage("You can only add the Language-Selection-Dialog to Windows-Exe projects.", DialogResult.OK)
+            AddDialog(s)
+            s.Check()
+            Assert.False(File.Exists(Path.Combine(s.Folder, "VBApp", "frmSelectLanguage.vb")))
+        End Using
+    End Sub
+
+    ' Form1's own Text is ticked for translation first, so ml_UpdateControls sets it (with no string ID
+    ' yet: a tick assigns none).
+    <Theory>
+    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(-1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls")>
+    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(-1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;")>
+    Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String)
+        Using s As New AddInSession(AddressOf Templates)
+            s.OpenProject(Project)
+            s.Tool.stControls.PerformItemClick(5, 0, enumAreaType.AreaCheckboxLine, 1)
+            Dim Done As New List(Of String)
+            For Each Added As Boolean In {True, False}
+                s.Answer(Of frmLanguageSwitching)(Sub(f)
+                                                     If Added Then f.btAdd.PerformClick() Else f.btRemove.PerformClick()
+                                                     Done.Add(f.stComponents.CellText(0, 1) & " " & f.stComponents.CellText(0, 2) & " " & f.stActions.CellText(1, 2) & " " & f.stActions.CellText(2, 2))
+                                                     f.Close()
+                                                 End Sub)
+                MenuItem(s, "ContextMenuResource", "RuntimeSwitching")
+                s.Check()
+                Dim Code As String = Saved(s, Project, Form), Prj As String = Saved(s, Project, Path.GetFileName(s.Dte.Solution.Item(Project).FullName))
+                Assert.Equal(Added, Code.Contains(Update))
+                Assert.Equal(Added, Code.Contains(Register))
+                Assert.Equal(Added, Prj.Contains("Reference Name=""MLRuntime"""))
+                Assert.Equal(Added, Saved(s, "Sample.sln").Contains("""MLRuntime"""))
+            Next
+            Assert.Equal({"Updated Added Added Added", "Removed Removed Removed Removed"}, Done.ToArray())
+        End Using
+    End Sub
+
+End Class
