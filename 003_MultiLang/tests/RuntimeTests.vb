@@ -1,11 +1,14 @@
 Imports System.IO
 Imports System.Reflection
 
-' Runtime support in the user's project (jobs.md I1-I3) and the Help menu (J1).
+' Runtime support in the user's project (jobs.md I1-I3; the Smart Device variant on the VB project)
+' and the Help menu (J1).
 Public Class RuntimeTests
 
-    ' The language-select and MLRuntime templates, which AddInSession leaves unset.
+    ' The language-select and MLRuntime templates, which AddInSession leaves unset; and no project
+    ' properties dialog for a new project database, whatever the registry holds.
     Private Shared Sub Templates(ByVal s As clsAddInSettings)
+        s.PropertiesDglForNewProjects = False
         Dim t As String = Path.Combine(AddInSession.Here, "Templates")
         s.VBLangSelectTemplate = Path.Combine(t, "frmSelectLanguage.vb")
         s.CSLangSelectTemplate = Path.Combine(t, "frmSelectLanguage.cs")
@@ -29,6 +32,15 @@ Public Class RuntimeTests
         Handler(s, "tbMain_ButtonClick", s.Tool.tbMain, New ToolBarButtonClickEventArgs(s.Tool.tbAddDialog))
     End Sub
 
+    ' Opens the project with English as its original language: the scan then gives the form's Text an ID.
+    Private Shared Sub Open(ByVal s As AddInSession, ByVal Project As String)
+        s.Answer(Of frmOriginalLanguage)(Sub(f)
+                                             f.LangList.SelectedLcId = 1033
+                                             f.btOk.PerformClick()
+                                         End Sub)
+        s.OpenProject(Project)
+    End Sub
+
     ' The project's files as saved.
     Private Shared Function Saved(ByVal s As AddInSession, ByVal ParamArray Parts() As String) As String
         s.Dte.ExecuteCommand("File.SaveAll")
@@ -40,7 +52,7 @@ Public Class RuntimeTests
     <InlineData("CppApp", "frmSelectLanguage.h|frmSelectLanguage.cpp|frmSelectLanguage.resx")>
     Public Sub LanguageSelectDialogIsAddedFromItsTemplates(ByVal Project As String, ByVal Files As String)
         Using s As New AddInSession(AddressOf Templates)
-            s.OpenProject(Project)
+            Open(s, Project)
             s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
             AddDialog(s)
             s.Check()
@@ -57,7 +69,7 @@ Public Class RuntimeTests
             Dim Prj As String = Path.Combine(s.Folder, "VBApp", "VBApp.vbproj")
             File.WriteAllText(Prj, File.ReadAllText(Prj).Replace("OutputType=""WinExe""", "OutputType=""Library"""))
             s.Dte.Solution.Open(Path.Combine(s.Folder, "Sample.sln"))
-            s.OpenProject("VBApp")
+            Open(s, "VBApp")
             s.AnswerMessage("You can only add the Language-Selection-Dialog to Windows-Exe projects.", DialogResult.OK)
             AddDialog(s)
             s.Check()
@@ -65,15 +77,12 @@ Public Class RuntimeTests
         End Using
     End Sub
 
-    ' Form1's own Text is ticked for translation first, so ml_UpdateControls sets it (with no string ID
-    ' yet: a tick assigns none).
     <Theory>
-    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(-1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls")>
-    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(-1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;")>
+    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls")>
+    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;")>
     Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String)
         Using s As New AddInSession(AddressOf Templates)
-            s.OpenProject(Project)
-            s.Tool.stControls.PerformItemClick(5, 0, enumAreaType.AreaCheckboxLine, 1)
+            Open(s, Project)
             Dim Done As New List(Of String)
             For Each Added As Boolean In {True, False}
                 s.Answer(Of frmLanguageSwitching)(Sub(f)
@@ -90,6 +99,62 @@ Public Class RuntimeTests
                 Assert.Equal(Added, Saved(s, "Sample.sln").Contains("""MLRuntime"""))
             Next
             Assert.Equal({"Updated Added Added Added", "Removed Removed Removed Removed"}, Done.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlternativeSupportCallsMlUpdateControlsAndExportsPastTheTranslationLimit()
+        Using s As New AddInSession(AddressOf Templates)
+            Open(s, "VBApp")
+            ' 51 strings with English and German texts: more translations than an unlicensed run may make.
+            For Id As Integer = 1001 To 1051
+                For Each Row As Object() In {New Object() {"INSERT INTO GeneralIds (StringID) VALUES (?)", Id},
+                                             New Object() {"INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 1033, ?)", Id, "Text " & Id},
+                                             New Object() {"INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, ?)", Id, "Text " & Id & " (de)"}}
+                    Dim Cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = CStr(Row(0))}
+                    For Each v As Object In Row.Skip(1) : Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v)) : Next
+                    Cmd.Execute()
+                Next
+            Next
+            CurrentProject.Dirty = True
+            Dim Done As New List(Of String)
+            For Each Added As Boolean In {True, False}
+                s.Answer(Of frmAlternativeRuntimeSupport)(Sub(f)
+                                                             If Added Then f.btAdd.PerformClick() Else f.btRemove.PerformClick()
+                                                             Done.Add(f.stComponents.CellText(0, 1) & " " & f.stComponents.CellText(0, 2))
+                                                             f.Close()
+                                                         End Sub)
+                MenuItem(s, "ContextMenuResource", "AlternativeSupport")
+                s.Check()
+                Dim Code As String = Saved(s, "VBApp", "Form1.vb")
+                Assert.Equal(Added, Code.Contains("  Private Sub ml_UpdateControls()" & vbCrLf & "    Me.Text = ml_string(1, ""VB Sample"" )"))
+                Assert.Equal(Added, Text.RegularExpressions.Regex.IsMatch(Code, "InitializeComponent\(\)\s+ml_UpdateControls\(\)\s+End Sub"))
+            Next
+            Assert.Equal({"Updated Added", "Removed Removed"}, Done.ToArray())
+            Assert.False(CurrentProject.Dirty)
+            ' The scan's four control texts and the 51 strings, in the original language.
+            Assert.Equal(55, Text.RegularExpressions.Regex.Matches(Saved(s, "VBApp", "MultiLang.ResX"), "<data name=""\d+""").Count)
+        End Using
+    End Sub
+
+    ' Help itself opens the help viewer, and the web page and feedback items the browser and mail
+    ' program: none of them is run here.
+    <Fact>
+    Public Sub HelpMenuShowsTheAboutBoxAndTheLanguageChoice()
+        Using s As New AddInSession(AddressOf Templates)
+            Dim Shown As New List(Of String)
+            s.Answer(Of frmAbout)(Sub(f)
+                                      Shown.Add(f.lblLicense.Text)
+                                      f.Close()
+                                  End Sub)
+            s.Answer(Of SelectLanguage)(Sub(f)
+                                            Shown.Add(f.Text)
+                                            f.DialogResult = DialogResult.Cancel
+                                        End Sub)
+            MenuItem(s, "HelpMenuCommonHandler", "About")
+            MenuItem(s, "HelpMenuCommonHandler", "Switch")
+            s.Check()
+            Assert.Equal({"Unlicensed", "Language of the Multi-Language Add-In"}, Shown.ToArray())
         End Using
     End Sub
 
