@@ -158,4 +158,23 @@ Public Class RuntimeTests
         End Using
     End Sub
 
+    ' The hub the built program's forms subscribe to (jobs.md I4); the add-in's own dialogs are set
+    ' aside while it runs.
+    <Fact>
+    Public Sub BroadcastCallsEverySubscriberInOrder()
+        Dim Field As FieldInfo = GetType(MLRuntime.MLRuntime).GetField("LanguageChanged", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim Others As Object = Field.GetValue(Nothing)
+        Field.SetValue(Nothing, Nothing)
+        Try
+            MLRuntime.MLRuntime.BroadcastLanguageChanged()
+            Dim Called As New List(Of Integer)
+            AddHandler MLRuntime.MLRuntime.LanguageChanged, Sub() Called.Add(1)
+            AddHandler MLRuntime.MLRuntime.LanguageChanged, Sub() Called.Add(2)
+            MLRuntime.MLRuntime.BroadcastLanguageChanged()
+            Assert.Equal({1, 2}, Called.ToArray())
+        Finally
+            Field.SetValue(Nothing, Others)
+        End Try
+    End Sub
+
 End Class
