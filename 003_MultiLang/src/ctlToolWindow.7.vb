@@ -739,7 +739,7 @@ Partial Public Class ctlToolWindow
             End With
 
             With cboLangauges
-                .Top = tbMain.Top
+                .Top = tbMain.Top + PlaceHolderStart.Rectangle.Top
                 .Left = PlaceHolderStart.Rectangle.Left
                 ' The combo box spans from the left edge of the start placeholder button to the
                 ' right edge of the end placeholder button.

@@ -158,6 +158,19 @@ Public Class RuntimeTests
         End Using
     End Sub
 
+    ' In a narrow tool window the toolbar wraps: the designer-language combo goes over the
+    ' placeholder buttons on their row and leaves the Add Dialog and Help buttons free.
+    <Fact>
+    Public Sub LanguageComboCoversNoToolbarButton()
+        Using s As New AddInSession(AddressOf Templates)
+            s.Tool.Width = 330
+            s.WaitUntil(Function() True)
+            Dim Combo As New Drawing.Rectangle(s.Tool.cboLangauges.Left - s.Tool.tbMain.Left, s.Tool.cboLangauges.Top - s.Tool.tbMain.Top, s.Tool.cboLangauges.Width, s.Tool.cboLangauges.Height)
+            Assert.True(s.Tool.tbAddDialog.Rectangle.Top < s.Tool.tbHelpMenu.Rectangle.Top)
+            Assert.False(Combo.IntersectsWith(s.Tool.tbAddDialog.Rectangle) OrElse Combo.IntersectsWith(s.Tool.tbHelpMenu.Rectangle))
+        End Using
+    End Sub
+
     ' The hub the built program's forms subscribe to (jobs.md I4); the add-in's own dialogs are set
     ' aside while it runs.
     <Fact>
