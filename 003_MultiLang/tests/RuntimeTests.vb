@@ -77,12 +77,19 @@ Public Class RuntimeTests
         End Using
     End Sub
 
+    ' C++: the language-select dialog is the project's only form, and it has no controls-tree node to
+    ' build ml_UpdateControls from.
     <Theory>
-    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls")>
-    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;")>
-    Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String)
+    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
+    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
+    <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Missing|Missing")>
+    Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
         Using s As New AddInSession(AddressOf Templates)
             Open(s, Project)
+            If Update Is Nothing Then
+                s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
+                AddDialog(s)
+            End If
             Dim Done As New List(Of String)
             For Each Added As Boolean In {True, False}
                 s.Answer(Of frmLanguageSwitching)(Sub(f)
@@ -93,12 +100,13 @@ Public Class RuntimeTests
                 MenuItem(s, "ContextMenuResource", "RuntimeSwitching")
                 s.Check()
                 Dim Code As String = Saved(s, Project, Form), Prj As String = Saved(s, Project, Path.GetFileName(s.Dte.Solution.Item(Project).FullName))
-                Assert.Equal(Added, Code.Contains(Update))
+                Assert.Equal(Added AndAlso Update IsNot Nothing, Code.Contains(If(Update, "ml_UpdateControls()" & vbCrLf)))
                 Assert.Equal(Added, Code.Contains(Register))
-                Assert.Equal(Added, Prj.Contains("Reference Name=""MLRuntime"""))
+                Assert.Equal(Added, Prj.Contains("MLRuntime"))
                 Assert.Equal(Added, Saved(s, "Sample.sln").Contains("""MLRuntime"""))
             Next
-            Assert.Equal({"Updated Added Added Added", "Removed Removed Removed Removed"}, Done.ToArray())
+            Dim m() As String = Method.Split("|"c)
+            Assert.Equal({m(0) & " Added Added Added", m(1) & " Removed Removed Removed"}, Done.ToArray())
         End Using
     End Sub
 
