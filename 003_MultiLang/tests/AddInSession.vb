@@ -112,9 +112,7 @@ Friend NotInheritable Class AddInSession
         AddIn.OnBeginShutdown(Custom)
         AddIn.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, Custom)
         Watch.Dispose()
-        For Each w As EnvDTE.Window In VSHost.Shell.DocumentWindows.ToArray()
-            VSHost.Shell.RemoveWindow(w)
-        Next
+        Dte.Solution.Close(False)
         CurrentProject = Nothing
         Directory.Delete(Folder, True)
     End Sub

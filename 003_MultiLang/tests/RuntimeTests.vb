@@ -32,15 +32,6 @@ Public Class RuntimeTests
         Handler(s, "tbMain_ButtonClick", s.Tool.tbMain, New ToolBarButtonClickEventArgs(s.Tool.tbAddDialog))
     End Sub
 
-    ' Opens the project with English as its original language: the scan then gives the form's Text an ID.
-    Private Shared Sub Open(ByVal s As AddInSession, ByVal Project As String)
-        s.Answer(Of frmOriginalLanguage)(Sub(f)
-                                             f.LangList.SelectedLcId = 1033
-                                             f.btOk.PerformClick()
-                                         End Sub)
-        s.OpenProject(Project)
-    End Sub
-
     ' The project's files as saved.
     Private Shared Function Saved(ByVal s As AddInSession, ByVal ParamArray Parts() As String) As String
         s.Dte.ExecuteCommand("File.SaveAll")
@@ -52,7 +43,7 @@ Public Class RuntimeTests
     <InlineData("CppApp", "frmSelectLanguage.h|frmSelectLanguage.cpp|frmSelectLanguage.resx")>
     Public Sub LanguageSelectDialogIsAddedFromItsTemplates(ByVal Project As String, ByVal Files As String)
         Using s As New AddInSession(AddressOf Templates)
-            Open(s, Project)
+            s.OpenProject(Project)
             s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
             AddDialog(s)
             s.Check()
@@ -69,7 +60,7 @@ Public Class RuntimeTests
             Dim Prj As String = Path.Combine(s.Folder, "VBApp", "VBApp.vbproj")
             File.WriteAllText(Prj, File.ReadAllText(Prj).Replace("OutputType=""WinExe""", "OutputType=""Library"""))
             s.Dte.Solution.Open(Path.Combine(s.Folder, "Sample.sln"))
-            Open(s, "VBApp")
+            s.OpenProject("VBApp")
             s.AnswerMessage("You can only add the Language-Selection-Dialog to Windows-Exe projects.", DialogResult.OK)
             AddDialog(s)
             s.Check()
@@ -85,7 +76,7 @@ Public Class RuntimeTests
     <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Missing|Missing")>
     Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
         Using s As New AddInSession(AddressOf Templates)
-            Open(s, Project)
+            s.OpenProject(Project)
             If Update Is Nothing Then
                 s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
                 AddDialog(s)
@@ -113,7 +104,7 @@ Public Class RuntimeTests
     <Fact>
     Public Sub AlternativeSupportCallsMlUpdateControlsAndExportsPastTheTranslationLimit()
         Using s As New AddInSession(AddressOf Templates)
-            Open(s, "VBApp")
+            s.OpenProject("VBApp")
             ' 51 strings with English and German texts: more translations than an unlicensed run may make.
             For Id As Integer = 1001 To 1051
                 For Each Row As Object() In {New Object() {"INSERT INTO GeneralIds (StringID) VALUES (?)", Id},

@@ -82,6 +82,7 @@ namespace VSHost
             if (!IsOpen) return;
             if (SaveFirst) dte.ExecuteCommand("File.SaveAll", "");
             foreach (var w in Shell.DocumentWindows.ToList()) w.Close(vsSaveChanges.vsSaveChangesNo);
+            TextBuffer.DropAll();
             List.Clear(); lines.Clear(); FullName = "";
             dte.SolutionEvents.RaiseAfterClosing();
             dte.Changed();

@@ -45,6 +45,9 @@ namespace VSHost
         /// <summary>Writes every changed buffer to its file (File.SaveAll).</summary>
         public static void SaveAll() { foreach (var b in buffers.Values.Where(b => b.Dirty).ToList()) b.Save(); }
 
+        /// <summary>Forgets every buffer and its unsaved changes (the solution was closed).</summary>
+        public static void DropAll() => buffers.Clear();
+
         /// <summary>Reads the file again, dropping unsaved changes.</summary>
         public void Load()
         {
