@@ -1,0 +1,113 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+
+' Excel export and import (jobs.md H5, H6) through frmExcel as the tool window's Excel button opens
+' it, on .xls files in the session's folder; the tests write and read those files with NPOI.
+Public Class ExcelTests
+
+    Private Shared Function OpenVBApp() As AddInSession
+        Dim s As New AddInSession
+        s.Answer(Of frmOriginalLanguage)(Sub(f) f.btOk.PerformClick())
+        s.OpenProject("VBApp")
+        Return s
+    End Function
+
+    ''' <summary>
+    ''' Clicks the toolbar's Excel button and goes through the wizard to Start and Finish, with
+    ''' Languages run on the language step. The dialog stays answered while the wizard runs, so
+    ''' message boxes it shows meanwhile get their answers. Returns the progress text.
+    ''' </summary>
+    Private Shared Function RunWizard(ByVal s As AddInSession, ByVal Import As Boolean, ByVal Xls As String, Optional ByVal Languages As Action(Of frmExcel) = Nothing) As String
+        Dim Done As Boolean, Progress As String = Nothing
+        Dim Keep As Action(Of frmExcel) = Nothing
+        Keep = Sub(f) If Not Done Then s.Answer(Keep)
+        s.Answer(Of frmExcel)(Sub(f)
+                                 s.Answer(Keep)
+                                 f.BeginInvoke(New MethodInvoker(
+                                     Sub()
+                                         Try
+                                             If Import Then f.optImport.Checked = True Else f.optExport.Checked = True
+                                             f.btNext.PerformClick()
+                                             f.txtFilename.Text = Xls
+                                             f.btNext.PerformClick()
+                                             f.btNext.PerformClick()
+                                             If Languages IsNot Nothing Then Languages(f)
+                                             f.btNext.PerformClick()
+                                             f.btStart.PerformClick()
+                                             Progress = f.spProgress.Text
+                                             f.btFinish.PerformClick()
+                                         Finally
+                                             Done = True
+                                         End Try
+                                     End Sub))
+                             End Sub)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(s.Tool.tbExcel)})
+        s.Check()
+        Return Progress
+    End Function
+
+    ''' <summary>Writes an .xls file: per sheet, rows of cells (Nothing leaves a cell out).</summary>
+    Private Shared Sub WriteXls(ByVal Xls As String, ByVal ParamArray Sheets As KeyValuePair(Of String, Object()())())
+        Dim wb As New HSSFWorkbook
+        For Each Sh In Sheets
+            Dim ws As ISheet = wb.CreateSheet(Sh.Key)
+            For r As Integer = 0 To Sh.Value.Length - 1
+                Dim Row As IRow = ws.CreateRow(r)
+                For c As Integer = 0 To Sh.Value(r).Length - 1
+                    If TypeOf Sh.Value(r)(c) Is String Then Row.CreateCell(c).SetCellValue(CStr(Sh.Value(r)(c)))
+                    If TypeOf Sh.Value(r)(c) Is Integer Then Row.CreateCell(c).SetCellValue(CDbl(Sh.Value(r)(c)))
+                Next
+            Next
+        Next
+        Using fs As FileStream = File.Create(Xls)
+            wb.Write(fs)
+        End Using
+    End Sub
+
+    Private Shared Function Sheet(ByVal Name As String, ByVal ParamArray Rows As Object()()) As KeyValuePair(Of String, Object()())
+        Return New KeyValuePair(Of String, Object()())(Name, Rows)
+    End Function
+
+    Private Shared Function Text(ByVal Id As Integer, ByVal Lcid As Integer) As Object
+        Dim rs As ADODB.Recordset = CurrentProject.Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Id & " AND LanguageID = " & Lcid)
+        Return If(rs.EOF, Nothing, rs.Fields(0).Value)
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesTheProjectsStringsAndImportStoresAChangedCopy()
+        Using s As AddInSession = OpenVBApp()
+            CurrentProject.Languages.AddToPdb(New MyCultureInfo(New CultureInfo(1031)), CurrentProject.Pdb)
+            CurrentProject.StoreText(2, 1031, "Willkommen")
+            CurrentProject.StoreText(4, 1031, "=Gruß")
+            Dim Xls As String = Path.Combine(s.Folder, "VBApp.xls")
+
+            Assert.Equal("Export complete", RunWizard(s, False, Xls))
+
+            Dim wb As HSSFWorkbook
+            Using fs As FileStream = File.OpenRead(Xls)
+                wb = New HSSFWorkbook(fs)
+            End Using
+            Dim ws As ISheet = wb.GetSheet("VBApp")
+            Dim Cell As Func(Of Integer, Integer, ICell) = Function(r, c) ws.GetRow(r - 1).GetCell(c - 1)
+            Assert.Equal(New CultureInfo(9).DisplayName, Cell(1, 2).StringCellValue)
+            Assert.Equal(New CultureInfo(1031).DisplayName, Cell(1, 3).StringCellValue)
+            Assert.Equal({9.0, 1031.0}, {Cell(2, 2).NumericCellValue, Cell(2, 3).NumericCellValue})
+            Assert.Equal({1.0, 2.0, 3.0, 4.0}, Enumerable.Range(3, 4).Select(Function(r) Cell(r, 1).NumericCellValue))
+            Assert.Equal({"VB Sample", "Willkommen", "Say hello", "=Gruß"}, Enumerable.Range(3, 4).Select(Function(r) Cell(r, 3).StringCellValue))
+            Assert.Equal(CellType.String, Cell(6, 3).CellType)
+
+            Cell(4, 3).SetCellValue("Willkommen im Beispiel")
+            Using fs As FileStream = File.Create(Xls)
+                wb.Write(fs)
+            End Using
+            Assert.Equal("Import complete", RunWizard(s, True, Xls))
+            Assert.Equal("Willkommen im Beispiel", Text(2, 1031))
+            Assert.Equal("=Gruß", Text(4, 1031))
+            Assert.Equal("Welcome to the sample.", Text(2, 9))
+        End Using
+    End Sub
+
+End Class
