@@ -110,4 +110,43 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImportTakesTheTickedLanguagesOfASheetWrittenElsewhere()
+        Using s As AddInSession = OpenVBApp()
+            Dim Xls As String = Path.Combine(s.Folder, "Other.xls")
+            WriteXls(Xls, Sheet("VBApp", {Nothing, "Français", "Notes", "Español"}, {Nothing, 1036, "none", 3082}, {2, "Bienvenue", "x", "Bienvenido"}, {9999, "Inconnu", Nothing, "Desconocido"}),
+                     Sheet("More", {Nothing, "Italiano", "Français"}, {Nothing, 1040, 1036}))
+            Dim Rows As String() = Nothing, Ticks As Boolean() = Nothing
+            s.AnswerMessage("String IDs not used", DialogResult.No)
+            RunWizard(s, True, Xls, Sub(f)
+                                        With f.stLanguages
+                                            Rows = Enumerable.Range(0, .ListCount).Select(Function(i) .CellText(i, 0) & " " & .ItemData(i)).ToArray()
+                                            .PerformItemClick(1, 0, 10)
+                                            .PerformItemClick(2, 0, 10)
+                                            Ticks = Enumerable.Range(0, .ListCount).Select(Function(i) CBool(.ItemDataTag(i))).ToArray()
+                                        End With
+                                    End Sub)
+            Assert.Equal({"Français 1036", "Español 3082", "Italiano 1040"}, Rows)
+            Assert.Equal({True, False, False}, Ticks)
+            Assert.True(CurrentProject.Languages.ExistsByLCID(1036))
+            Assert.False(CurrentProject.Languages.ExistsByLCID(3082))
+            Assert.Equal("Bienvenue", Text(2, 1036))
+            Assert.Null(Text(9999, 1036))
+            Assert.Equal(0, CInt(CurrentProject.Pdb.Execute("SELECT Count(*) FROM GeneralIds WHERE StringID = 9999").Fields(0).Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedImportStopsAfterFiftyStrings()
+        Using s As AddInSession = OpenVBApp()
+            Dim Xls As String = Path.Combine(s.Folder, "VBApp.xls")
+            WriteXls(Xls, Sheet("VBApp", {New Object() {Nothing, "Français"}, New Object() {Nothing, 1036}}.Concat(Enumerable.Range(1001, 60).Select(Function(i) New Object() {i, "Texte " & i})).ToArray()))
+            s.AnswerMessage("String IDs not used", DialogResult.Yes)
+            Assert.Equal("Limited to 50 strings in the unlicensed version", RunWizard(s, True, Xls))
+            Assert.Equal(51, CInt(CurrentProject.Pdb.Execute("SELECT Count(*) FROM GeneralTexts WHERE LanguageID = 1036").Fields(0).Value))
+            Assert.True(CBool(CurrentProject.Pdb.Execute("SELECT SourceCodeString FROM GeneralIds WHERE StringID = 1001").Fields(0).Value))
+            Assert.Equal("Texte 1051", Text(1051, 1036))
+        End Using
+    End Sub
+
 End Class
