@@ -53,7 +53,7 @@ Friend NotInheritable Class AddInSession
     ''' scanned the project and enabled its window again.
     ''' </summary>
     Public Sub OpenProject(ByVal Name As String)
-        Answer(Of frmOriginalLanguage)(Sub(f) f.DialogResult = DialogResult.OK)
+        Answer(Of frmOriginalLanguage)(Sub(f) f.btOk.PerformClick())
         Tool.cboProjects.SelectedItem = Tool.cboProjects.Items.Cast(Of Object)().First(Function(p) p.ToString() = Name)
         WaitUntil(Function() Tool.tbMain.Enabled AndAlso Not Tool.ActionTimer.Enabled, 120)
         Check()

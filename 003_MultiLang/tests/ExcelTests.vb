@@ -8,13 +8,6 @@ Imports NPOI.SS.UserModel
 ' it, on .xls files in the session's folder; the tests write and read those files with NPOI.
 Public Class ExcelTests
 
-    Private Shared Function OpenVBApp() As AddInSession
-        Dim s As New AddInSession
-        s.Answer(Of frmOriginalLanguage)(Sub(f) f.btOk.PerformClick())
-        s.OpenProject("VBApp")
-        Return s
-    End Function
-
     ''' <summary>
     ''' Clicks the toolbar's Excel button and goes through the wizard to Start and Finish, with
     ''' Languages run on the language step. The dialog stays answered while the wizard runs, so
@@ -78,7 +71,8 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub ExportWritesTheProjectsStringsAndImportStoresAChangedCopy()
-        Using s As AddInSession = OpenVBApp()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
             CurrentProject.Languages.AddToPdb(New MyCultureInfo(New CultureInfo(1031)), CurrentProject.Pdb)
             CurrentProject.StoreText(2, 1031, "Willkommen")
             CurrentProject.StoreText(4, 1031, "=Gruß")
@@ -112,7 +106,8 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub ImportTakesTheTickedLanguagesOfASheetWrittenElsewhere()
-        Using s As AddInSession = OpenVBApp()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
             Dim Xls As String = Path.Combine(s.Folder, "Other.xls")
             WriteXls(Xls, Sheet("VBApp", {Nothing, "Français", "Notes", "Español"}, {Nothing, 1036, "none", 3082}, {2, "Bienvenue", "x", "Bienvenido"}, {9999, "Inconnu", Nothing, "Desconocido"}),
                      Sheet("More", {Nothing, "Italiano", "Français"}, {Nothing, 1040, 1036}))
@@ -138,7 +133,8 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub UnlicensedImportStopsAfterFiftyStrings()
-        Using s As AddInSession = OpenVBApp()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
             Dim Xls As String = Path.Combine(s.Folder, "VBApp.xls")
             WriteXls(Xls, Sheet("VBApp", {New Object() {Nothing, "Français"}, New Object() {Nothing, 1036}}.Concat(Enumerable.Range(1001, 60).Select(Function(i) New Object() {i, "Texte " & i})).ToArray()))
             s.AnswerMessage("String IDs not used", DialogResult.Yes)
