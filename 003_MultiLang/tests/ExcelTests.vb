@@ -145,4 +145,32 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ExportIntoAnExistingFileAddsOrClearsTheProjectsSheetOnly()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            Dim Xls As String = Path.Combine(s.Folder, "Book.xls")
+            WriteXls(Xls, Sheet("Notes", {"keep"}))
+            RunWizard(s, False, Xls)
+            Dim Read As Func(Of HSSFWorkbook) = Function()
+                                                    Using fs As FileStream = File.OpenRead(Xls)
+                                                        Return New HSSFWorkbook(fs)
+                                                    End Using
+                                                End Function
+            Dim wb As HSSFWorkbook = Read()
+            wb.GetSheet("VBApp").CreateRow(40).CreateCell(0).SetCellValue("stale")
+            Using fs As FileStream = File.Create(Xls)
+                wb.Write(fs)
+            End Using
+
+            RunWizard(s, False, Xls)
+
+            wb = Read()
+            Assert.Equal({"Notes", "VBApp"}, {wb.GetSheetName(0), wb.GetSheetName(1)})
+            Assert.Equal("keep", wb.GetSheet("Notes").GetRow(0).GetCell(0).StringCellValue)
+            Assert.Equal(5, wb.GetSheet("VBApp").LastRowNum)
+            Assert.Equal("Formal greeting", wb.GetSheet("VBApp").GetRow(5).GetCell(1).StringCellValue)
+        End Using
+    End Sub
+
 End Class
