@@ -65,6 +65,7 @@ namespace VSHost
         public void Open(string FileName)
         {
             Close(false);
+            TextBuffer.DropAll();
             FullName = FullPath(FileName);
             lines.AddRange(File.ReadAllLines(FullName));
             foreach (var l in lines)

@@ -42,6 +42,9 @@ namespace VSHost
             return b;
         }
 
+        /// <summary>Forgets every buffer, unsaved changes too: the documents of a solution that another one replaces.</summary>
+        public static void DropAll() => buffers.Clear();
+
         /// <summary>Writes every changed buffer to its file (File.SaveAll).</summary>
         public static void SaveAll() { foreach (var b in buffers.Values.Where(b => b.Dirty).ToList()) b.Save(); }
 

@@ -1,0 +1,173 @@
+Imports System.IO
+Imports System.Reflection
+
+' The Source Code tab (jobs.md C3, C4, E1-E4, F1-F3, F5-F7 for source rows).
+Public Class SourceTests
+
+    Private Shared Function Rows(ByVal s As AddInSession) As String
+        Dim t = s.Tool.stSource, b As New Text.StringBuilder
+        For i As Integer = 0 To t.ListCount - 1
+            b.Append(i & " L" & t.get_ItemLevel(i) & " D" & t.get_ItemData(i) & ":")
+            For c As Short = 0 To CShort(t.Columns - 1)
+                b.Append(" | " & t.get_CellText(i, c))
+            Next
+            b.AppendLine()
+        Next
+        Return b.ToString()
+    End Function
+
+    Private Shared Function Pane(ByVal s As AddInSession) As String
+        Dim Output As EnvDTE.OutputWindow = s.Dte.Windows.Item(EnvDTE.Constants.vsWindowKindOutput).Object
+        Dim p As Object = Output.OutputWindowPanes.Item("Multi-Language")
+        Return p.GetType().GetField("Text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p).ToString()
+    End Function
+
+    ''' <summary>Clicks a toolbar button of the tool window.</summary>
+    Private Shared Sub Press(ByVal s As AddInSession, ByVal b As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(b)})
+    End Sub
+
+    ''' <summary>Opens the tool window's menu by Click, closes it as Escape does, then clicks its item Key.</summary>
+    Private Shared Sub Choose(ByVal s As AddInSession, ByVal Click As Action, ByVal Key As String)
+        Dim Wnd As FieldInfo = GetType(Menu).GetField("Wnd", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim Closer As New Threading.Thread(Sub()
+                                               Dim w As Control = Nothing
+                                               Do Until w IsNot Nothing AndAlso w.IsHandleCreated
+                                                   Threading.Thread.Sleep(50)
+                                                   If s.Tool.ContextMenu IsNot Nothing Then w = Wnd.GetValue(s.Tool.ContextMenu)
+                                               Loop
+                                               w.BeginInvoke(New Action(AddressOf w.Hide))
+                                           End Sub)
+        Closer.Start()
+        Click()
+        Closer.Join()
+        s.Tool.ContextMenu.MenuItems.Cast(Of ImageMenuItem)().First(Function(m) m.Key = Key).PerformClick()
+    End Sub
+
+    Private Shared Function Code(ByVal s As AddInSession, ByVal Name As String) As String
+        s.Dte.ExecuteCommand("File.SaveAll")
+        Return File.ReadAllText(Path.Combine(s.Folder, Name))
+    End Function
+
+    Private Shared Function Texts(ByVal s As AddInSession, ByVal Module_ As String) As String()
+        Dim t = s.Tool.stSource, r As New List(Of String), i As Integer = 0
+        Do Until t.get_CellText(i, 0) = Module_
+            i += 1
+        Loop
+        For i = i + 1 To t.ListCount - 1
+            If t.get_ItemData(i) = enumNodeType.ntComponent Then Exit For
+            If t.get_ItemData(i) <> enumNodeType.ntDummyParentOfHiddenItem Then r.Add(t.get_CellText(i, 2))
+        Next
+        Return r.ToArray()
+    End Function
+
+    Private Shared Function Row(ByVal s As AddInSession, ByVal Text As String) As Integer
+        Dim t = s.Tool.stSource
+        Return Enumerable.Range(0, t.ListCount).First(Function(i) t.get_CellText(i, 2) = Text AndAlso t.get_ItemData(i) >= enumNodeType.ntSourceCodeStringEnabled)
+    End Function
+
+    Private Shared Sub Edit(ByVal s As AddInSession, ByVal Text As String, ByVal Col As Short, ByVal NewText As String)
+        s.Tool.stSource.PerformItemClick(Row(s, Text), Col, enumAreaType.atTextArea)
+        s.Tool.stSource.EditText = NewText
+        s.Tool.stSource.EndEdit(True)
+    End Sub
+
+    Private Shared Sub Mark(ByVal s As AddInSession, ByVal ParamArray Text() As String)
+        For Each x In Text
+            s.Tool.stSource.PerformItemClick(Row(s, x), 0, enumAreaType.atCollapsedSection)
+        Next
+    End Sub
+
+    Private Shared Sub AddGerman(ByVal s As AddInSession)
+        s.Answer(Of frmAddLanguage)(Sub(f)
+                                        f.LangList.SelectedLcId = 7
+                                        f.btOk.PerformClick()
+                                    End Sub)
+        Press(s, s.Tool.tbAddLanguage)
+        s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled)
+    End Sub
+
+    Private Shared Function Text(ByVal s As AddInSession, ByVal Id As Integer, ByVal Lcid As Integer) As Object
+        Dim rs = CurrentProject.Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Id & " AND LanguageID = " & Lcid)
+        Return If(rs.EOF, Nothing, rs.Fields(0).Value)
+    End Function
+
+    <Fact>
+    Public Sub ScanSkipsWhatTheCodeSkipsAndRescansOneModule()
+        Using s As New AddInSession
+            Dim f As String = Path.Combine(s.Folder, "VBApp", "Greeting.vb")
+            File.WriteAllText(f, File.ReadAllText(f).Replace("Module Greeting", "Module Greeting" & vbCrLf & "    Const Title As String = ""const""" & vbCrLf & "    ' a ""comment""" & vbCrLf & "    Rem ""remark""").Replace("        Return ""See", "        Debug.WriteLine(""debug"")" & vbCrLf & "        Return ""See"))
+            s.OpenProject("VBApp")
+            Assert.Equal({"Good morning, dear customer.", "Hello!", "See you soon."}, Texts(s, "Greeting.vb"))
+            Assert.Equal({"VBApp"}, Texts(s, "Form1.vb"))
+            Assert.Equal("Line 8, Column 21", s.Tool.stSource.get_CellText(Row(s, "Good morning, dear customer."), 0))
+            s.Dte.ItemOperations.OpenFile(f)
+            Dim d As EnvDTE.TextDocument = s.Dte.ActiveDocument.Object("TextDocument"), ep = d.StartPoint.CreateEditPoint(), e As EnvDTE.EditPoint = Nothing
+            Assert.True(ep.FindPattern("See you soon.", 0, e))
+            ep.ReplaceText(e, "Bye now."" & ""!", 0)
+            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "RescanSourceSingleModule")
+            Assert.Equal({"Good morning, dear customer.", "Hello!", "Bye now.", "!"}, Texts(s, "Greeting.vb"))
+            Assert.Equal(1, Pane(s).Split({"Scan source in Form1.vb"}, StringSplitOptions.None).Length - 1)
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultsReloadWithoutRescanWhenAlwaysRescanIsOff()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            s.Answer(Of frmProjectProperties)(Sub(f)
+                                                  f.chkAlwaysScanSourceCode.Checked = False
+                                                  f.btOk.PerformClick()
+                                              End Sub)
+            Press(s, s.Tool.tbProjectProperties)
+            s.OpenProject("CSApp")
+            s.OpenProject("VBApp")
+            Assert.Equal({"Good morning, dear customer.", "Hello!", "See you soon."}, Texts(s, "Greeting.vb"))
+            Assert.Contains("Restore scan results from database for Greeting.vb", Pane(s))
+            Assert.Equal(1, Pane(s).Split({"Scan source in Greeting.vb"}, StringSplitOptions.None).Length - 1)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MarkTranslateHideAndUnmarkAVbString()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddGerman(s)
+            Mark(s, "Hello!")
+            Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
+            Assert.Equal(5, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Edit(s, "Hello!", 4, "Hallo!")
+            Assert.Equal("Hallo!", Text(s, 5, 7))
+            Assert.True(CurrentProject.Dirty)
+            s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 0, enumAreaType.atIndexIndicator)
+            Assert.Contains("        Return ml_string(5, ""Hello!"")".PadRight(70) & "'MLHIDE" & vbLf, Code(s, "VBApp/Greeting.vb"))
+            s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 0, enumAreaType.atIndexIndicator)
+            Mark(s, "Hello!")
+            Assert.Matches("\n        Return ""Hello!"" *\n", Code(s, "VBApp/Greeting.vb"))
+            Assert.DoesNotContain("MLHIDE", Code(s, "VBApp/Greeting.vb"))
+            Assert.Equal(DBNull.Value, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            s.Check()
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("CSApp", "CSApp/Messages.cs", "			return ml.ml_string(5, ""Nice to meet you, "") + name + ml.ml_string(6, ""!"");")>
+    <InlineData("CppApp", "CppApp/CppApp.cpp", "	return _T(ML_STRING(1, ""Hello from C++.""));")>
+    Public Sub SelectAllNonHiddenThenRemoveAllCalls(ByVal Project As String, ByVal Name As String, ByVal Marked As String)
+        Using s As New AddInSession
+            s.OpenProject(Project)
+            Dim Before As String = Code(s, Name)
+            s.Tool.stSource.PerformItemClick(3, 0, enumAreaType.atIndexIndicator)
+            Choose(s, Sub() s.Tool.stSource.PerformItemClick(1, 2, enumAreaType.atTextArea, 2), "SelectNonHiddenStrings")
+            Dim After As String = Code(s, Name)
+            Assert.Contains(Marked & vbLf, After)
+            Assert.Equal(Project = "CSApp", After.StartsWith("using MultiLang;"))
+            s.AnswerMessage("Remove ALL calls to ml_string()", DialogResult.Yes)
+            Choose(s, Sub() Press(s, s.Tool.tbToolsMenu), "Remove_ml_string")
+            Assert.DoesNotContain("ml_string", Code(s, Name), StringComparison.OrdinalIgnoreCase)
+            s.Check()
+        End Using
+    End Sub
+
+End Class
