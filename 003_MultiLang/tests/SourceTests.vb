@@ -170,4 +170,98 @@ Public Class SourceTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SharedIdChangesEverywhereClonesOrCancels()
+        Using s As New AddInSession
+            Dim f As String = Path.Combine(s.Folder, "VBApp", "Greeting.vb")
+            File.WriteAllText(f, File.ReadAllText(f).Replace("See you soon.", "Hello!"))
+            s.OpenProject("VBApp")
+            AddGerman(s)
+            Dim t = s.Tool.stSource
+            t.PerformItemClick(4, 0, enumAreaType.atCollapsedSection)
+            t.PerformItemClick(5, 0, enumAreaType.atCollapsedSection)
+            Assert.Equal({"5", "5"}, {t.get_CellText(4, 1), t.get_CellText(5, 1)})
+            For Each Reply In {DialogResult.Cancel, DialogResult.Yes}
+                s.Answer(Of frmMultipleUsage)(Sub(d)
+                                                  Assert.Equal(2, d.lvUsages.Items.Count)
+                                                  d.DialogResult = Reply
+                                              End Sub)
+                t.PerformItemClick(4, 4, enumAreaType.atTextArea)
+                t.EditText = "Hallo"
+                t.EndEdit(True)
+                Assert.Equal(If(Reply = DialogResult.Yes, "Hallo", Nothing), Text(s, 5, 7))
+                Assert.Equal(If(Reply = DialogResult.Yes, "Hallo", "Hello!"), t.get_CellText(5, 4))
+            Next
+            s.Answer(Of frmMultipleUsage)(Sub(d) d.DialogResult = DialogResult.No)
+            t.PerformItemClick(5, 4, enumAreaType.atTextArea)
+            t.EditText = "Servus"
+            t.EndEdit(True)
+            Assert.Equal({"Hallo", "Servus", "Hallo", "Hello!"}, {Text(s, 5, 7), Text(s, 6, 7), t.get_CellText(4, 4), t.get_CellText(5, 3)})
+            Assert.Contains("        Return ml_string(6, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DifferentIdAndRemovedTranslation()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddGerman(s)
+            Mark(s, "Good morning, dear customer.", "Hello!", "See you soon.")
+            s.Answer(Of frmSelectDifferentString)(Sub(d)
+                                                      d.lvStrings.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag = 5).Selected = True
+                                                      d.btOk.PerformClick()
+                                                  End Sub)
+            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "Select_Different_String")
+            Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
+            Assert.Equal(5, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Edit(s, "See you soon.", 4, "Bis bald")
+            Assert.Equal("Bis bald", Text(s, 7, 7))
+            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "See you soon."), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
+            Assert.Null(Text(s, 7, 7))
+            Assert.Equal("See you soon.", s.Tool.stSource.get_CellText(Row(s, "See you soon."), 4))
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangedCurrentTextIsAConflictAndGermanIsMissing()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddGerman(s)
+            Mark(s, "Hello!")
+            Edit(s, "Hello!", 2, "Hello there!")
+            Assert.Contains("        Return ml_string(5, ""Hello there!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
+            Assert.Equal("Hello!", Text(s, 5, 1033))
+            Dim t = s.Tool.stSource
+            For Each k In {"NextConflictSourceCode", "NextMissingSourceCode"}
+                t.ListIndex = 0
+                Choose(s, Sub() t.PerformItemClick(0, 2, enumAreaType.atTextArea, 2), k)
+                Assert.Equal("Hello there!", t.get_CellText(t.ListIndex, 2))
+            Next
+            s.AnswerMessage("No (more) missing translations found.", DialogResult.OK)
+            Choose(s, Sub() t.PerformItemClick(t.ListIndex, 2, enumAreaType.atTextArea, 2), "NextMissingSourceCode")
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedTranslationStopsAtFifty()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddGerman(s)
+            Mark(s, "Hello!")
+            For i As Integer = 100 To 149
+                Dim Cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = "INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, 'x')"}
+                Cmd.Parameters.Append(Cmd.CreateParameter("StringID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, i))
+                Cmd.Execute()
+            Next
+            s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
+            Edit(s, "Hello!", 4, "Hallo")
+            Assert.Null(Text(s, 5, 7))
+            Assert.Equal("Hello!", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
+            s.Check()
+        End Using
+    End Sub
+
 End Class
