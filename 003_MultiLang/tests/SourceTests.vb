@@ -4,18 +4,6 @@ Imports System.Reflection
 ' The Source Code tab (jobs.md C3, C4, E1-E4, F1-F3, F5-F7 for source rows).
 Public Class SourceTests
 
-    Private Shared Function Rows(ByVal s As AddInSession) As String
-        Dim t = s.Tool.stSource, b As New Text.StringBuilder
-        For i As Integer = 0 To t.ListCount - 1
-            b.Append(i & " L" & t.get_ItemLevel(i) & " D" & t.get_ItemData(i) & ":")
-            For c As Short = 0 To CShort(t.Columns - 1)
-                b.Append(" | " & t.get_CellText(i, c))
-            Next
-            b.AppendLine()
-        Next
-        Return b.ToString()
-    End Function
-
     Private Shared Function Pane(ByVal s As AddInSession) As String
         Dim Output As EnvDTE.OutputWindow = s.Dte.Windows.Item(EnvDTE.Constants.vsWindowKindOutput).Object
         Dim p As Object = Output.OutputWindowPanes.Item("Multi-Language")
@@ -261,6 +249,100 @@ Public Class SourceTests
             Assert.Null(Text(s, 5, 7))
             Assert.Equal("Hello!", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
             s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowClickSelectsTheLineAndGotoLineSelectsTheRow()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stSource
+            t.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea)
+            Dim Sel As EnvDTE.TextSelection = s.Dte.ActiveDocument.Selection
+            Assert.Equal({"Greeting.vb", "        Return ""Hello!"""}, {Path.GetFileName(s.Dte.ActiveDocument.FullName), Sel.Text})
+            Sel.MoveToLineAndOffset(5, 25)
+            Press(s, s.Tool.tbGotoLine)
+            Assert.Equal(Row(s, "Good morning, dear customer."), t.ListIndex)
+            Sel.MoveToLineAndOffset(1, 3)
+            s.AnswerMessage("Selected line does not contain a string", DialogResult.OK)
+            Press(s, s.Tool.tbGotoLine)
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchFindsNextAndPreviousInTheSourceTab()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stSource
+            s.Answer(Of frmSearch)(Sub(f)
+                                       f.cboText.Text = "O"
+                                       f.rbSourceCode.Checked = True
+                                       f.btOk.PerformClick()
+                                   End Sub)
+            Press(s, s.Tool.tbSearch)
+            Assert.Equal({1, 3}, {s.Tool.Tabber.SelectedIndex, t.ListIndex})
+            Press(s, s.Tool.tbSearchNext)
+            Press(s, s.Tool.tbSearchNext)
+            Assert.Equal("See you soon.", t.get_CellText(t.ListIndex, 2))
+            Press(s, s.Tool.tbSearchPrev)
+            Assert.Equal("Hello!", t.get_CellText(t.ListIndex, 2))
+            s.Answer(Of frmSearch)(Sub(f)
+                                       f.cboText.Text = "zzz"
+                                       f.btOk.PerformClick()
+                                   End Sub)
+            s.AnswerMessage("Text not found", DialogResult.OK)
+            Press(s, s.Tool.tbSearch)
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CollapseAndExpandAllSourceRows()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stSource
+            s.Tool.Tabber.SelectedIndex = 1
+            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "CollapseAll")
+            Assert.False(t.get_ItemExpand(Row(s, "Hello!") - 2))
+            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "ExpandAll")
+            Assert.True(t.get_ItemExpand(Row(s, "Hello!") - 2))
+            s.Check()
+        End Using
+    End Sub
+
+    ' The add-in's parser on the host's text (issues 6 and 9): literals found with their places,
+    ' wrapped in the ml_string call of the language, unwrapped and rewritten.
+    <Theory>
+    <InlineData("VBApp/Greeting.vb", enumProgrammingLanguage.clVisualBasic, 7, "Hello!", 16, "Return ml_string(3, ""Hello!"")")>
+    <InlineData("CSApp/Messages.cs", enumProgrammingLanguage.clCSharp, 14, "Nice to meet you, ", 11, "return ml.ml_string(3, ""Nice to meet you, "") + name")>
+    <InlineData("CppApp/CppApp.cpp", enumProgrammingLanguage.clCpp, 9, "Hello from C++.", 12, "return _T(ML_STRING(3, ""Hello from C++.""));")>
+    Public Sub ParserFindsWrapsUnwrapsAndUpdatesLiterals(ByVal Name As String, ByVal Language As enumProgrammingLanguage, ByVal Line As Integer, ByVal Literal As String, ByVal Column As Integer, ByVal Wrapped As String)
+        Using s As New AddInSession
+            Dim Doc As EnvDTE.TextDocument = s.Dte.ItemOperations.OpenFile(Path.Combine(s.Folder, Name)).Document.Object("TextDocument")
+            Dim Parser As New clsSourceParser2 With {.ParserLanguage = Language}
+            Dim ep As EnvDTE.EditPoint = Doc.StartPoint.CreateEditPoint(), Found As New List(Of String)
+            Do Until ep.AtEndOfDocument
+                For i As Integer = 0 To Parser.Parse(ep) - 1
+                    Found.Add(Parser(i).InnerEditPoint.Line & ":" & Parser(i).InnerEditPoint.LineCharOffset & ":" & Parser(i).Text)
+                Next
+            Loop
+            Assert.Contains(Line & ":" & (Column + 1) & ":" & Literal, Found)
+            ep.MoveToLineAndOffset(Line, 1)
+            Parser.Parse(ep)
+            Parser(0).QuickInsertMlString(3)
+            Assert.Equal(Wrapped, Doc.StartPoint.CreateEditPoint().GetLines(Line, Line + 1).Trim().Substring(0, Wrapped.Length))
+            ep.MoveToLineAndOffset(Line, 1)
+            Parser.Parse(ep)
+            Assert.Equal(3, Parser(0).StringId)
+            Parser(0).QuickInsertMlString(-1)
+            Assert.Contains("""" & Literal & """", Doc.StartPoint.CreateEditPoint().GetLines(Line, Line + 1))
+            Assert.DoesNotContain("3, ", Doc.StartPoint.CreateEditPoint().GetLines(Line, Line + 1))
+            ep.MoveToLineAndOffset(Line, 1)
+            Parser.Parse(ep)
+            Parser(0).QuickUpdateString("Hi you")
+            s.Dte.ExecuteCommand("File.SaveAll")
+            Assert.Contains("""Hi you""", File.ReadAllLines(Path.Combine(s.Folder, Name))(Line - 1))
         End Using
     End Sub
 

@@ -252,7 +252,7 @@ namespace VSHost
         public EnvDTE.VirtualPoint AnchorPoint => throw NS();
         public int CurrentLine => throw NS();
         public int CurrentColumn => throw NS();
-        public string Text { get => throw NS(); set => throw NS(); }
+        public string Text { get { Take(); return anchor.GetText(active); } set => throw NS(); }
         public EnvDTE.TextDocument Parent => throw NS();
         public EnvDTE.DTE DTE => throw NS();
         public void MoveToPoint(EnvDTE.TextPoint Point, bool Extend) => throw NS();
