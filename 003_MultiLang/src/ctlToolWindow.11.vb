@@ -777,6 +777,8 @@ Partial Public Class ctlToolWindow
 
                         ' -1 makes QuickInsertMlString drop the ID and is stored as NULL below.
                         StringID = -1
+                        .CellText(Index, 1) = ""
+                        nic.StringID = StringID
                     End If
 
                     PIT = GetPit(nic.ComponentName)

@@ -66,9 +66,9 @@ Public Class SourceTests
         Next
     End Sub
 
-    Private Shared Sub AddGerman(ByVal s As AddInSession)
+    Private Shared Sub AddGerman(ByVal s As AddInSession, Optional ByVal Lcid As Integer = 7)
         s.Answer(Of frmAddLanguage)(Sub(f)
-                                        f.LangList.SelectedLcId = 7
+                                        f.LangList.SelectedLcId = Lcid
                                         f.btOk.PerformClick()
                                     End Sub)
         Press(s, s.Tool.tbAddLanguage)
@@ -132,9 +132,11 @@ Public Class SourceTests
             Assert.Contains("        Return ml_string(5, ""Hello!"")".PadRight(70) & "'MLHIDE" & vbLf, Code(s, "VBApp/Greeting.vb"))
             s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 0, enumAreaType.atIndexIndicator)
             Mark(s, "Hello!")
+            AddGerman(s, 12)
             Assert.Matches("\n        Return ""Hello!"" *\n", Code(s, "VBApp/Greeting.vb"))
             Assert.DoesNotContain("MLHIDE", Code(s, "VBApp/Greeting.vb"))
             Assert.Equal(DBNull.Value, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Assert.Equal({"", ""}, {s.Tool.stSource.get_CellText(Row(s, "Hello!"), 1), s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4)})
             s.Check()
         End Using
     End Sub
