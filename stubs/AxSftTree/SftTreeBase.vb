@@ -807,9 +807,12 @@ Namespace AxSftTree
             e.Handled = e.SuppressKeyPress
         End Sub
 
+        ' A dialog that the AfterEdit handler shows takes the focus: that ends no second edit.
         Private Sub EditLostFocus(ByVal sender As Object, ByVal e As EventArgs)
-            If sender Is mEdit Then EndEdit(True)
+            If sender Is mEdit AndAlso Not mInAfterEdit Then EndEdit(True)
         End Sub
+
+        Private mInAfterEdit As Boolean
 
         ' With Validate, AfterEdit sees the old cell text; a cancel keeps the editor open,
         ' otherwise the event's newString goes into the cell.
@@ -817,7 +820,12 @@ Namespace AxSftTree
             If mEdit Is Nothing Then Return True
             If Validate AndAlso Rows.Contains(mEditRow) Then
                 Dim a As New _DSftTreeEvents_AfterEditEvent With {.index = Rows.IndexOf(mEditRow), .colNum = mEditCol, .newString = mEdit.Text}
-                RaiseEvent AfterEdit(Me, a)
+                mInAfterEdit = True
+                Try
+                    RaiseEvent AfterEdit(Me, a)
+                Finally
+                    mInAfterEdit = False
+                End Try
                 If a.cancel Then Return False
                 set_CellText(Rows.IndexOf(mEditRow), mEditCol, a.newString)
             End If
