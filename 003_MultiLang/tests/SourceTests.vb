@@ -142,17 +142,21 @@ Public Class SourceTests
     End Sub
 
     <Theory>
-    <InlineData("CSApp", "CSApp/Messages.cs", "			return ml.ml_string(5, ""Nice to meet you, "") + name + ml.ml_string(6, ""!"");")>
-    <InlineData("CppApp", "CppApp/CppApp.cpp", "	return _T(ML_STRING(1, ""Hello from C++.""));")>
-    Public Sub SelectAllNonHiddenThenRemoveAllCalls(ByVal Project As String, ByVal Name As String, ByVal Marked As String)
+    <InlineData("CSApp", "CSApp/Messages.cs", 3, "			return ml.ml_string(5, ""Nice to meet you, "") + name + ml.ml_string(6, ""!"");")>
+    <InlineData("CppApp", "CppApp/CppApp.cpp", 2, "	return _T(ML_STRING(1, ""Hello from C++.""));")>
+    Public Sub SelectAllNonHiddenThenRemoveAllCalls(ByVal Project As String, ByVal Name As String, ByVal Hidden As Integer, ByVal Marked As String)
         Using s As New AddInSession
             s.OpenProject(Project)
             Dim Before As String = Code(s, Name)
-            s.Tool.stSource.PerformItemClick(3, 0, enumAreaType.atIndexIndicator)
+            s.Tool.stSource.PerformItemClick(Hidden, 0, enumAreaType.atIndexIndicator)
             Choose(s, Sub() s.Tool.stSource.PerformItemClick(1, 2, enumAreaType.atTextArea, 2), "SelectNonHiddenStrings")
             Dim After As String = Code(s, Name)
             Assert.Contains(Marked & vbLf, After)
+            Assert.Contains("//MLHIDE" & vbLf, After)
             Assert.Equal(Project = "CSApp", After.StartsWith("using MultiLang;"))
+            Press(s, s.Tool.tbHideHidden)
+            Dim t = s.Tool.stSource, Group As Integer = Enumerable.Range(0, t.ListCount).Single(Function(i) t.get_ItemData(i) = enumNodeType.ntDummyParentOfHiddenItem)
+            Assert.Equal({1, 2, enumNodeType.ntSourceCodeStringDisabled}, {t.get_ItemLevel(Group), t.get_ItemLevel(Group + 1), t.get_ItemData(Group + 1)})
             s.AnswerMessage("Remove ALL calls to ml_string()", DialogResult.Yes)
             Choose(s, Sub() Press(s, s.Tool.tbToolsMenu), "Remove_ml_string")
             Assert.DoesNotContain("ml_string", Code(s, Name), StringComparison.OrdinalIgnoreCase)
