@@ -75,9 +75,18 @@ Public Class SourceTests
         s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled)
     End Sub
 
-    Private Shared Function Text(ByVal s As AddInSession, ByVal Id As Integer, ByVal Lcid As Integer) As Object
-        Dim rs = CurrentProject.Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Id & " AND LanguageID = " & Lcid)
+    ''' <summary>The first field of the first row of Sql on the project database, its ? taking Values; Nothing for no row.</summary>
+    Private Shared Function Query(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
+        Dim Cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = Sql}
+        For Each v In Values
+            Cmd.Parameters.Append(Cmd.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 0, v))
+        Next
+        Dim rs = Cmd.Execute()
         Return If(rs.EOF, Nothing, rs.Fields(0).Value)
+    End Function
+
+    Private Shared Function Text(ByVal Id As Integer, ByVal Lcid As Integer) As Object
+        Return Query("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", Id, Lcid)
     End Function
 
     <Fact>
@@ -124,9 +133,9 @@ Public Class SourceTests
             AddGerman(s)
             Mark(s, "Hello!")
             Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(5, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Assert.Equal(5, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Edit(s, "Hello!", 4, "Hallo!")
-            Assert.Equal("Hallo!", Text(s, 5, 7))
+            Assert.Equal("Hallo!", Text(5, 7))
             Assert.True(CurrentProject.Dirty)
             s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 0, enumAreaType.atIndexIndicator)
             Assert.Contains("        Return ml_string(5, ""Hello!"")".PadRight(70) & "'MLHIDE" & vbLf, Code(s, "VBApp/Greeting.vb"))
@@ -135,7 +144,7 @@ Public Class SourceTests
             AddGerman(s, 12)
             Assert.Matches("\n        Return ""Hello!"" *\n", Code(s, "VBApp/Greeting.vb"))
             Assert.DoesNotContain("MLHIDE", Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(DBNull.Value, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Assert.Equal(DBNull.Value, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Assert.Equal({"", ""}, {s.Tool.stSource.get_CellText(Row(s, "Hello!"), 1), s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4)})
             s.Check()
         End Using
@@ -183,14 +192,14 @@ Public Class SourceTests
                 t.PerformItemClick(4, 4, enumAreaType.atTextArea)
                 t.EditText = "Hallo"
                 t.EndEdit(True)
-                Assert.Equal(If(Reply = DialogResult.Yes, "Hallo", Nothing), Text(s, 5, 7))
+                Assert.Equal(If(Reply = DialogResult.Yes, "Hallo", Nothing), Text(5, 7))
                 Assert.Equal(If(Reply = DialogResult.Yes, "Hallo", "Hello!"), t.get_CellText(5, 4))
             Next
             s.Answer(Of frmMultipleUsage)(Sub(d) d.DialogResult = DialogResult.No)
             t.PerformItemClick(5, 4, enumAreaType.atTextArea)
             t.EditText = "Servus"
             t.EndEdit(True)
-            Assert.Equal({"Hallo", "Servus", "Hallo", "Hello!"}, {Text(s, 5, 7), Text(s, 6, 7), t.get_CellText(4, 4), t.get_CellText(5, 3)})
+            Assert.Equal({"Hallo", "Servus", "Hallo", "Hello!"}, {Text(5, 7), Text(6, 7), t.get_CellText(4, 4), t.get_CellText(5, 3)})
             Assert.Contains("        Return ml_string(6, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
             s.Check()
         End Using
@@ -208,11 +217,11 @@ Public Class SourceTests
                                                   End Sub)
             Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "Select_Different_String")
             Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(5, CurrentProject.Pdb.Execute("SELECT StringID FROM SourceScanResults WHERE OriginalText = 'Hello!'").Fields(0).Value)
+            Assert.Equal(5, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Edit(s, "See you soon.", 4, "Bis bald")
-            Assert.Equal("Bis bald", Text(s, 7, 7))
+            Assert.Equal("Bis bald", Text(7, 7))
             Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "See you soon."), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
-            Assert.Null(Text(s, 7, 7))
+            Assert.Null(Text(7, 7))
             Assert.Equal("See you soon.", s.Tool.stSource.get_CellText(Row(s, "See you soon."), 4))
             s.Check()
         End Using
@@ -226,7 +235,7 @@ Public Class SourceTests
             Mark(s, "Hello!")
             Edit(s, "Hello!", 2, "Hello there!")
             Assert.Contains("        Return ml_string(5, ""Hello there!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal("Hello!", Text(s, 5, 1033))
+            Assert.Equal("Hello!", Text(5, 1033))
             Dim t = s.Tool.stSource
             For Each k In {"NextConflictSourceCode", "NextMissingSourceCode"}
                 t.ListIndex = 0
@@ -246,13 +255,11 @@ Public Class SourceTests
             AddGerman(s)
             Mark(s, "Hello!")
             For i As Integer = 100 To 149
-                Dim Cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = "INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, 'x')"}
-                Cmd.Parameters.Append(Cmd.CreateParameter("StringID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, i))
-                Cmd.Execute()
+                Query("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", i, 7, "x")
             Next
             s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
             Edit(s, "Hello!", 4, "Hallo")
-            Assert.Null(Text(s, 5, 7))
+            Assert.Null(Text(5, 7))
             Assert.Equal("Hello!", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
             s.Check()
         End Using
