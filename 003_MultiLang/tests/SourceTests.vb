@@ -279,6 +279,9 @@ Public Class SourceTests
             Sel.MoveToLineAndOffset(1, 3)
             s.AnswerMessage("Selected line does not contain a string", DialogResult.OK)
             Press(s, s.Tool.tbGotoLine)
+            s.Dte.ItemOperations.OpenFile(Path.Combine(s.Folder, "CSApp", "Messages.cs"))
+            s.AnswerMessage("different project", DialogResult.OK)
+            Press(s, s.Tool.tbGotoLine)
             s.Check()
         End Using
     End Sub
