@@ -254,13 +254,16 @@ Public Class SourceTests
             s.OpenProject("VBApp")
             AddGerman(s)
             Mark(s, "Hello!")
-            For i As Integer = 100 To 149
+            For i As Integer = 100 To 148
                 Query("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", i, 7, "x")
             Next
-            s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
             Edit(s, "Hello!", 4, "Hallo")
-            Assert.Null(Text(5, 7))
-            Assert.Equal("Hello!", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
+            s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
+            Edit(s, "Hello!", 4, "Hallo!")
+            s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
+            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
+            Assert.Equal("Hallo", Text(5, 7))
+            Assert.Equal("Hallo", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
             s.Check()
         End Using
     End Sub
