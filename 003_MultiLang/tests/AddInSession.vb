@@ -50,7 +50,7 @@ Friend NotInheritable Class AddInSession
 
     ''' <summary>
     ''' Selects the project in the tool window's list as the user does, answers the original-language
-    ''' dialog of a new project database with its default (English), and waits until the add-in has
+    ''' dialog of a new project database with English, and waits until the add-in has
     ''' scanned the project and enabled its window again.
     ''' </summary>
     Public Sub OpenProject(ByVal Name As String)
