@@ -42,14 +42,11 @@ namespace VSHost
             return b;
         }
 
-        /// <summary>Forgets every buffer, unsaved changes too: the documents of a solution that another one replaces.</summary>
+        /// <summary>Forgets every buffer, unsaved changes too: the solution was closed or another one replaces it.</summary>
         public static void DropAll() => buffers.Clear();
 
         /// <summary>Writes every changed buffer to its file (File.SaveAll).</summary>
         public static void SaveAll() { foreach (var b in buffers.Values.Where(b => b.Dirty).ToList()) b.Save(); }
-
-        /// <summary>Forgets every buffer and its unsaved changes (the solution was closed).</summary>
-        public static void DropAll() => buffers.Clear();
 
         /// <summary>Reads the file again, dropping unsaved changes.</summary>
         public void Load()
