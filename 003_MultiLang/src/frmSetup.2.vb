@@ -19,6 +19,8 @@ Partial Public Class frmSetup
 
         ' Register LanguageChanged Event
         AddHandler MLRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
+        ' The smart-device tabs and the flat-list option get their captions only here.
+        ml_UpdateControls()
     End Sub
 
     'Form overrides dispose to clean up the component list.
