@@ -13,6 +13,7 @@ namespace VSHost
         readonly DteImpl dte;
         readonly TreeView explorer = new TreeView { Dock = DockStyle.Fill, LabelEdit = true, HideSelection = false };
         readonly TabControl tools = new TabControl { Dock = DockStyle.Fill };
+        readonly TabControl explorerTabs = new TabControl { Dock = DockStyle.Fill };
         readonly TabControl docs = new TabControl { Dock = DockStyle.Fill };
         readonly TextBox output = new TextBox { Dock = DockStyle.Fill, Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, WordWrap = false, Font = new Font(FontFamily.GenericMonospace, 9) };
         readonly ComboBox panes = new ComboBox { Dock = DockStyle.Top, DropDownStyle = ComboBoxStyle.DropDownList };
@@ -39,7 +40,11 @@ namespace VSHost
 
             var explorerPage = new TabPage("Solution Explorer");
             explorerPage.Controls.Add(explorer);
-            tools.TabPages.Add(explorerPage);
+            explorerTabs.TabPages.Add(explorerPage);
+            // Solution Explorer docks above the add-ins' tool windows, so activating it hides none of them.
+            var left = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
+            left.Panel1.Controls.Add(explorerTabs);
+            left.Panel2.Controls.Add(tools);
             var outputPanel = new Panel { Dock = DockStyle.Fill };
             outputPanel.Controls.Add(output);
             outputPanel.Controls.Add(panes);
@@ -47,12 +52,12 @@ namespace VSHost
             right.Panel1.Controls.Add(docs);
             right.Panel2.Controls.Add(outputPanel);
             var main = new SplitContainer { Dock = DockStyle.Fill };
-            main.Panel1.Controls.Add(tools);
+            main.Panel1.Controls.Add(left);
             main.Panel2.Controls.Add(right);
             Controls.Add(main);
             Controls.Add(menu);
             MainMenuStrip = menu;
-            Load += (s, e) => { main.SplitterDistance = 340; right.SplitterDistance = right.Height - 200; };
+            Load += (s, e) => { main.SplitterDistance = 340; right.SplitterDistance = right.Height - 200; left.SplitterDistance = 220; };
 
             var explorerMenu = new ContextMenuStrip();
             explorerMenu.Items.Add("&Remove", null, (s, e) => Try(() => dte.Solution.Remove((Project)Selected.Target)));
@@ -134,7 +139,7 @@ namespace VSHost
         {
             if (w.View == null)
             {
-                if (w == dte.WindowsImpl.SolutionExplorer) tools.SelectedIndex = 0;
+                if (w == dte.WindowsImpl.SolutionExplorer) explorerTabs.SelectedIndex = 0;
                 return;
             }
             if (!pages.TryGetValue(w, out var page))
