@@ -5,6 +5,11 @@ Imports System.Reflection
 ' Studio stand-in (jobs.md A1-A5, B1).
 Public Class StartupTests
 
+    ''' <summary>Opening a project shows no properties dialog whatever the user's settings say.</summary>
+    Private Shared Sub NoPropertiesDialog(ByVal Settings As clsAddInSettings)
+        Settings.PropertiesDglForNewProjects = False
+    End Sub
+
     Private Shared Function ProjectNames(ByVal s As AddInSession) As String()
         Return s.Tool.cboProjects.Items.Cast(Of Object)().Select(Function(p) p.ToString()).ToArray()
     End Function
@@ -95,6 +100,7 @@ Public Class StartupTests
         Using s As New AddInSession(Sub(Settings)
                                         Settings.ShowSelectDialog = True
                                         Settings.ShowRescanDialog = True
+                                        NoPropertiesDialog(Settings)
                                     End Sub)
             Const Name As String = "MultiLangVS2002.Connect.ML2002"
             Dim Status As EnvDTE.vsCommandStatus
@@ -135,7 +141,7 @@ Public Class StartupTests
 
     <Fact>
     Public Sub ProjectListFollowsTheSolution()
-        Using s As New AddInSession
+        Using s As New AddInSession(AddressOf NoPropertiesDialog)
             Dim Sln As EnvDTE.Solution = s.Dte.Solution
             s.OpenProject("VBApp")
             Sln.Projects.Item("CSApp").Name = "CSNew"
@@ -157,7 +163,7 @@ Public Class StartupTests
 
     <Fact>
     Public Sub GetPitFindsFilesAtAnyDepthOfTheCurrentProject()
-        Using s As New AddInSession
+        Using s As New AddInSession(AddressOf NoPropertiesDialog)
             s.OpenProject("VBApp")
             Assert.Equal("Form1.resx", GetPit("Form1.resx").Name)
             Assert.Equal("Greeting.vb", GetPit("Greeting.vb").Name)
@@ -167,7 +173,7 @@ Public Class StartupTests
 
     <Fact>
     Public Sub UnlicensedEditsStopAtFiftyTranslations()
-        Using s As New AddInSession
+        Using s As New AddInSession(AddressOf NoPropertiesDialog)
             s.OpenProject("VBApp")
             Dim Tree As AxSftTree.AxSftTree = s.Tool.stSource
             Dim Row As Integer = Enumerable.Range(0, Tree.ListCount).First(Function(i) Tree.CellText(i, 2) = "Hello!")
