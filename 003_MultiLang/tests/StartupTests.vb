@@ -163,12 +163,22 @@ Public Class StartupTests
 
     <Fact>
     Public Sub GetPitFindsFilesAtAnyDepthOfTheCurrentProject()
-        Using s As New AddInSession(AddressOf NoPropertiesDialog)
-            s.OpenProject("VBApp")
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "mlpit-" & Guid.NewGuid().ToString("N"))
+        FileIO.FileSystem.CopyDirectory(Path.Combine(AddInSession.Here, "Sample"), Folder)
+        Dim Dte As New VSHost.DteImpl
+        Dte.Solution.Open(Path.Combine(Folder, "Sample.sln"))
+        Try
+            CurrentProject = New clsProject(Dte.Solution.Projects.Item("VBApp"))
             Assert.Equal("Form1.resx", GetPit("Form1.resx").Name)
-            Assert.Equal("Greeting.vb", GetPit("Greeting.vb").Name)
             Assert.Null(GetPit("Messages.cs"))
-        End Using
+            CurrentProject = New clsProject(Dte.Solution.Projects.Item("CSApp"))
+            Assert.Equal("Messages.cs", GetPit("Messages.cs").Name)
+            CurrentProject = New clsProject(Dte.Solution.Projects.Item("CppApp"))
+            Assert.Equal("stdafx.h", GetPit("stdafx.h").Name)
+        Finally
+            CurrentProject = Nothing
+            Directory.Delete(Folder, True)
+        End Try
     End Sub
 
     <Fact>
