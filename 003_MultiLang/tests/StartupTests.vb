@@ -79,6 +79,7 @@ Public Class StartupTests
     Public Sub ChangeLanguageFromTheHelpMenuSwitchesAndRelabels()
         Using s As New AddInSession
             s.Tool.tpControls.Text = "-"
+            Dim Dialog As New frmRescanProject With {.Text = "-"}
             s.Answer(Of SelectLanguage)(Sub(f)
                                             f.LangList.SelectedLcId = 1031
                                             f.rbSaved.Checked = True
@@ -92,6 +93,8 @@ Public Class StartupTests
             Assert.Equal("de-DE", Saved.UiCulture.Name)
             Assert.Equal(clsAddInSettings.enumStartupMode.UseSavedCulture, Saved.UiLanguageMode)
             Assert.Equal("Controls", s.Tool.tpControls.Text)
+            Assert.Equal("Multi-Language", Dialog.Text)
+            Dialog.Dispose()
         End Using
     End Sub
 
