@@ -43,6 +43,16 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub UiSetupRegistersTheCommandOnly()
+        Dim Dte As New VSHost.DteImpl
+        Dim AddIn As New Connect
+        AddIn.OnConnection(Dte, Extensibility.ext_ConnectMode.ext_cm_UISetup, New VSHost.AddInImpl(Dte, "MultiLangVS2002.Connect", AddIn), New Object() {})
+        Assert.Equal("MultiLangVS2002.Connect.ML2002", Dte.Commands.Item("MultiLangVS2002.Connect.ML2002").Name)
+        Assert.Single(CType(Dte.CommandBars, Microsoft.Office.Core.CommandBars).Item("Tools").Controls.Cast(Of Object)())
+        Assert.DoesNotContain(Dte.Windows.Cast(Of EnvDTE.Window)(), Function(w) w.Caption = "Multi-Language Support")
+    End Sub
+
+    <Fact>
     Public Sub StartWithAWrongKeyAsksForALicenceAndRunsUnlicensed()
         Dim Keys As New List(Of String)
         Using Spy As New Timer With {.Interval = 10}
