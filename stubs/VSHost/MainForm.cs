@@ -13,6 +13,7 @@ namespace VSHost
         readonly DteImpl dte;
         readonly TreeView explorer = new TreeView { Dock = DockStyle.Fill, LabelEdit = true, HideSelection = false };
         readonly TabControl tools = new TabControl { Dock = DockStyle.Fill };
+        readonly TabControl explorerTabs = new TabControl { Dock = DockStyle.Fill };
         readonly TabControl docs = new TabControl { Dock = DockStyle.Fill };
         readonly TextBox output = new TextBox { Dock = DockStyle.Fill, Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, WordWrap = false, Font = new Font(FontFamily.GenericMonospace, 9) };
         readonly ComboBox panes = new ComboBox { Dock = DockStyle.Top, DropDownStyle = ComboBoxStyle.DropDownList };
@@ -37,12 +38,10 @@ namespace VSHost
             toolsMenu.DropDownOpening += (s, e) => FillTools();
             menu.Items.AddRange(new ToolStripItem[] { file, build, toolsMenu });
 
-            // Solution Explorer has a frame of its own above the tool windows: activating it hides none of
-            // them, as in Visual Studio, where a frame out of sight leaves its hosted controls Visible.
             var explorerPage = new TabPage("Solution Explorer");
             explorerPage.Controls.Add(explorer);
-            var explorerTabs = new TabControl { Dock = DockStyle.Fill };
             explorerTabs.TabPages.Add(explorerPage);
+            // Solution Explorer docks above the add-ins' tool windows, so activating it hides none of them.
             var left = new SplitContainer { Dock = DockStyle.Fill, Orientation = Orientation.Horizontal };
             left.Panel1.Controls.Add(explorerTabs);
             left.Panel2.Controls.Add(tools);
@@ -58,7 +57,7 @@ namespace VSHost
             Controls.Add(main);
             Controls.Add(menu);
             MainMenuStrip = menu;
-            Load += (s, e) => { main.SplitterDistance = 340; left.SplitterDistance = 200; right.SplitterDistance = right.Height - 200; };
+            Load += (s, e) => { main.SplitterDistance = 340; right.SplitterDistance = right.Height - 200; left.SplitterDistance = 220; };
 
             var explorerMenu = new ContextMenuStrip();
             explorerMenu.Items.Add("&Remove", null, (s, e) => Try(() => dte.Solution.Remove((Project)Selected.Target)));
@@ -140,6 +139,7 @@ namespace VSHost
         {
             if (w.View == null)
             {
+                if (w == dte.WindowsImpl.SolutionExplorer) explorerTabs.SelectedIndex = 0;
                 return;
             }
             if (!pages.TryGetValue(w, out var page))
