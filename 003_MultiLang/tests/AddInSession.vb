@@ -49,11 +49,14 @@ Friend NotInheritable Class AddInSession
 
     ''' <summary>
     ''' Selects the project in the tool window's list as the user does, answers the original-language
-    ''' dialog of a new project database with its default (English), and waits until the add-in has
+    ''' dialog of a new project database with English, and waits until the add-in has
     ''' scanned the project and enabled its window again.
     ''' </summary>
     Public Sub OpenProject(ByVal Name As String)
-        Answer(Of frmOriginalLanguage)(Sub(f) f.DialogResult = DialogResult.OK)
+        Answer(Of frmOriginalLanguage)(Sub(f)
+                                           f.LangList.SelectedLcId = 1033
+                                           f.btOk.PerformClick()
+                                       End Sub)
         Tool.cboProjects.SelectedItem = Tool.cboProjects.Items.Cast(Of Object)().First(Function(p) p.ToString() = Name)
         WaitUntil(Function() Tool.tbMain.Enabled AndAlso Not Tool.ActionTimer.Enabled, 120)
         Check()
