@@ -311,7 +311,7 @@ Partial Public Class ctlToolWindow
             ' The new root goes directly under its type node, so the latest scanned item is listed
             ' first there.
             cm = .InsertItem(cCmp + 1, sBaseName)
-            .set_ItemData(cm, enumNodeType.ntRootComponent)
+            .set_ItemData(cm, enumNodeType.ntComponent)
             .set_ItemLevel(cm, 1)
             .set_ItemDataString(cm, sBaseName)
 
@@ -343,7 +343,7 @@ Partial Public Class ctlToolWindow
                     ' Every component is inserted at cm + 1, so each new one lands above the
                     ' previous and the container order is reversed in the tree.
                     l = .InsertItem(cm + 1, sExComponent)
-                    .set_ItemData(l, enumNodeType.ntComponent)
+                    .set_ItemData(l, enumNodeType.ntControl)
                     .set_ItemLevel(l, 2)
                     'Write the misc information needed for update
                     cni = ControlsInfoArray.AddNewForIndex(l)

@@ -1,0 +1,112 @@
+Imports System.IO
+Imports System.Reflection
+
+' The Controls tab: the forms' controls scanned through the designer and translated (jobs.md C1–C4, D1–D4, F2, G4).
+Public Class ControlsTests
+
+    ' Every row of the controls tree: level, then the cells of each column.
+    Friend Shared Function Rows(ByVal s As AddInSession) As String()
+        Dim t = s.Tool.stControls
+        Return Enumerable.Range(0, t.ListCount).Select(Function(i) t.get_ItemLevel(i) & ":" & String.Join("|", Enumerable.Range(0, t.Columns).Select(Function(c) t.get_CellText(i, CShort(c))))).ToArray()
+    End Function
+
+    ' The index of the property row Name under the component Component.
+    Friend Shared Function Row(ByVal s As AddInSession, ByVal Component As String, ByVal Name As String) As Integer
+        Dim t = s.Tool.stControls, Comp As Integer = -1
+        For i = 0 To t.ListCount - 1
+            If t.get_CellText(i, 0) = Component Then Comp = i
+            If Comp >= 0 AndAlso i > Comp AndAlso t.get_CellText(i, 0) = Name Then Return i
+        Next
+        Return -1
+    End Function
+
+    ' Clicks a toolbar button of the tool window.
+    Friend Shared Sub Press(ByVal s As AddInSession, ByVal Button As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(Button)})
+    End Sub
+
+    ' Adds a language through the toolbar's Add language dialog.
+    Friend Shared Sub AddLanguage(ByVal s As AddInSession, ByVal Lcid As Integer)
+        s.Answer(Of frmAddLanguage)(Sub(f)
+                                        f.LangList.SelectedLcId = Lcid
+                                        f.btOk.PerformClick()
+                                    End Sub)
+        Press(s, s.Tool.tbAddLanguage)
+        s.Check()
+    End Sub
+
+    ' Clicks a cell, types Text into the editor the click opens and ends the edit with Enter.
+    Friend Shared Sub Type(ByVal s As AddInSession, ByVal Index As Integer, ByVal Col As Short, ByVal Text As String)
+        Dim t = s.Tool.stControls
+        t.PerformItemClick(Index, Col, enumAreaType.AreaTextCell)
+        s.WaitUntil(Function() t.EditText IsNot Nothing AndAlso Not s.Tool.ActionTimer.Enabled)
+        t.EditText = Text
+        t.EndEdit(True)
+        s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled)
+        s.Check()
+    End Sub
+
+    ' The first value of a query on the project database.
+    Friend Shared Function Scalar(ByVal Sql As String) As Object
+        Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
+    End Function
+
+    Private Shared Function Resx(ByVal File As String) As Dictionary(Of String, Object)
+        Using r As New Resources.ResXResourceReader(File)
+            Return r.Cast(Of DictionaryEntry)().ToDictionary(Function(e) CStr(e.Key), Function(e) e.Value)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ScanListsTheLocalizableTextsAndIdenticalTextsShareOneId()
+        Using s As New AddInSession
+            Dim FormResx = Path.Combine(s.Folder, "VBApp", "Form1.resx")
+            File.WriteAllText(FormResx, File.ReadAllText(FormResx).Replace("Formal greeting", "Say hello"))
+            s.OpenProject("VBApp")
+            Assert.Equal({"0:System.Windows.Forms.Form||||", "1:Form1.vb||||", "2:Form1|Form|||", "3:Text||1|VB Sample|VB Sample",
+                          "2:Button1|Button|||", "3:Text||3|Say hello|Say hello", "2:CheckBox1|CheckBox|||", "3:Text||3|Say hello|Say hello",
+                          "2:Label1|Label|||", "3:Text||2|Welcome to the sample.|Welcome to the sample."},
+                         Rows(s).Where(Function(r) Not r.StartsWith("3:") OrElse r.StartsWith("3:Text")).ToArray())
+            Assert.Contains("3:AccessibleName||||", Rows(s))
+            Assert.Equal(3, Scalar("SELECT COUNT(*) FROM GeneralIds"))
+            Assert.True(CBool(Scalar("SELECT Selected FROM Properties WHERE Component = 'Form1.vb' AND Name = 'CheckBox1.Text' AND StringID = 3")))
+            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 1033"))
+            Assert.Equal(9, Scalar("SELECT COUNT(*) FROM ControlsScanResults WHERE ShortName = 'Text' OR NodeType < 3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TranslationTypedInALanguageColumnGoesToTheDesignerInThatLanguage()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddLanguage(s, 7)
+            Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
+            Assert.Equal("Hallo sagen", s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), 5))
+            Assert.Equal("Hallo sagen", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 7"))
+            Dim Designer = VSHost.Shell.DocumentWindows.Single()
+            Dim Host = CType(Designer.Object, System.ComponentModel.Design.IDesignerHost)
+            Dim Button = CType(Host.Container.Components("Button1"), Button)
+            Assert.Equal("de", CType(System.ComponentModel.TypeDescriptor.GetProperties(Host.RootComponent)("Language").GetValue(Host.RootComponent), Globalization.CultureInfo).Name)
+            Assert.Same(Button, CType(Host.GetService(GetType(System.ComponentModel.Design.ISelectionService)), System.ComponentModel.Design.ISelectionService).PrimarySelection)
+            Assert.Equal("Hallo sagen", Button.Text)
+            Designer.Document.Save()
+            Assert.Equal("Hallo sagen", Resx(Path.Combine(s.Folder, "VBApp", "Form1.de.resx"))("Button1.Text"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedEditIsRefusedAtFiftyTranslations()
+        Using s As New AddInSession
+            s.OpenProject("VBApp")
+            AddLanguage(s, 7)
+            For Id = 1 To 50
+                CurrentProject.Pdb.Execute("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (" & (1000 + Id) & ", 7, 'x')")
+            Next
+            s.AnswerMessage("limited to 50 translations", DialogResult.OK)
+            Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
+            Assert.Equal("Say hello", s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), 5))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 7"))
+        End Using
+    End Sub
+
+End Class
