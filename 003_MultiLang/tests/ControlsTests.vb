@@ -2,7 +2,18 @@ Imports System.IO
 Imports System.Reflection
 
 ' The Controls tab: the forms' controls scanned through the designer and translated (jobs.md C1–C4, D1–D4, F2, G4).
-Public Class ControlsTests
+Partial Public Class ControlsTests
+
+    ' A session with the setup options these tests read set as a new installation has them.
+    Friend Shared Function Session() As AddInSession
+        Return New AddInSession(Sub(x)
+                                    x.PropertiesDglForNewProjects = False
+                                    x.ShowIdsInControlsTab = True
+                                    x.ShowCheckBoxesInControlsTab = True
+                                    x.ShowDebugMessages = False
+                                    x.LeaveDesignerWindowsOpen = False
+                                End Sub)
+    End Function
 
     ' Every row of the controls tree: level, then the cells of each column.
     Friend Shared Function Rows(ByVal s As AddInSession) As String()
@@ -35,6 +46,32 @@ Public Class ControlsTests
         s.Check()
     End Sub
 
+    ' Runs Show, which pops up a context menu (Mono tracks it in a loop of its own), and clicks the
+    ' menu's item whose text holds Part as the mouse does: the menu closes, then the item is clicked.
+    ' Gives the texts of the menu's items.
+    Friend Shared Function Choose(ByVal s As AddInSession, ByVal Show As Action, ByVal Part As String) As String
+        Dim Chosen As String = Nothing, Ui As Control = s.Tool, Flags = BindingFlags.NonPublic Or BindingFlags.Instance, Grab = Ui
+        Do Until Grab.Parent Is Nothing OrElse TypeOf Grab Is Form
+            Grab = Grab.Parent
+        Loop
+        Dim Chooser As New Threading.Thread(Sub()
+                                                Threading.Thread.Sleep(300)
+                                                Ui.BeginInvoke(New MethodInvoker(Sub()
+                                                    Dim Tracker = GetType(Control).GetProperty("ActiveTracker", Flags).GetValue(Grab)
+                                                    Dim Menu = CType(Tracker.GetType().GetField("TopMenu").GetValue(Tracker), Menu)
+                                                    Dim Item = Menu.MenuItems.Cast(Of MenuItem)().FirstOrDefault(Function(i) i.Text.Contains(Part))
+                                                    Tracker.GetType().GetMethod("Deactivate", Flags).Invoke(Tracker, Nothing)
+                                                    Chosen = String.Join(vbLf, Menu.MenuItems.Cast(Of MenuItem)().Select(Function(i) i.Text))
+                                                    If Item IsNot Nothing Then Item.PerformClick()
+                                                End Sub))
+                                            End Sub)
+        Chooser.Start()
+        Show()
+        Chooser.Join()
+        s.WaitUntil(Function() Chosen IsNot Nothing, 5)
+        Return Chosen
+    End Function
+
     ' Clicks a cell, types Text into the editor the click opens and ends the edit with Enter.
     Friend Shared Sub Type(ByVal s As AddInSession, ByVal Index As Integer, ByVal Col As Short, ByVal Text As String)
         Dim t = s.Tool.stControls
@@ -59,7 +96,7 @@ Public Class ControlsTests
 
     <Fact>
     Public Sub ScanListsTheLocalizableTextsAndIdenticalTextsShareOneId()
-        Using s As New AddInSession
+        Using s = Session()
             Dim FormResx = Path.Combine(s.Folder, "VBApp", "Form1.resx")
             File.WriteAllText(FormResx, File.ReadAllText(FormResx).Replace("Formal greeting", "Say hello"))
             s.OpenProject("VBApp")
@@ -77,7 +114,7 @@ Public Class ControlsTests
 
     <Fact>
     Public Sub TranslationTypedInALanguageColumnGoesToTheDesignerInThatLanguage()
-        Using s As New AddInSession
+        Using s = Session()
             s.OpenProject("VBApp")
             AddLanguage(s, 7)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
@@ -96,7 +133,7 @@ Public Class ControlsTests
 
     <Fact>
     Public Sub UnlicensedEditIsRefusedAtFiftyTranslations()
-        Using s As New AddInSession
+        Using s = Session()
             s.OpenProject("VBApp")
             AddLanguage(s, 7)
             For Id = 1 To 50
@@ -109,4 +146,45 @@ Public Class ControlsTests
         End Using
     End Sub
 
+End Class
+Partial Public Class ControlsTests
+
+    <Fact>
+    Public Sub CheckBoxesChooseWhichPropertiesAreTranslated()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stControls, Label = Row(s, "Label1", "Text")
+            t.PerformItemClick(Label, 0, enumAreaType.AreaCheckboxLine)
+            Assert.False(CBool(Scalar("SELECT Selected FROM Properties WHERE Name = 'Label1.Text'")))
+            Assert.Equal(enumNodeType.ntSimplePropertyDisabled, Scalar("SELECT NodeType FROM ControlsScanResults WHERE FullName = 'Label1.Text'"))
+            Assert.Equal(enumNodeType.ntSimplePropertyDisabled, t.get_ItemData(Label))
+            Assert.Contains("Text: Deselect everywhere", Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "Text"), 0, enumAreaType.AreaCheckboxLine, 2), "Deselect everywhere"))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.Text' AND Selected <> 0"))
+            Assert.All(Enumerable.Range(0, t.ListCount).Where(Function(i) t.get_CellText(i, 0) = "Text"), Sub(i) Assert.Equal(enumNodeType.ntSimplePropertyDisabled, t.get_ItemData(i)))
+            Choose(s, Sub() t.PerformItemClick(Label, 0, enumAreaType.AreaCheckboxLine, 2), "Select everywhere")
+            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.Text' AND Selected <> 0"))
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HiddenPropertiesLeaveTheTreeAndComeBackFromTheDatabase()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stControls
+            t.PerformItemClick(Row(s, "Label1", "Text"), 0, enumAreaType.AreaHideShowColumn)
+            Assert.True(CBool(Scalar("SELECT Hidden FROM Properties WHERE Name = 'Label1.Text'")))
+            Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "AccessibleName"), 0, enumAreaType.AreaHideShowColumn, 2), "Hide everywhere")
+            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.AccessibleName' AND Hidden <> 0 AND StringID IS NULL AND Selected = 0"))
+            Press(s, s.Tool.tbHideHidden)
+            Assert.Equal(-1, Row(s, "Label1", "Text"))
+            Assert.DoesNotContain("AccessibleName", Rows(s).Select(Function(r) r.Split("|"c)(0).Substring(2)))
+            Assert.False(CurrentProject.ShowHiddenProperties)
+            s.Tool.Tabber.SelectedIndex = 0
+            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "Show hidden properties")
+            Assert.Equal("Welcome to the sample.", t.get_CellText(Row(s, "Label1", "Text"), 3))
+            Assert.Equal(Rows(s).Length, 21)
+            s.Check()
+        End Using
+    End Sub
 End Class
