@@ -187,4 +187,59 @@ Partial Public Class ControlsTests
             s.Check()
         End Using
     End Sub
+    <Fact>
+    Public Sub CurrentTextIsWrittenToTheDesignersDefaultLanguage()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            Type(s, Row(s, "Button1", "Text"), 3, "Say hi")
+            Assert.Equal({"Say hi", "Say hello"}, {3S, 4S}.Select(Function(c) s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), c)))
+            Assert.Equal("Say hi", Scalar("SELECT OriginalText FROM ControlsScanResults WHERE FullName = 'Button1.Text'"))
+            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3"))
+            VSHost.Shell.DocumentWindows.Single().Document.Save()
+            Assert.Equal("Say hi", Resx(Path.Combine(s.Folder, "VBApp", "Form1.resx"))("Button1.Text"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PropertyPointsAtAnotherStringIdAndItsOwnGoesWhenUnused()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            Dim t = s.Tool.stControls
+            s.Answer(Of frmSelectDifferentString)(Sub(f)
+                                                      f.lvStrings.Items.Cast(Of ListViewItem)().First(Function(i) CInt(i.Tag) = 3).Selected = True
+                                                      f.btOk.PerformClick()
+                                                  End Sub)
+            Choose(s, Sub() t.PerformItemClick(Row(s, "Label1", "Text"), 3, enumAreaType.AreaTextCell, 2), "Select a different string ID")
+            Assert.Equal({"3", "Welcome to the sample.", "Say hello"}, {2S, 3S, 4S}.Select(Function(c) t.get_CellText(Row(s, "Label1", "Text"), c)))
+            Assert.Equal(3, Scalar("SELECT StringID FROM Properties WHERE Name = 'Label1.Text'"))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralIds WHERE StringID = 2"))
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LanguageComboSwitchesTheDesignerAndAllNeutralReturnsIt()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            AddLanguage(s, 7)
+            Dim w = CurrentProject.Project.ProjectItems.Item("Form1.vb").Open(EnvDTE.Constants.vsViewKindDesigner)
+            w.Activate()
+            Dim Host = CType(w.Object, System.ComponentModel.Design.IDesignerHost), Combo = s.Tool.cboLangauges
+            Dim Language = System.ComponentModel.TypeDescriptor.GetProperties(Host.RootComponent)("Language")
+            Assert.True(Combo.Enabled)
+            Combo.SelectedItem = Combo.Items.Cast(Of MyCultureInfo)().Single(Function(c) c.CultureInfo.Name = "de")
+            s.WaitUntil(Function() Not Host.Loading AndAlso CType(Host.Container.Components("Button1"), Button).Text = "Say hello")
+            Assert.Equal("de", CType(Language.GetValue(Host.RootComponent), Globalization.CultureInfo).Name)
+            s.AnswerMessage("to the Multi-Language project?", DialogResult.Yes)
+            Language.SetValue(Host.RootComponent, New Globalization.CultureInfo("fr"))
+            s.WaitUntil(Function() Not Host.Loading)
+            Assert.Equal(12, Scalar("SELECT LanguageID FROM Languages WHERE LanguageID = 12"))
+            Assert.Equal("fr", CType(Combo.SelectedItem, MyCultureInfo).CultureInfo.Name)
+            Press(s, s.Tool.tbAllNeutral)
+            s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso Not Host.Loading)
+            Assert.Equal(Globalization.CultureInfo.InvariantCulture, Language.GetValue(Host.RootComponent))
+            s.Check()
+        End Using
+    End Sub
+
 End Class
