@@ -88,6 +88,15 @@ Partial Public Class ControlsTests
         Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
     End Function
 
+    ' Runs SQL with ? parameters on the project database.
+    Friend Shared Sub Execute(ByVal Sql As String, ByVal ParamArray Values() As Object)
+        Dim c As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = Sql}
+        For Each v In Values
+            c.Parameters.Append(c.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 255, v))
+        Next
+        c.Execute()
+    End Sub
+
     Private Shared Function Resx(ByVal File As String) As Dictionary(Of String, Object)
         Using r As New Resources.ResXResourceReader(File)
             Return r.Cast(Of DictionaryEntry)().ToDictionary(Function(e) CStr(e.Key), Function(e) e.Value)
@@ -136,8 +145,8 @@ Partial Public Class ControlsTests
         Using s = Session()
             s.OpenProject("VBApp")
             AddLanguage(s, 7)
-            For Id = 1 To 50
-                CurrentProject.Pdb.Execute("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (" & (1000 + Id) & ", 7, 'x')")
+            For Id = 1001 To 1050
+                Execute("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, 'x')", Id)
             Next
             s.AnswerMessage("limited to 50 translations", DialogResult.OK)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
@@ -238,6 +247,28 @@ Partial Public Class ControlsTests
             Press(s, s.Tool.tbAllNeutral)
             s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso Not Host.Loading)
             Assert.Equal(Globalization.CultureInfo.InvariantCulture, Language.GetValue(Host.RootComponent))
+            s.Check()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportThroughTheDesignersWritesTheTranslationsToTheFormsResx()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            AddLanguage(s, 7)
+            Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
+            VSHost.Shell.DocumentWindows.Single().Close(EnvDTE.vsSaveChanges.vsSaveChangesNo)
+            Assert.False(File.Exists(Path.Combine(s.Folder, "VBApp", "Form1.de.resx")))
+            s.Answer(Of frmExportToResX)(Sub(f)
+                                             f.chkNewFile.Checked = False
+                                             f.btOk.PerformClick()
+                                         End Sub)
+            Choose(s, Sub() Press(s, s.Tool.tbResources), "Export resources")
+            s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso s.Tool.tbMain.Enabled)
+            Dim German = Resx(Path.Combine(s.Folder, "VBApp", "Form1.de.resx"))
+            Assert.Equal("Hallo sagen", German("Button1.Text"))
+            Assert.False(German.ContainsKey("Label1.Text"))
+            Assert.Empty(VSHost.Shell.DocumentWindows)
             s.Check()
         End Using
     End Sub
