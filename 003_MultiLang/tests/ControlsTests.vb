@@ -273,4 +273,18 @@ Partial Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ReopenedProjectTakesItsTreeFromTheDatabaseWithoutTheDesigner()
+        Using s = Session()
+            s.OpenProject("VBApp")
+            Dim Scanned = Rows(s)
+            CurrentProject.SaveBoolAttribute("AlwaysRescanControls", False)
+            Dim FormResx = Path.Combine(s.Folder, "VBApp", "Form1.resx")
+            File.WriteAllText(FormResx, File.ReadAllText(FormResx).Replace("Say hello", "Changed"))
+            s.OpenProject("CSApp")
+            s.OpenProject("VBApp")
+            Assert.Equal(Scanned, Rows(s))
+        End Using
+    End Sub
+
 End Class
