@@ -12,6 +12,7 @@ Partial Public Class ControlsTests
                                     x.ShowCheckBoxesInControlsTab = True
                                     x.ShowDebugMessages = False
                                     x.LeaveDesignerWindowsOpen = False
+                                    x.SD_VBMlStringTemplate = x.VBMlStringTemplate
                                 End Sub)
     End Function
 
@@ -284,6 +285,21 @@ Partial Public Class ControlsTests
             s.OpenProject("CSApp")
             s.OpenProject("VBApp")
             Assert.Equal(Scanned, Rows(s))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmartDeviceFormsAreScannedFromInitializeComponent()
+        Using s = Session()
+            s.Dte.Solution.AddFromFile(Path.Combine(s.Folder, "DeviceApp", "DeviceApp.vbdproj"), False)
+            s.OpenProject("DeviceApp")
+            Assert.Equal({"0:System.Windows.Forms.Form||||", "1:Form1||||", "2:Button1.Text||2|Start|Start", "2:Label1.Text||1|Say ""Hi""|Say ""Hi""", "2:Text||3|Device Sample|Device Sample"}, Rows(s))
+            AddLanguage(s, 7)
+            CurrentProject.Dirty = False
+            Type(s, Row(s, "Form1", "Label1.Text"), 5, "Sag ""Hallo""")
+            Assert.Equal("Sag ""Hallo""", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 1 AND LanguageID = 7"))
+            Assert.True(CurrentProject.Dirty)
+            Assert.Empty(VSHost.Shell.DocumentWindows)
         End Using
     End Sub
 
