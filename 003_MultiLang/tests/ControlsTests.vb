@@ -84,19 +84,15 @@ Partial Public Class ControlsTests
         s.Check()
     End Sub
 
-    ' The first value of a query on the project database.
-    Friend Shared Function Scalar(ByVal Sql As String) As Object
-        Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
-    End Function
-
-    ' Runs SQL with ? parameters on the project database.
-    Friend Shared Sub Execute(ByVal Sql As String, ByVal ParamArray Values() As Object)
+    ' Runs SQL with ? parameters on the project database; gives the first value it returns.
+    Friend Shared Function Scalar(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
         Dim c As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = Sql}
         For Each v In Values
             c.Parameters.Append(c.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 255, v))
         Next
-        c.Execute()
-    End Sub
+        Dim r = c.Execute()
+        Return If(r.EOF OrElse r.Fields.Count = 0, Nothing, r.Fields(0).Value)
+    End Function
 
     Private Shared Function Resx(ByVal File As String) As Dictionary(Of String, Object)
         Using r As New Resources.ResXResourceReader(File)
@@ -116,9 +112,9 @@ Partial Public Class ControlsTests
                          Rows(s).Where(Function(r) Not r.StartsWith("3:") OrElse r.StartsWith("3:Text")).ToArray())
             Assert.Contains("3:AccessibleName||||", Rows(s))
             Assert.Equal(3, Scalar("SELECT COUNT(*) FROM GeneralIds"))
-            Assert.True(CBool(Scalar("SELECT Selected FROM Properties WHERE Component = 'Form1.vb' AND Name = 'CheckBox1.Text' AND StringID = 3")))
-            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 1033"))
-            Assert.Equal(9, Scalar("SELECT COUNT(*) FROM ControlsScanResults WHERE ShortName = 'Text' OR NodeType < 3"))
+            Assert.True(CBool(Scalar("SELECT Selected FROM Properties WHERE Component = ? AND Name = ? AND StringID = ?", "Form1.vb", "CheckBox1.Text", 3)))
+            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 3, 1033))
+            Assert.Equal(9, Scalar("SELECT COUNT(*) FROM ControlsScanResults WHERE ShortName = ? OR NodeType < 3", "Text"))
         End Using
     End Sub
 
@@ -129,7 +125,7 @@ Partial Public Class ControlsTests
             AddLanguage(s, 7)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
             Assert.Equal("Hallo sagen", s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), 5))
-            Assert.Equal("Hallo sagen", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 7"))
+            Assert.Equal("Hallo sagen", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 3, 7))
             Dim Designer = VSHost.Shell.DocumentWindows.Single()
             Dim Host = CType(Designer.Object, System.ComponentModel.Design.IDesignerHost)
             Dim Button = CType(Host.Container.Components("Button1"), Button)
@@ -147,12 +143,12 @@ Partial Public Class ControlsTests
             s.OpenProject("VBApp")
             AddLanguage(s, 7)
             For Id = 1001 To 1050
-                Execute("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, 'x')", Id)
+                Scalar("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", Id, 7, "x")
             Next
             s.AnswerMessage("limited to 50 translations", DialogResult.OK)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
             Assert.Equal("Say hello", s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), 5))
-            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralTexts WHERE StringID = 3 AND LanguageID = 7"))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 3, 7))
         End Using
     End Sub
 
@@ -165,14 +161,14 @@ Partial Public Class ControlsTests
             s.OpenProject("VBApp")
             Dim t = s.Tool.stControls, Label = Row(s, "Label1", "Text")
             t.PerformItemClick(Label, 0, enumAreaType.AreaCheckboxLine)
-            Assert.False(CBool(Scalar("SELECT Selected FROM Properties WHERE Name = 'Label1.Text'")))
-            Assert.Equal(enumNodeType.ntSimplePropertyDisabled, Scalar("SELECT NodeType FROM ControlsScanResults WHERE FullName = 'Label1.Text'"))
+            Assert.False(CBool(Scalar("SELECT Selected FROM Properties WHERE Name = ?", "Label1.Text")))
+            Assert.Equal(enumNodeType.ntSimplePropertyDisabled, Scalar("SELECT NodeType FROM ControlsScanResults WHERE FullName = ?", "Label1.Text"))
             Assert.Equal(enumNodeType.ntSimplePropertyDisabled, t.get_ItemData(Label))
             Assert.Contains("Text: Deselect everywhere", Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "Text"), 0, enumAreaType.AreaCheckboxLine, 2), "Deselect everywhere"))
-            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.Text' AND Selected <> 0"))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE ? AND Selected <> 0", "%.Text"))
             Assert.All(Enumerable.Range(0, t.ListCount).Where(Function(i) t.get_CellText(i, 0) = "Text"), Sub(i) Assert.Equal(enumNodeType.ntSimplePropertyDisabled, t.get_ItemData(i)))
             Choose(s, Sub() t.PerformItemClick(Label, 0, enumAreaType.AreaCheckboxLine, 2), "Select everywhere")
-            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.Text' AND Selected <> 0"))
+            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE ? AND Selected <> 0", "%.Text"))
             s.Check()
         End Using
     End Sub
@@ -183,9 +179,9 @@ Partial Public Class ControlsTests
             s.OpenProject("VBApp")
             Dim t = s.Tool.stControls
             t.PerformItemClick(Row(s, "Label1", "Text"), 0, enumAreaType.AreaHideShowColumn)
-            Assert.True(CBool(Scalar("SELECT Hidden FROM Properties WHERE Name = 'Label1.Text'")))
+            Assert.True(CBool(Scalar("SELECT Hidden FROM Properties WHERE Name = ?", "Label1.Text")))
             Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "AccessibleName"), 0, enumAreaType.AreaHideShowColumn, 2), "Hide everywhere")
-            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE '%.AccessibleName' AND Hidden <> 0 AND StringID IS NULL AND Selected = 0"))
+            Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE ? AND Hidden <> 0 AND StringID IS NULL AND Selected = ?", "%.AccessibleName", 0))
             Press(s, s.Tool.tbHideHidden)
             Assert.Equal(-1, Row(s, "Label1", "Text"))
             Assert.DoesNotContain("AccessibleName", Rows(s).Select(Function(r) r.Split("|"c)(0).Substring(2)))
@@ -203,8 +199,8 @@ Partial Public Class ControlsTests
             s.OpenProject("VBApp")
             Type(s, Row(s, "Button1", "Text"), 3, "Say hi")
             Assert.Equal({"Say hi", "Say hello"}, {3S, 4S}.Select(Function(c) s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), c)))
-            Assert.Equal("Say hi", Scalar("SELECT OriginalText FROM ControlsScanResults WHERE FullName = 'Button1.Text'"))
-            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 3"))
+            Assert.Equal("Say hi", Scalar("SELECT OriginalText FROM ControlsScanResults WHERE FullName = ?", "Button1.Text"))
+            Assert.Equal("Say hello", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ?", 3))
             VSHost.Shell.DocumentWindows.Single().Document.Save()
             Assert.Equal("Say hi", Resx(Path.Combine(s.Folder, "VBApp", "Form1.resx"))("Button1.Text"))
         End Using
@@ -221,8 +217,8 @@ Partial Public Class ControlsTests
                                                   End Sub)
             Choose(s, Sub() t.PerformItemClick(Row(s, "Label1", "Text"), 3, enumAreaType.AreaTextCell, 2), "Select a different string ID")
             Assert.Equal({"3", "Welcome to the sample.", "Say hello"}, {2S, 3S, 4S}.Select(Function(c) t.get_CellText(Row(s, "Label1", "Text"), c)))
-            Assert.Equal(3, Scalar("SELECT StringID FROM Properties WHERE Name = 'Label1.Text'"))
-            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralIds WHERE StringID = 2"))
+            Assert.Equal(3, Scalar("SELECT StringID FROM Properties WHERE Name = ?", "Label1.Text"))
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM GeneralIds WHERE StringID = ?", 2))
             s.Check()
         End Using
     End Sub
@@ -243,7 +239,7 @@ Partial Public Class ControlsTests
             s.AnswerMessage("to the Multi-Language project?", DialogResult.Yes)
             Language.SetValue(Host.RootComponent, New Globalization.CultureInfo("fr"))
             s.WaitUntil(Function() Not Host.Loading)
-            Assert.Equal(12, Scalar("SELECT LanguageID FROM Languages WHERE LanguageID = 12"))
+            Assert.Equal(12, Scalar("SELECT LanguageID FROM Languages WHERE LanguageID = ?", 12))
             Assert.Equal("fr", CType(Combo.SelectedItem, MyCultureInfo).CultureInfo.Name)
             Press(s, s.Tool.tbAllNeutral)
             s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso Not Host.Loading)
@@ -297,7 +293,7 @@ Partial Public Class ControlsTests
             AddLanguage(s, 7)
             CurrentProject.Dirty = False
             Type(s, Row(s, "Form1", "Label1.Text"), 5, "Sag ""Hallo""")
-            Assert.Equal("Sag ""Hallo""", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = 1 AND LanguageID = 7"))
+            Assert.Equal("Sag ""Hallo""", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 1, 7))
             Assert.True(CurrentProject.Dirty)
             Assert.Empty(VSHost.Shell.DocumentWindows)
         End Using
