@@ -91,7 +91,7 @@ Partial Public Class ControlsTests
             c.Parameters.Append(c.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 255, v))
         Next
         Dim r = c.Execute()
-        Return If(r.EOF OrElse r.Fields.Count = 0, Nothing, r.Fields(0).Value)
+        Return If(r.EOF, Nothing, r.Fields(0).Value)
     End Function
 
     Private Shared Function Resx(ByVal File As String) As Dictionary(Of String, Object)
