@@ -17,6 +17,7 @@ Friend NotInheritable Class AddInSession
     Public ReadOnly Unanswered As New List(Of String)
     Private ReadOnly Answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private WithEvents Watch As New Timer With {.Interval = 50}
+    Private ReadOnly Replied As New HashSet(Of Form)
     Private Custom As Array = New Object() {}
 
     Public Sub New(Optional ByVal Settings As Action(Of clsAddInSettings) = Nothing)
@@ -76,12 +77,15 @@ Friend NotInheritable Class AddInSession
 
     Private Sub Watch_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Watch.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If Not f.Modal OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None Then Continue For
+            If Not f.Modal OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None OrElse Replied.Contains(f) Then Continue For
             Dim i As Integer = Answers.FindIndex(Function(a) a.Key(f))
             If i >= 0 Then
                 Dim Reply As Action(Of Form) = Answers(i).Value
                 Answers.RemoveAt(i)
-                Reply(f)
+                ' Replied outside this tick: Mono fires no timer again inside its own tick, so a
+                ' dialog that the reply opens could not be answered, and its owner stays open meanwhile.
+                Replied.Add(f)
+                f.BeginInvoke(Reply, f)
             Else
                 Unanswered.Add(f.Text & ": " & If(MessageText(f), If(TypeOf f Is frmError, f.Controls(0).Text, f.GetType().Name)))
                 f.DialogResult = DialogResult.Cancel

@@ -1,0 +1,129 @@
+Imports System.Reflection
+
+' Languages, resources export/compare/import, copy and the build prompt (jobs.md F4, G1-G3, H1-H4).
+Public Class LanguageTests
+
+    ''' <summary>Clicks a toolbar button of the tool window as the mouse does.</summary>
+    Private Shared Sub Toolbar(ByVal s As AddInSession, ByVal b As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(b)})
+    End Sub
+
+    ''' <summary>Runs Trigger, which pops up a context menu, and clicks the menu's item with the given key.</summary>
+    Private Shared Sub Menu(ByVal s As AddInSession, ByVal Key As String, ByVal Trigger As Action)
+        Dim Item As ImageMenuItem = Nothing
+        ' The menu is taken empty as it pops up, so Show returns at once, and its item is clicked then.
+        Dim Popup As EventHandler = Sub(o, e)
+                                        Item = s.Tool.ContextMenu.MenuItems.Cast(Of ImageMenuItem)().FirstOrDefault(Function(i) i.Key = Key)
+                                        s.Tool.ContextMenu.MenuItems.Clear()
+                                    End Sub
+        Dim Changed As EventHandler = Sub(o, e) AddHandler s.Tool.ContextMenu.Popup, Popup
+        AddHandler s.Tool.ContextMenuChanged, Changed
+        Trigger()
+        RemoveHandler s.Tool.ContextMenuChanged, Changed
+        Assert.True(Item IsNot Nothing, Key & " is not in the menu")
+        Item.PerformClick()
+    End Sub
+
+    ''' <summary>Right-clicks a grid cell and clicks the context-menu item with the given key.</summary>
+    Private Shared Sub Menu(ByVal s As AddInSession, ByVal Tree As AxSftTree.AxSftTree, ByVal Index As Integer, ByVal Col As Short, ByVal Key As String)
+        Menu(s, Key, Sub() Tree.PerformItemClick(Index, Col, enumAreaType.AreaTextCell, 2))
+    End Sub
+
+    ''' <summary>Types Text into a language cell of the controls grid as the user does.</summary>
+    Private Shared Sub Translate(ByVal s As AddInSession, ByVal Index As Integer, ByVal Col As Short, ByVal Text As String)
+        s.Tool.stControls.PerformItemClick(Index, Col, enumAreaType.AreaTextCell, 1)
+        s.WaitUntil(Function() s.Tool.stControls.EditText IsNot Nothing)
+        s.Tool.stControls.EditText = Text
+        s.Tool.stControls.EndEdit(True)
+        Idle(s)
+    End Sub
+
+    ''' <summary>Waits until the add-in's action queue is done.</summary>
+    Private Shared Sub Idle(ByVal s As AddInSession)
+        s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled, 60)
+    End Sub
+
+    Private Shared Sub AddGerman(ByVal s As AddInSession)
+        s.Answer(Of frmAddLanguage)(Sub(f)
+                                        f.LangList.SelectedLcId = 7
+                                        f.btOk.PerformClick()
+                                    End Sub)
+        Toolbar(s, s.Tool.tbAddLanguage)
+    End Sub
+
+    ''' <summary>Opens VBApp with English as its original language.</summary>
+    Private Shared Function Open() As AddInSession
+        Dim s As New AddInSession
+        s.Answer(Of frmOriginalLanguage)(Sub(f)
+                                             f.LangList.SelectedLcId = 1033
+                                             f.btOk.PerformClick()
+                                         End Sub)
+        s.OpenProject("VBApp")
+        Return s
+    End Function
+
+    Private Shared Function Rows(ByVal Sql As String, Optional ByVal n As Integer = 1) As List(Of String)
+        Dim r As New List(Of String)
+        Dim rs As ADODB.Recordset = CurrentProject.Pdb.Execute(Sql)
+        Do Until rs.EOF
+            r.Add(String.Join("|", Enumerable.Range(0, n).Select(Function(i) CStr(rs.Fields(i).Value & ""))))
+            rs.MoveNext()
+        Loop
+        Return r
+    End Function
+
+    Private Shared Sub Dump(ByVal s As AddInSession)
+        Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM Languages", 2)))
+        Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM GeneralTexts", 3)))
+        For i As Integer = 0 To s.Tool.stControls.ListCount - 1
+            Console.WriteLine(String.Join(" | ", Enumerable.Range(0, s.Tool.stControls.Columns).Select(Function(c) s.Tool.stControls.get_CellText(i, c))))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AddLanguageWithItsParentFromCurrentTexts()
+        Using s As AddInSession = Open()
+            s.Answer(Of frmAddLanguage)(Sub(f)
+                                            f.LangList.SelectedLcId = 2055
+                                            f.rbInitCurrent.Checked = True
+                                            f.btOk.PerformClick()
+                                        End Sub)
+            s.Answer(Of frmAddParentCulture)(Sub(f) f.DialogResult = DialogResult.OK)
+            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Check()
+            Assert.Equal({"7", "1033", "2055"}, Rows("SELECT LanguageID FROM Languages ORDER BY LanguageID").ToArray())
+            Assert.Equal(Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 1033 ORDER BY StringID", 2), Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 2055 ORDER BY StringID", 2))
+            Assert.Equal("Say hello", s.Tool.stControls.get_CellText(10, 6))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesResourcesThroughTheDesignerAndRemovingTheLanguageDeletesThem()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            Translate(s, 10, 5, "Hallo")
+            CurrentProject.Dirty = True
+            s.Answer(Of frmExportToResX)(Sub(f) f.btOk.PerformClick())
+            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Idle(s)
+            s.Check()
+            Assert.False(CurrentProject.Dirty)
+            Dim Dir As String = IO.Path.Combine(s.Folder, "VBApp")
+            Using r As New Resources.ResXResourceSet(IO.Path.Combine(Dir, "Form1.de.resx"))
+                Assert.Equal("Hallo", r.GetString("Button1.Text"))
+            End Using
+            Dim Project As String = IO.File.ReadAllText(IO.Path.Combine(Dir, "VBApp.vbproj"))
+            Assert.Contains("<File RelPath=""MultiLang.ResX"" BuildAction=""EmbeddedResource"" />", Project)
+            Assert.Contains("<File RelPath=""MultiLang.de.ResX"" BuildAction=""EmbeddedResource"" />", Project)
+            s.Answer(Of frmRemoveLanguage)(Sub(f) f.DialogResult = DialogResult.Yes)
+            Menu(s, s.Tool.stControls, 10, 5, "RemoveLanguage")
+            s.Check()
+            Assert.Equal({"1033"}, Rows("SELECT LanguageID FROM Languages").ToArray())
+            Assert.Empty(Rows("SELECT * FROM GeneralTexts WHERE LanguageID = 7"))
+            Assert.Equal(5, s.Tool.stControls.Columns)
+            Assert.DoesNotContain(".de.", IO.File.ReadAllText(IO.Path.Combine(Dir, "VBApp.vbproj")))
+            Assert.False(IO.File.Exists(IO.Path.Combine(Dir, "Form1.de.resx")))
+        End Using
+    End Sub
+
+End Class
