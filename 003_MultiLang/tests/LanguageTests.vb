@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Reflection
 
 ' Languages, resources export/compare/import, copy and the build prompt (jobs.md F4, G1-G3, H1-H4).
@@ -26,6 +27,9 @@ Public Class LanguageTests
 
     ''' <summary>Right-clicks a grid cell and clicks the context-menu item with the given key.</summary>
     Private Shared Sub Menu(ByVal s As AddInSession, ByVal Tree As AxSftTree.AxSftTree, ByVal Index As Integer, ByVal Col As Short, ByVal Key As String)
+        ' The press comes before the click, as with the mouse.
+        Dim Press As [Delegate] = GetType(AxSftTree.SftTreeBase).GetField("MouseDownEventEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Tree)
+        Press.DynamicInvoke(Tree, New AxSftTree._DSftTreeEvents_MouseDownEvent)
         Menu(s, Key, Sub() Tree.PerformItemClick(Index, Col, enumAreaType.AreaTextCell, 2))
     End Sub
 
@@ -123,6 +127,40 @@ Public Class LanguageTests
             Assert.Equal(5, s.Tool.stControls.Columns)
             Assert.DoesNotContain(".de.", IO.File.ReadAllText(IO.Path.Combine(Dir, "VBApp.vbproj")))
             Assert.False(IO.File.Exists(IO.Path.Combine(Dir, "Form1.de.resx")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangeLanguageIdentificationAndColumnFont()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            Translate(s, 10, 5, "Hallo")
+            s.Answer(Of frmChangeLanguage)(Sub(f)
+                                               f.LangList.SelectedLcId = 1036
+                                               f.btOk.PerformClick()
+                                           End Sub)
+            Menu(s, s.Tool.stControls, 10, 5, "ChangeLanguage")
+            s.Check()
+            Assert.Equal({"1033", "1036"}, Rows("SELECT LanguageID FROM Languages ORDER BY LanguageID").ToArray())
+            Assert.Equal({"3|Hallo"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 1036", 2).ToArray())
+            Assert.Equal(1036, CurrentProject.Languages.GetByControlsColumn(5).CultureInfo.LCID)
+            Dim Face As String = Nothing
+            s.Answer(Of frmSelectFont)(Sub(f)
+                                           Assert.Equal("Hallo", f.lblSample.Text)
+                                           f.cboFace.SelectedIndex = f.cboFace.Items.Count - 1
+                                           Face = f.cboFace.SelectedItem
+                                           f.nudSize.Value = 12
+                                           f.btOk.PerformClick()
+                                       End Sub)
+            Menu(s, s.Tool.stControls, 10, 5, "SetFont_Controls")
+            s.Check()
+            Dim Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Solritec\LanguageFonts", True)
+            Assert.Equal({Face, "12"}, {CStr(Key.GetValue("1036")), CStr(Key.GetValue("1036size"))})
+            Key.DeleteValue("1036") : Key.DeleteValue("1036size")
+            Dim French As MyCultureInfo = CurrentProject.Languages.GetByLCID(1036)
+            For Each Font As Font In {CType(s.Tool.stControls.get_CellFont(10, French.ControlsColumn), AxSftTree.OleFont).Font, CType(s.Tool.stSource.get_CellFont(0, French.SourceColumn), AxSftTree.OleFont).Font}
+                Assert.Equal({Face, "12"}, {Font.Name, CStr(Font.Size)})
+            Next
         End Using
     End Sub
 
