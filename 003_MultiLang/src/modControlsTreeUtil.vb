@@ -6,7 +6,7 @@ Module modControlsTreeUtil
     Public stControlsGlobal As AxSftTree.AxSftTree
 
     ''' <summary>
-    ''' Scans the rows that FindItemData matches for item data 0. Returns the first whose
+    ''' Scans the rows that FindItemData matches for the root component's item data. Returns the first whose
     ''' ComponentName equals CompName, compared case-sensitively. Gives -1 for an empty tree or no
     ''' match.
     ''' </summary>
@@ -19,7 +19,7 @@ Module modControlsTreeUtil
                 CompIndex = 0
             End If
             Do While CompIndex <> -1
-                CompIndex = .FindItemData(CompIndex, 0)
+                CompIndex = .FindItemData(CompIndex, enumNodeType.ntRootComponent)
                 If CompIndex <> -1 Then
                     ValueNode = ControlsInfoArray.GetForIndex(CompIndex)
                     If StrComp(ValueNode.ComponentName, CompName) = 0 Then Exit Do

@@ -76,6 +76,15 @@ Public Class LanguageTests
         Return r
     End Function
 
+    ''' <summary>Stores German texts under unused IDs until the project holds Count translations.</summary>
+    Private Shared Sub FillTranslations(ByVal Count As Integer)
+        For i As Integer = CInt(Rows("SELECT COUNT(*) FROM GeneralTexts WHERE LanguageID <> 1033")(0)) + 1 To Count
+            Dim cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = "INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, 7, 'x')"}
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, 1000 + i))
+            cmd.Execute()
+        Next
+    End Sub
+
     Private Shared Sub Dump(ByVal s As AddInSession)
         Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM Languages", 2)))
         Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM GeneralTexts", 3)))
@@ -161,6 +170,34 @@ Public Class LanguageTests
             For Each Font As Font In {CType(s.Tool.stControls.get_CellFont(10, French.ControlsColumn), AxSftTree.OleFont).Font, CType(s.Tool.stSource.get_CellFont(0, French.SourceColumn), AxSftTree.OleFont).Font}
                 Assert.Equal({Face, "12"}, {Font.Name, CStr(Font.Size)})
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewFileExportUpToTheUnlicensedLimit()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            Translate(s, 10, 5, "Hallo")
+            FillTranslations(50)
+            s.Answer(Of frmExportToResX)(Sub(f)
+                                             f.chkNewFile.Checked = True
+                                             f.btOk.PerformClick()
+                                         End Sub)
+            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Idle(s)
+            s.Check()
+            Dim Dir As String = IO.Path.Combine(s.Folder, "VBApp")
+            For Each f As String() In {({"Form1.de.resx", "Button1.Text", "Hallo"}), ({"MultiLang.de.ResX", "3", "Hallo"}), ({"MultiLang.ResX", "3", "Say hello"})}
+                Using r As New Resources.ResXResourceSet(IO.Path.Combine(Dir, f(0)))
+                    Assert.Equal(f(2), r.GetString(f(1)))
+                End Using
+            Next
+            IO.File.Delete(IO.Path.Combine(Dir, "MultiLang.ResX"))
+            FillTranslations(51)
+            s.AnswerMessage("Unlicensed version is limited to 50 translations.", DialogResult.OK)
+            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            s.Check()
+            Assert.False(IO.File.Exists(IO.Path.Combine(Dir, "MultiLang.ResX")))
         End Using
     End Sub
 
