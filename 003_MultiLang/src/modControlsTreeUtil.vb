@@ -6,7 +6,8 @@ Module modControlsTreeUtil
     Public stControlsGlobal As AxSftTree.AxSftTree
 
     ''' <summary>
-    ''' Scans the rows that FindItemData matches for the root component's item data. Returns the first whose
+    ''' Scans the rows that FindItemData matches for the root component's item data, below the type
+    ''' nodes that carry it too (level 0). Returns the first whose
     ''' ComponentName equals CompName, compared case-sensitively. Gives -1 for an empty tree or no
     ''' match.
     ''' </summary>
@@ -22,7 +23,7 @@ Module modControlsTreeUtil
                 CompIndex = .FindItemData(CompIndex, enumNodeType.ntRootComponent)
                 If CompIndex <> -1 Then
                     ValueNode = ControlsInfoArray.GetForIndex(CompIndex)
-                    If StrComp(ValueNode.ComponentName, CompName) = 0 Then Exit Do
+                    If .ItemLevel(CompIndex) = 1 AndAlso StrComp(ValueNode.ComponentName, CompName) = 0 Then Exit Do
                     CompIndex = CompIndex + 1
                     ' Moving past the last row ends the scan instead of searching beyond the list.
                     If CompIndex >= .ListCount Then CompIndex = -1

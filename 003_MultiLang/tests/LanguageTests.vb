@@ -200,5 +200,52 @@ Public Class LanguageTests
             Assert.False(IO.File.Exists(IO.Path.Combine(Dir, "MultiLang.ResX")))
         End Using
     End Sub
+    ''' <summary>German "Hallo" for Button1.Text in the database and, edited outside, "Okay-DE" in the exported Form1.de.resx.</summary>
+    Private Shared Function OpenWithEditedResx() As AddInSession
+        Dim s As AddInSession = Open()
+        AddGerman(s)
+        Translate(s, 10, 5, "Hallo")
+        s.Answer(Of frmExportToResX)(Sub(f) f.btOk.PerformClick())
+        Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+        Idle(s)
+        Dim File As String = IO.Path.Combine(s.Folder, "VBApp", "Form1.de.resx")
+        IO.File.WriteAllText(File, IO.File.ReadAllText(File).Replace(">Hallo<", ">Okay-DE<"))
+        Return s
+    End Function
+
+    ''' <summary>The tooltip the grid shows over a cell.</summary>
+    Private Shared Function Tip(ByVal Tree As AxSftTree.AxSftTree, ByVal Index As Integer, ByVal Col As Short) As String
+        Dim e As New AxSftTree._DSftTreeEvents_ToolTipCellEvent With {.itemIndex = Index, .colNum = Col, .text = ""}
+        CType(GetType(AxSftTree.SftTreeBase).GetField("ToolTipCellEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Tree), [Delegate]).DynamicInvoke(Tree, e)
+        Return e.text
+    End Function
+
+    <Fact>
+    Public Sub CompareShowsTheResourceValuesAndCopiesOneFromThem()
+        Using s As AddInSession = OpenWithEditedResx()
+            Menu(s, "CompareResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Idle(s)
+            s.Check()
+            Assert.Equal("DB:Hallo" & vbCrLf & "ResX:Okay-DE", Tip(s.Tool.stControls, 10, 5))
+            Assert.Contains(">Okay-DE<", IO.File.ReadAllText(IO.Path.Combine(s.Folder, "VBApp", "Form1.de.resx")))
+            Assert.Equal({"3|Hallo"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7", 2).ToArray())
+            Menu(s, s.Tool.stControls, 10, 5, "CopyFromResource_Controls")
+            Idle(s)
+            s.Check()
+            Assert.Equal({"3|Okay-DE"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7", 2).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportStoresTheDifferingResourceValues()
+        Using s As AddInSession = OpenWithEditedResx()
+            s.Answer(Of frmImportFromResX)(Sub(f) f.btOk.PerformClick())
+            Menu(s, "ImportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Idle(s)
+            s.Check()
+            Assert.Equal({"3|Okay-DE"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7", 2).ToArray())
+            Assert.Equal("Okay-DE", s.Tool.stControls.get_CellText(10, 5))
+        End Using
+    End Sub
 
 End Class
