@@ -247,5 +247,24 @@ Public Class LanguageTests
             Assert.Equal("Okay-DE", s.Tool.stControls.get_CellText(10, 5))
         End Using
     End Sub
+    <Fact>
+    Public Sub BuildWithUnsavedTranslationsOffersTheExport()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            CurrentProject.Dirty = True
+            s.AnswerMessage("Do you want to save these to resources before building?", DialogResult.No)
+            Assert.True(s.Dte.Build())
+            s.Check()
+            s.AnswerMessage("Do you want to save these to resources before building?", DialogResult.Yes)
+            s.Answer(Of frmExportToResX)(Sub(f) f.btOk.PerformClick())
+            Assert.False(s.Dte.Build())
+            Idle(s)
+            s.Check()
+            Assert.False(CurrentProject.Dirty)
+            Assert.True(IO.File.Exists(IO.Path.Combine(s.Folder, "VBApp", "MultiLang.ResX")))
+            Assert.True(s.Dte.Build())
+            s.Check()
+        End Using
+    End Sub
 
 End Class
