@@ -85,14 +85,6 @@ Public Class LanguageTests
         Next
     End Sub
 
-    Private Shared Sub Dump(ByVal s As AddInSession)
-        Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM Languages", 2)))
-        Console.WriteLine(String.Join(vbLf, Rows("SELECT * FROM GeneralTexts", 3)))
-        For i As Integer = 0 To s.Tool.stControls.ListCount - 1
-            Console.WriteLine(String.Join(" | ", Enumerable.Range(0, s.Tool.stControls.Columns).Select(Function(c) s.Tool.stControls.get_CellText(i, c))))
-        Next
-    End Sub
-
     <Fact>
     Public Sub AddLanguageWithItsParentFromCurrentTexts()
         Using s As AddInSession = Open()
@@ -264,6 +256,50 @@ Public Class LanguageTests
             Assert.True(IO.File.Exists(IO.Path.Combine(s.Folder, "VBApp", "MultiLang.ResX")))
             Assert.True(s.Dte.Build())
             s.Check()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub QuickCopyFromAndToTheCurrentText()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            Menu(s, s.Tool.stControls, 10, 5, "CopyFromCurrent_Controls")
+            Idle(s)
+            s.Check()
+            Assert.Equal({"3|Say hello"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7", 2).ToArray())
+            Translate(s, 10, 5, "Hallo")
+            Menu(s, s.Tool.stControls, 10, 5, "CopyToCurrent_Controls")
+            Idle(s)
+            s.Check()
+            Assert.Equal("Hallo", s.Tool.stControls.get_CellText(10, 3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedCopyOverTheCompleteProject()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            s.Answer(Of frmCopy)(Sub(f)
+                                     Assert.True(f.rbFromCurrent.Checked AndAlso f.rbToSelected.Checked)
+                                     f.rbScopeProject.Checked = True
+                                     f.rbBoth.Checked = True
+                                     f.btCopy.PerformClick()
+                                 End Sub)
+            Menu(s, s.Tool.stControls, 10, 5, "CopyTexts_Controls")
+            Idle(s)
+            s.Check()
+            Assert.Equal(Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 1033 ORDER BY StringID", 2), Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7 ORDER BY StringID", 2))
+            Dim Shown As String = Nothing
+            s.Answer(Of frmCopy)(Sub(f)
+                                     f.rbFromResources.Checked = True
+                                     f.btCopy.PerformClick()
+                                 End Sub)
+            s.Answer(Of frmError)(Sub(f)
+                                      Shown = f.Controls(0).Text
+                                      f.DialogResult = DialogResult.Cancel
+                                  End Sub)
+            Toolbar(s, s.Tool.tbCopy)
+            s.Check()
+            Assert.Contains("Oops! Copy from resources not yet implemented", Shown)
         End Using
     End Sub
 
