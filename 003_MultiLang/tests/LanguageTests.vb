@@ -103,6 +103,32 @@ Public Class LanguageTests
     End Sub
 
     <Fact>
+    Public Sub AddLanguageCopiedFromAnotherOnceOnly()
+        Using s As AddInSession = Open()
+            AddGerman(s)
+            Translate(s, 10, 5, "Hallo")
+            s.Answer(Of frmAddLanguage)(Sub(f)
+                                            f.LangList.SelectedLcId = 3079
+                                            f.rbInitLang.Checked = True
+                                            f.cboCopyFrom.SelectedItem = CurrentProject.Languages.GetByLCID(7)
+                                            f.btOk.PerformClick()
+                                        End Sub)
+            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Check()
+            Assert.Equal({"3|Hallo"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 3079", 2).ToArray())
+            s.Answer(Of frmAddLanguage)(Sub(f)
+                                            f.LangList.SelectedLcId = 7
+                                            f.btOk.PerformClick()
+                                            f.btCancel.PerformClick()
+                                        End Sub)
+            s.AnswerMessage("has already been added to the project.", DialogResult.OK)
+            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Check()
+            Assert.Equal({"7", "1033", "3079"}, Rows("SELECT LanguageID FROM Languages ORDER BY LanguageID").ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWritesResourcesThroughTheDesignerAndRemovingTheLanguageDeletesThem()
         Using s As AddInSession = Open()
             AddGerman(s)
