@@ -6,8 +6,7 @@ Module modControlsTreeUtil
     Public stControlsGlobal As AxSftTree.AxSftTree
 
     ''' <summary>
-    ''' Scans the rows that FindItemData matches for the root component's item data, below the type
-    ''' nodes that carry it too (level 0). Returns the first whose
+    ''' Scans the rows that FindItemData matches for item data 0. Returns the first whose
     ''' ComponentName equals CompName, compared case-sensitively. Gives -1 for an empty tree or no
     ''' match.
     ''' </summary>
@@ -20,10 +19,10 @@ Module modControlsTreeUtil
                 CompIndex = 0
             End If
             Do While CompIndex <> -1
-                CompIndex = .FindItemData(CompIndex, enumNodeType.ntRootComponent)
+                CompIndex = .FindItemData(CompIndex, 0)
                 If CompIndex <> -1 Then
                     ValueNode = ControlsInfoArray.GetForIndex(CompIndex)
-                    If .ItemLevel(CompIndex) = 1 AndAlso StrComp(ValueNode.ComponentName, CompName) = 0 Then Exit Do
+                    If StrComp(ValueNode.ComponentName, CompName) = 0 Then Exit Do
                     CompIndex = CompIndex + 1
                     ' Moving past the last row ends the scan instead of searching beyond the list.
                     If CompIndex >= .ListCount Then CompIndex = -1

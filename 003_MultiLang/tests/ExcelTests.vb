@@ -10,32 +10,21 @@ Public Class ExcelTests
 
     ''' <summary>
     ''' Clicks the toolbar's Excel button and goes through the wizard to Start and Finish, with
-    ''' Languages run on the language step. The dialog stays answered while the wizard runs, so
-    ''' message boxes it shows meanwhile get their answers. Returns the progress text.
+    ''' Languages run on the language step. Returns the progress text.
     ''' </summary>
     Private Shared Function RunWizard(ByVal s As AddInSession, ByVal Import As Boolean, ByVal Xls As String, Optional ByVal Languages As Action(Of frmExcel) = Nothing) As String
-        Dim Done As Boolean, Progress As String = Nothing
-        Dim Keep As Action(Of frmExcel) = Nothing
-        Keep = Sub(f) If Not Done Then s.Answer(Keep)
+        Dim Progress As String = Nothing
         s.Answer(Of frmExcel)(Sub(f)
-                                 s.Answer(Keep)
-                                 f.BeginInvoke(New MethodInvoker(
-                                     Sub()
-                                         Try
-                                             If Import Then f.optImport.Checked = True Else f.optExport.Checked = True
-                                             f.btNext.PerformClick()
-                                             f.txtFilename.Text = Xls
-                                             f.btNext.PerformClick()
-                                             f.btNext.PerformClick()
-                                             If Languages IsNot Nothing Then Languages(f)
-                                             f.btNext.PerformClick()
-                                             f.btStart.PerformClick()
-                                             Progress = f.spProgress.Text
-                                             f.btFinish.PerformClick()
-                                         Finally
-                                             Done = True
-                                         End Try
-                                     End Sub))
+                                 If Import Then f.optImport.Checked = True Else f.optExport.Checked = True
+                                 f.btNext.PerformClick()
+                                 f.txtFilename.Text = Xls
+                                 f.btNext.PerformClick()
+                                 f.btNext.PerformClick()
+                                 If Languages IsNot Nothing Then Languages(f)
+                                 f.btNext.PerformClick()
+                                 f.btStart.PerformClick()
+                                 Progress = f.spProgress.Text
+                                 f.btFinish.PerformClick()
                              End Sub)
         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(s.Tool.tbExcel)})
         s.Check()
