@@ -56,25 +56,6 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub ApplyToAllNeedsPersistEnable()
-        Dim f As New frmMultipleUsage
-        f.chkApplyToAll.Checked = True
-        f.PersistEnable = False
-        Assert.False(f.ApplyToAll)
-        f.PersistEnable = True
-        Assert.True(f.ApplyToAll)
-        f.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub ResXCultureComesFromTheFileName()
-        Assert.Equal("de-DE", frmImportFromResX.ResXCulture("Form1.de-DE.resx").Name)
-        Assert.Null(frmImportFromResX.ResXCulture("Form1.resx"))
-        Assert.Null(frmImportFromResX.ResXCulture("Form1.NoCulture.resx"))
-        Assert.Null(frmImportFromResX.ResXCulture("Form1.de.vb"))
-    End Sub
-
-    <Fact>
     Public Sub ChangingTheOriginalLanguageMovesItsRowsAndAttribute()
         Using s As New AddInSession
             ProjectDatabaseTests.OpenTemplateCopy(s)

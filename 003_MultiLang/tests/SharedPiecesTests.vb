@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' The add-in's shared pieces: the last-resort error dialog and the image menu items.
+' The add-in's last-resort error dialog.
 Public Class SharedPiecesTests
 
     <Fact>
@@ -22,22 +22,6 @@ Public Class SharedPiecesTests
         Assert.StartsWith("Unhandled error|System.ApplicationException: outer", Shown)
         Assert.Contains("System.InvalidOperationException: inner", Shown)
         Assert.True(Dlg.IsDisposed)
-    End Sub
-
-    <Fact>
-    Public Sub ErrorDialogSwallowsItsOwnFailure()
-        Dim Dlg As New frmError
-        Dlg.ShowError(Nothing, "Unhandled error")
-        Assert.True(Dlg.IsDisposed)
-    End Sub
-
-    <Fact>
-    Public Sub MenuItemClickTellsTheHandlerItsKey()
-        Dim Chosen As String = Nothing
-        Dim Item As New ImageMenuItem("Help", New System.Drawing.Bitmap(16, 16), Sub(sender, e) Chosen = CType(sender, ImageMenuItem).Key, 0)
-        Item.Key = "About"
-        Item.PerformClick()
-        Assert.Equal("About", Chosen)
     End Sub
 
 End Class

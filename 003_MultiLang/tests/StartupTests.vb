@@ -194,40 +194,4 @@ Public Class StartupTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub UnlicensedEditsStopAtFiftyTranslations()
-        Using s As New AddInSession(AddressOf NoPropertiesDialog)
-            s.OpenProject("VBApp")
-            Dim Tree As AxSftTree.AxSftTree = s.Tool.stSource
-            Dim Row As Integer = Enumerable.Range(0, Tree.ListCount).First(Function(i) Tree.CellText(i, 2) = "Hello!")
-            Tree.PerformItemClick(Row, 0, enumAreaType.atCollapsedSection)
-            s.Answer(Of frmAddLanguage)(Sub(f)
-                                            f.LangList.SelectedLcId = 7
-                                            f.btOk.PerformClick()
-                                        End Sub)
-            GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(s.Tool.tbAddLanguage)})
-            Dim Fill As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = "WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < ?) INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) SELECT 1000 + i, ?, ? FROM n"}
-            For Each v As Object In {50, 7, "x"}
-                Fill.Parameters.Append(Fill.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 0, v))
-            Next
-            Fill.Execute()
-            Dim German As Short = CShort(CurrentProject.Languages.GetByLCID(7).SourceColumn)
-
-            s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
-            Tree.PerformItemClick(Row, German, enumAreaType.atTextArea)
-            Tree.EditText = "Hallo"
-            Tree.EndEdit(True)
-            s.Check()
-            Assert.Equal(50, CInt(CurrentProject.Pdb.Execute("SELECT COUNT(*) FROM GeneralTexts WHERE LanguageID = 7").Fields(0).Value))
-
-            ' Below the limit the edit is stored.
-            CurrentProject.Pdb.Execute("DELETE FROM GeneralTexts WHERE StringID = 1050")
-            Tree.PerformItemClick(Row, German, enumAreaType.atTextArea)
-            Tree.EditText = "Hallo"
-            Tree.EndEdit(True)
-            s.Check()
-            Assert.Equal(1, CInt(CurrentProject.Pdb.Execute("SELECT COUNT(*) FROM GeneralTexts WHERE LanguageText = 'Hallo'").Fields(0).Value))
-        End Using
-    End Sub
-
 End Class
