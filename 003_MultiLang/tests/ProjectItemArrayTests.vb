@@ -32,7 +32,7 @@ Public Class ProjectItemArrayTests
 
     <Fact>
     Public Sub DescendsIntoFoldersWithoutListingThem()
-        Assert.Equal({"CppApp.cpp", "stdafx.cpp", "CppApp.h", "stdafx.h"}, Names(New clsProjectItemArray(OpenProject("CppApp"))))
+        Assert.Equal({"CppApp.cpp", "stdafx.cpp", "CppApp.h", "Form1.h", "Form1.resx", "stdafx.h"}, Names(New clsProjectItemArray(OpenProject("CppApp"))))
     End Sub
 
     <Fact>

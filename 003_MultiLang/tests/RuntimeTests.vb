@@ -68,12 +68,12 @@ Public Class RuntimeTests
         End Using
     End Sub
 
-    ' C++: the language-select dialog is the project's only form, and it has no controls-tree node to
-    ' build ml_UpdateControls from.
+    ' C++: the language-select dialog is added first; it has no controls-tree node to build
+    ' ml_UpdateControls from (the first row of the dialog is the project's Form1).
     <Theory>
     <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
     <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
-    <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Missing|Missing")>
+    <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Updated|Removed")>
     Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
         Using s As New AddInSession(AddressOf Templates)
             s.OpenProject(Project)

@@ -152,7 +152,7 @@ Public Class SourceTests
 
     <Theory>
     <InlineData("CSApp", "CSApp/Messages.cs", 3, "			return ml.ml_string(5, ""Nice to meet you, "") + name + ml.ml_string(6, ""!"");")>
-    <InlineData("CppApp", "CppApp/CppApp.cpp", 2, "	return _T(ML_STRING(1, ""Hello from C++.""));")>
+    <InlineData("CppApp", "CppApp/CppApp.cpp", 2, "	return _T(ML_STRING(4, ""Hello from C++.""));")>
     Public Sub SelectAllNonHiddenThenRemoveAllCalls(ByVal Project As String, ByVal Name As String, ByVal Hidden As Integer, ByVal Marked As String)
         Using s As New AddInSession
             s.OpenProject(Project)

@@ -211,7 +211,8 @@ namespace VSHost
             if (el == null) return;
             foreach (var f in el.Elements())
                 if (f.Name == "Filter") LoadFilter(f, coll.Add(new ItemImpl(this, coll, f, (string)f.Attribute("Name"), ItemImpl.Filter)).Items);
-                else if (f.Name == "File") coll.Add(new ItemImpl(this, coll, f, FullPath(Path.Combine(Dir, ((string)f.Attribute("RelativePath")).Replace('\\', '/'))), ItemImpl.File));
+                // Dependent files (a form's .resx) are File elements inside their parent's.
+                else if (f.Name == "File") LoadFilter(f, coll.Add(new ItemImpl(this, coll, f, FullPath(Path.Combine(Dir, ((string)f.Attribute("RelativePath")).Replace('\\', '/'))), ItemImpl.File)).Items);
         }
 
         internal string Dir => Path.GetDirectoryName(FullName);
