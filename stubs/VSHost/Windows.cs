@@ -285,8 +285,9 @@ namespace VSHost
         public object HostUserControl(string AssemblyLocation, string ClassName)
         {
             var control = (Control)Activator.CreateInstance(Assembly.LoadFrom(FullPath(AssemblyLocation)).GetType(ClassName, true));
-            control.Dock = DockStyle.Fill;
             Controls.Add(control);
+            // Like a real frame, a shown host sizes its control once the add-in's connection has returned.
+            if (IsHandleCreated) BeginInvoke((Action)(() => control.Dock = DockStyle.Fill)); else control.Dock = DockStyle.Fill;
             return control;
         }
     }
