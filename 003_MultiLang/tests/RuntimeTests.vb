@@ -71,7 +71,7 @@ Public Class RuntimeTests
     ' C++: the language-select dialog is added first; it has no controls-tree node to build
     ' ml_UpdateControls from (the first row of the dialog is the project's Form1).
     <Theory>
-    <InlineData("VBApp", "Form1.vb", "Me.Text = ml_string(1, ""VB Sample"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
+    <InlineData("VBApp", "Form1.vb", "Button1.Text = ml_string(3, ""Say hello"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
     <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
     <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Updated|Removed")>
     Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
