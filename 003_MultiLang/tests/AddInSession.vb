@@ -64,6 +64,22 @@ Friend NotInheritable Class AddInSession
         Check()
     End Sub
 
+    ''' <summary>Clicks a button of the tool window's toolbar as the mouse does.</summary>
+    Public Sub Press(ByVal Button As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tool.tbMain, {New ToolBarButtonClickEventArgs(Button)})
+    End Sub
+
+    ''' <summary>Adds a language through the toolbar's Add language dialog and waits until the add-in is done.</summary>
+    Public Sub AddLanguage(Optional ByVal Lcid As Integer = 7)
+        Answer(Of frmAddLanguage)(Sub(f)
+                                      f.LangList.SelectedLcId = Lcid
+                                      f.btOk.PerformClick()
+                                  End Sub)
+        Press(Tool.tbAddLanguage)
+        WaitUntil(Function() Tool.tbMain.Enabled AndAlso Not Tool.ActionTimer.Enabled)
+        Check()
+    End Sub
+
     ''' <summary>Answers the next dialog of type T.</summary>
     Public Sub Answer(Of T As Form)(ByVal Reply As Action(Of T))
         Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) Reply(CType(f, T))))

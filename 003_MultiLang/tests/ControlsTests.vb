@@ -32,21 +32,6 @@ Partial Public Class ControlsTests
         Return -1
     End Function
 
-    ' Clicks a toolbar button of the tool window.
-    Friend Shared Sub Press(ByVal s As AddInSession, ByVal Button As ToolBarButton)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(Button)})
-    End Sub
-
-    ' Adds a language through the toolbar's Add language dialog.
-    Friend Shared Sub AddLanguage(ByVal s As AddInSession, ByVal Lcid As Integer)
-        s.Answer(Of frmAddLanguage)(Sub(f)
-                                        f.LangList.SelectedLcId = Lcid
-                                        f.btOk.PerformClick()
-                                    End Sub)
-        Press(s, s.Tool.tbAddLanguage)
-        s.Check()
-    End Sub
-
     ' Runs Show, which pops up a context menu (Mono tracks it in a loop of its own), and clicks the
     ' menu's item whose text holds Part as the mouse does: the menu closes, then the item is clicked.
     ' Gives the texts of the menu's items.
@@ -122,7 +107,7 @@ Partial Public Class ControlsTests
     Public Sub TranslationTypedInALanguageColumnGoesToTheDesignerInThatLanguage()
         Using s = Session()
             s.OpenProject("VBApp")
-            AddLanguage(s, 7)
+            s.AddLanguage(7)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
             Assert.Equal("Hallo sagen", s.Tool.stControls.get_CellText(Row(s, "Button1", "Text"), 5))
             Assert.Equal("Hallo sagen", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 3, 7))
@@ -141,7 +126,7 @@ Partial Public Class ControlsTests
     Public Sub UnlicensedEditIsRefusedAtFiftyTranslations()
         Using s = Session()
             s.OpenProject("VBApp")
-            AddLanguage(s, 7)
+            s.AddLanguage(7)
             For Id = 1001 To 1050
                 Scalar("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", Id, 7, "x")
             Next
@@ -182,12 +167,12 @@ Partial Public Class ControlsTests
             Assert.True(CBool(Scalar("SELECT Hidden FROM Properties WHERE Name = ?", "Label1.Text")))
             Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "AccessibleName"), 0, enumAreaType.AreaHideShowColumn, 2), "Hide everywhere")
             Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE ? AND Hidden <> 0 AND StringID IS NULL AND Selected = ?", "%.AccessibleName", 0))
-            Press(s, s.Tool.tbHideHidden)
+            s.Press(s.Tool.tbHideHidden)
             Assert.Equal(-1, Row(s, "Label1", "Text"))
             Assert.DoesNotContain("AccessibleName", Rows(s).Select(Function(r) r.Split("|"c)(0).Substring(2)))
             Assert.False(CurrentProject.ShowHiddenProperties)
             s.Tool.Tabber.SelectedIndex = 0
-            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "Show hidden properties")
+            Choose(s, Sub() s.Press(s.Tool.tbPlusMinus), "Show hidden properties")
             Assert.Equal("Welcome to the sample.", t.get_CellText(Row(s, "Label1", "Text"), 3))
             Assert.Equal(Rows(s).Length, 21)
             s.Check()
@@ -227,7 +212,7 @@ Partial Public Class ControlsTests
     Public Sub LanguageComboSwitchesTheDesignerAndAllNeutralReturnsIt()
         Using s = Session()
             s.OpenProject("VBApp")
-            AddLanguage(s, 7)
+            s.AddLanguage(7)
             Dim w = CurrentProject.Project.ProjectItems.Item("Form1.vb").Open(EnvDTE.Constants.vsViewKindDesigner)
             w.Activate()
             Dim Host = CType(w.Object, System.ComponentModel.Design.IDesignerHost), Combo = s.Tool.cboLangauges
@@ -241,7 +226,7 @@ Partial Public Class ControlsTests
             s.WaitUntil(Function() Not Host.Loading)
             Assert.Equal(12, Scalar("SELECT LanguageID FROM Languages WHERE LanguageID = ?", 12))
             Assert.Equal("fr", CType(Combo.SelectedItem, MyCultureInfo).CultureInfo.Name)
-            Press(s, s.Tool.tbAllNeutral)
+            s.Press(s.Tool.tbAllNeutral)
             s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso Not Host.Loading)
             Assert.Equal(Globalization.CultureInfo.InvariantCulture, Language.GetValue(Host.RootComponent))
             s.Check()
@@ -252,7 +237,7 @@ Partial Public Class ControlsTests
     Public Sub ExportThroughTheDesignersWritesTheTranslationsToTheFormsResx()
         Using s = Session()
             s.OpenProject("VBApp")
-            AddLanguage(s, 7)
+            s.AddLanguage(7)
             Type(s, Row(s, "Button1", "Text"), 5, "Hallo sagen")
             VSHost.Shell.DocumentWindows.Single().Close(EnvDTE.vsSaveChanges.vsSaveChangesNo)
             Assert.False(File.Exists(Path.Combine(s.Folder, "VBApp", "Form1.de.resx")))
@@ -260,7 +245,7 @@ Partial Public Class ControlsTests
                                              f.chkNewFile.Checked = False
                                              f.btOk.PerformClick()
                                          End Sub)
-            Choose(s, Sub() Press(s, s.Tool.tbResources), "Export resources")
+            Choose(s, Sub() s.Press(s.Tool.tbResources), "Export resources")
             s.WaitUntil(Function() Not s.Tool.ActionTimer.Enabled AndAlso s.Tool.tbMain.Enabled)
             Dim German = Resx(Path.Combine(s.Folder, "VBApp", "Form1.de.resx"))
             Assert.Equal("Hallo sagen", German("Button1.Text"))
@@ -290,7 +275,7 @@ Partial Public Class ControlsTests
             s.Dte.Solution.AddFromFile(Path.Combine(s.Folder, "DeviceApp", "DeviceApp.vbdproj"), False)
             s.OpenProject("DeviceApp")
             Assert.Equal({"0:System.Windows.Forms.Form||||", "1:Form1||||", "2:Button1.Text||2|Start|Start", "2:Label1.Text||1|Say ""Hi""|Say ""Hi""", "2:Text||3|Device Sample|Device Sample"}, Rows(s))
-            AddLanguage(s, 7)
+            s.AddLanguage(7)
             CurrentProject.Dirty = False
             Type(s, Row(s, "Form1", "Label1.Text"), 5, "Sag ""Hallo""")
             Assert.Equal("Sag ""Hallo""", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", 1, 7))

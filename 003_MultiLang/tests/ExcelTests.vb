@@ -26,7 +26,7 @@ Public Class ExcelTests
                                  Progress = f.spProgress.Text
                                  f.btFinish.PerformClick()
                              End Sub)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(s.Tool.tbExcel)})
+        s.Press(s.Tool.tbExcel)
         s.Check()
         Return Progress
     End Function
@@ -54,8 +54,7 @@ Public Class ExcelTests
     End Function
 
     Private Shared Function Text(ByVal Id As Integer, ByVal Lcid As Integer) As Object
-        Dim rs As ADODB.Recordset = CurrentProject.Pdb.Execute("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Id & " AND LanguageID = " & Lcid)
-        Return If(rs.EOF, Nothing, rs.Fields(0).Value)
+        Return ControlsTests.Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", Id, Lcid)
     End Function
 
     <Fact>

@@ -4,11 +4,6 @@ Imports System.Reflection
 ' Languages, resources export/compare/import, copy and the build prompt (jobs.md F4, G1-G3, H1-H4).
 Public Class LanguageTests
 
-    ''' <summary>Clicks a toolbar button of the tool window as the mouse does.</summary>
-    Private Shared Sub Toolbar(ByVal s As AddInSession, ByVal b As ToolBarButton)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(b)})
-    End Sub
-
     ''' <summary>Runs Trigger, which pops up a context menu, and clicks the menu's item with the given key.</summary>
     Private Shared Sub Menu(ByVal s As AddInSession, ByVal Key As String, ByVal Trigger As Action)
         Dim Item As ImageMenuItem = Nothing
@@ -45,14 +40,6 @@ Public Class LanguageTests
     ''' <summary>Waits until the add-in's action queue is done.</summary>
     Private Shared Sub Idle(ByVal s As AddInSession)
         s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled, 60)
-    End Sub
-
-    Private Shared Sub AddGerman(ByVal s As AddInSession)
-        s.Answer(Of frmAddLanguage)(Sub(f)
-                                        f.LangList.SelectedLcId = 7
-                                        f.btOk.PerformClick()
-                                    End Sub)
-        Toolbar(s, s.Tool.tbAddLanguage)
     End Sub
 
     ''' <summary>Opens VBApp with English as its original language.</summary>
@@ -94,7 +81,7 @@ Public Class LanguageTests
                                             f.btOk.PerformClick()
                                         End Sub)
             s.Answer(Of frmAddParentCulture)(Sub(f) f.DialogResult = DialogResult.OK)
-            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Press(s.Tool.tbAddLanguage)
             s.Check()
             Assert.Equal({"7", "1033", "2055"}, Rows("SELECT LanguageID FROM Languages ORDER BY LanguageID").ToArray())
             Assert.Equal(Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 1033 ORDER BY StringID", 2), Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 2055 ORDER BY StringID", 2))
@@ -105,7 +92,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub AddLanguageCopiedFromAnotherOnceOnly()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             Translate(s, 10, 5, "Hallo")
             s.Answer(Of frmAddLanguage)(Sub(f)
                                             f.LangList.SelectedLcId = 3079
@@ -113,7 +100,7 @@ Public Class LanguageTests
                                             f.cboCopyFrom.SelectedItem = CurrentProject.Languages.GetByLCID(7)
                                             f.btOk.PerformClick()
                                         End Sub)
-            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Press(s.Tool.tbAddLanguage)
             s.Check()
             Assert.Equal({"3|Hallo"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 3079", 2).ToArray())
             s.Answer(Of frmAddLanguage)(Sub(f)
@@ -122,7 +109,7 @@ Public Class LanguageTests
                                             f.btCancel.PerformClick()
                                         End Sub)
             s.AnswerMessage("has already been added to the project.", DialogResult.OK)
-            Toolbar(s, s.Tool.tbAddLanguage)
+            s.Press(s.Tool.tbAddLanguage)
             s.Check()
             Assert.Equal({"7", "1033", "3079"}, Rows("SELECT LanguageID FROM Languages ORDER BY LanguageID").ToArray())
         End Using
@@ -131,11 +118,11 @@ Public Class LanguageTests
     <Fact>
     Public Sub ExportWritesResourcesThroughTheDesignerAndRemovingTheLanguageDeletesThem()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             Translate(s, 10, 5, "Hallo")
             CurrentProject.Dirty = True
             s.Answer(Of frmExportToResX)(Sub(f) f.btOk.PerformClick())
-            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Menu(s, "ExportResources", Sub() s.Press(s.Tool.tbResources))
             Idle(s)
             s.Check()
             Assert.False(CurrentProject.Dirty)
@@ -160,7 +147,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub ChangeLanguageIdentificationAndColumnFont()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             Translate(s, 10, 5, "Hallo")
             s.Answer(Of frmChangeLanguage)(Sub(f)
                                                f.LangList.SelectedLcId = 1036
@@ -194,14 +181,14 @@ Public Class LanguageTests
     <Fact>
     Public Sub NewFileExportUpToTheUnlicensedLimit()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             Translate(s, 10, 5, "Hallo")
             FillTranslations(50)
             s.Answer(Of frmExportToResX)(Sub(f)
                                              f.chkNewFile.Checked = True
                                              f.btOk.PerformClick()
                                          End Sub)
-            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Menu(s, "ExportResources", Sub() s.Press(s.Tool.tbResources))
             Idle(s)
             s.Check()
             Dim Dir As String = IO.Path.Combine(s.Folder, "VBApp")
@@ -213,7 +200,7 @@ Public Class LanguageTests
             IO.File.Delete(IO.Path.Combine(Dir, "MultiLang.ResX"))
             FillTranslations(51)
             s.AnswerMessage("Unlicensed version is limited to 50 translations.", DialogResult.OK)
-            Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Menu(s, "ExportResources", Sub() s.Press(s.Tool.tbResources))
             s.Check()
             Assert.False(IO.File.Exists(IO.Path.Combine(Dir, "MultiLang.ResX")))
         End Using
@@ -221,10 +208,10 @@ Public Class LanguageTests
     ''' <summary>German "Hallo" for Button1.Text in the database and, edited outside, "Okay-DE" in the exported Form1.de.resx.</summary>
     Private Shared Function OpenWithEditedResx() As AddInSession
         Dim s As AddInSession = Open()
-        AddGerman(s)
+        s.AddLanguage()
         Translate(s, 10, 5, "Hallo")
         s.Answer(Of frmExportToResX)(Sub(f) f.btOk.PerformClick())
-        Menu(s, "ExportResources", Sub() Toolbar(s, s.Tool.tbResources))
+        Menu(s, "ExportResources", Sub() s.Press(s.Tool.tbResources))
         Idle(s)
         Dim File As String = IO.Path.Combine(s.Folder, "VBApp", "Form1.de.resx")
         IO.File.WriteAllText(File, IO.File.ReadAllText(File).Replace(">Hallo<", ">Okay-DE<"))
@@ -241,7 +228,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub CompareShowsTheResourceValuesAndCopiesOneFromThem()
         Using s As AddInSession = OpenWithEditedResx()
-            Menu(s, "CompareResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Menu(s, "CompareResources", Sub() s.Press(s.Tool.tbResources))
             Idle(s)
             s.Check()
             Assert.Equal("DB:Hallo" & vbCrLf & "ResX:Okay-DE", Tip(s.Tool.stControls, 10, 5))
@@ -258,7 +245,7 @@ Public Class LanguageTests
     Public Sub ImportStoresTheDifferingResourceValues()
         Using s As AddInSession = OpenWithEditedResx()
             s.Answer(Of frmImportFromResX)(Sub(f) f.btOk.PerformClick())
-            Menu(s, "ImportResources", Sub() Toolbar(s, s.Tool.tbResources))
+            Menu(s, "ImportResources", Sub() s.Press(s.Tool.tbResources))
             Idle(s)
             s.Check()
             Assert.Equal({"3|Okay-DE"}, Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7", 2).ToArray())
@@ -268,7 +255,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub BuildWithUnsavedTranslationsOffersTheExport()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             CurrentProject.Dirty = True
             s.AnswerMessage("Do you want to save these to resources before building?", DialogResult.No)
             Assert.True(s.Dte.Build())
@@ -287,7 +274,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub QuickCopyFromAndToTheCurrentText()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             Menu(s, s.Tool.stControls, 10, 5, "CopyFromCurrent_Controls")
             Idle(s)
             s.Check()
@@ -303,7 +290,7 @@ Public Class LanguageTests
     <Fact>
     Public Sub AdvancedCopyOverTheCompleteProject()
         Using s As AddInSession = Open()
-            AddGerman(s)
+            s.AddLanguage()
             s.Answer(Of frmCopy)(Sub(f)
                                      Assert.True(f.rbFromCurrent.Checked AndAlso f.rbToSelected.Checked)
                                      f.rbScopeProject.Checked = True
@@ -323,7 +310,7 @@ Public Class LanguageTests
                                       Shown = f.Controls(0).Text
                                       f.DialogResult = DialogResult.Cancel
                                   End Sub)
-            Toolbar(s, s.Tool.tbCopy)
+            s.Press(s.Tool.tbCopy)
             s.Check()
             Assert.Contains("Oops! Copy from resources not yet implemented", Shown)
         End Using

@@ -18,20 +18,16 @@ Public Class ProjectDatabaseTests
         CurrentProject.CheckDatabaseVersion()
     End Sub
 
-    Private Shared Function Scalar(ByVal Sql As String) As Object
-        Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
-    End Function
-
     <Fact>
     Public Sub TheTemplateIsConvertedToVersion9AndKeepsTextsAndIds()
         Using s As New AddInSession
             OpenTemplateCopy(s)
-            Assert.Equal(9, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
+            Assert.Equal(9, CInt(ControlsTests.Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
             For Each Table As String In {"SourceScanResults", "ControlsScanResults", "ToolboxBitmapCache"}
-                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM " & Table)))
+                Assert.Equal(0, CInt(ControlsTests.Scalar("SELECT COUNT(*) FROM " & Table)))
             Next
             CurrentProject.Languages.AddToPdb(New MyCultureInfo(New CultureInfo(1031)), CurrentProject.Pdb)
-            Assert.Equal("German (Germany)", Scalar("SELECT LanguageName FROM Languages WHERE LanguageID = 1031"))
+            Assert.Equal("German (Germany)", ControlsTests.Scalar("SELECT LanguageName FROM Languages WHERE LanguageID = 1031"))
 
             Dim Id As Integer = CurrentProject.GetNewStringID(True)
             Assert.True(CurrentProject.IdContainsEscape(Id))
@@ -41,9 +37,9 @@ Public Class ProjectDatabaseTests
             CurrentProject.StoreStringIdForProperty("Form1.vb", "Button1.Text", "Button1.Text", Id)
             Dim Copy As Integer = CurrentProject.CloneStringId(Id)
             CurrentProject.DropText(Id, 1031)
-            Assert.Equal("Hallo Welt", Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = " & Copy))
-            Assert.True(CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts WHERE StringID = " & Id).EOF)
-            Assert.Equal(Id, CInt(Scalar("SELECT StringID FROM Properties WHERE Name = 'Button1.Text'")))
+            Assert.Equal("Hallo Welt", ControlsTests.Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ?", Copy))
+            Assert.Null(ControlsTests.Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ?", Id))
+            Assert.Equal(Id, CInt(ControlsTests.Scalar("SELECT StringID FROM Properties WHERE Name = 'Button1.Text'")))
 
             CurrentProject.CloseDatabase()
             Assert.True(CurrentProject.OpenExistingDatabase())

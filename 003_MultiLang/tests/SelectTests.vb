@@ -4,18 +4,9 @@ Imports System.Reflection
 ' Selecting a project in the tool window, and the dialogs for its settings (jobs.md B2–B6).
 Public Class SelectTests
 
-    Private Shared Function Scalar(ByVal Sql As String) As Object
-        Return CurrentProject.Pdb.Execute(Sql).Fields(0).Value
-    End Function
-
     Private Shared Function Items() As String()
         Return CurrentProject.Project.ProjectItems.Cast(Of EnvDTE.ProjectItem)().Select(Function(p) p.Name).ToArray()
     End Function
-
-    ''' <summary>Clicks a button of the tool window's toolbar.</summary>
-    Private Shared Sub Click(ByVal s As AddInSession, ByVal Button As ToolBarButton)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(Button)})
-    End Sub
 
     <Fact>
     Public Sub SelectingAProjectCreatesItsDatabaseAtVersion9()
@@ -23,7 +14,7 @@ Public Class SelectTests
             s.OpenProject("VBApp")
             Assert.True(File.Exists(Path.Combine(s.Folder, "VBApp", "VBApp_ml.mdb")))
             Assert.Contains("VBApp_ml.mdb", Items())
-            Assert.Equal(9, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
+            Assert.Equal(9, CInt(ControlsTests.Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'DatabaseVersion'")))
             Assert.Equal(1033, CurrentProject.OriginalLanguageID)
         End Using
     End Sub
@@ -101,9 +92,9 @@ Public Class SelectTests
                                               End Sub)
             s.OpenProject("VBApp")
             Assert.Equal(1031, CurrentProject.OriginalLanguageID)
-            Assert.Equal(1031, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'OriginalLanguage'")))
-            Assert.Equal(1031, CInt(Scalar("SELECT LanguageID FROM Languages")))
-            Assert.Equal(0, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'AlwaysRescanControls'")))
+            Assert.Equal(1031, CInt(ControlsTests.Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'OriginalLanguage'")))
+            Assert.Equal(1031, CInt(ControlsTests.Scalar("SELECT LanguageID FROM Languages")))
+            Assert.Equal(0, CInt(ControlsTests.Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'AlwaysRescanControls'")))
         End Using
         Using s As New AddInSession
             s.Answer(Of frmOriginalLanguage)(Sub(f) f.btCancel.PerformClick())
@@ -128,10 +119,10 @@ Public Class SelectTests
                                                    f.chkAlwaysScanSourceCode.Checked = False
                                                    f.DialogResult = DialogResult.OK
                                                End Sub)
-            Click(s, s.Tool.tbProjectProperties)
+            s.Press(s.Tool.tbProjectProperties)
             s.Check()
-            Assert.Equal("NOLOC", Scalar("SELECT TextValue FROM GeneralAttributes WHERE Name = 'MlHideCommentString'"))
-            Assert.Equal(0, CInt(Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'AlwaysRescanSource'")))
+            Assert.Equal("NOLOC", ControlsTests.Scalar("SELECT TextValue FROM GeneralAttributes WHERE Name = 'MlHideCommentString'"))
+            Assert.Equal(0, CInt(ControlsTests.Scalar("SELECT NumValue FROM GeneralAttributes WHERE Name = 'AlwaysRescanSource'")))
         End Using
     End Sub
 
@@ -142,14 +133,14 @@ Public Class SelectTests
                                       f.cbShowIDsInControlsTab.Checked = False
                                       f.DialogResult = DialogResult.OK
                                   End Sub)
-            Click(s, s.Tool.tbSetup)
+            s.Press(s.Tool.tbSetup)
             Assert.False(New clsAddInSettings().ShowIdsInControlsTab)
             Dim Template As String = AddInSettings.PdbTemplate
             s.Answer(Of frmSetup)(Sub(f)
                                       f.fnProjectDbTamplate.FileName = "Other.mdb"
                                       f.DialogResult = DialogResult.Cancel
                                   End Sub)
-            Click(s, s.Tool.tbSetup)
+            s.Press(s.Tool.tbSetup)
             s.Check()
             Assert.Equal(Template, AddInSettings.PdbTemplate)
             Assert.Equal(Template, New clsAddInSettings().PdbTemplate)

@@ -10,11 +10,6 @@ Public Class SourceTests
         Return p.GetType().GetField("Text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p).ToString()
     End Function
 
-    ''' <summary>Clicks a toolbar button of the tool window.</summary>
-    Private Shared Sub Press(ByVal s As AddInSession, ByVal b As ToolBarButton)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.Tool.tbMain, {New ToolBarButtonClickEventArgs(b)})
-    End Sub
-
     ''' <summary>Opens the tool window's menu by Click, closes it as Escape does, then clicks its item Key.</summary>
     Private Shared Sub Choose(ByVal s As AddInSession, ByVal Click As Action, ByVal Key As String)
         Dim Wnd As FieldInfo = GetType(Menu).GetField("Wnd", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -66,27 +61,8 @@ Public Class SourceTests
         Next
     End Sub
 
-    Private Shared Sub AddGerman(ByVal s As AddInSession, Optional ByVal Lcid As Integer = 7)
-        s.Answer(Of frmAddLanguage)(Sub(f)
-                                        f.LangList.SelectedLcId = Lcid
-                                        f.btOk.PerformClick()
-                                    End Sub)
-        Press(s, s.Tool.tbAddLanguage)
-        s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled)
-    End Sub
-
-    ''' <summary>The first field of the first row of Sql on the project database, its ? taking Values; Nothing for no row.</summary>
-    Private Shared Function Query(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
-        Dim Cmd As New ADODB.Command With {.ActiveConnection = CurrentProject.Pdb, .CommandText = Sql}
-        For Each v In Values
-            Cmd.Parameters.Append(Cmd.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 0, v))
-        Next
-        Dim rs = Cmd.Execute()
-        Return If(rs.EOF, Nothing, rs.Fields(0).Value)
-    End Function
-
     Private Shared Function Text(ByVal Id As Integer, ByVal Lcid As Integer) As Object
-        Return Query("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", Id, Lcid)
+        Return ControlsTests.Scalar("SELECT LanguageText FROM GeneralTexts WHERE StringID = ? AND LanguageID = ?", Id, Lcid)
     End Function
 
     <Fact>
@@ -117,7 +93,7 @@ Public Class SourceTests
                                                   f.chkAlwaysScanSourceCode.Checked = False
                                                   f.btOk.PerformClick()
                                               End Sub)
-            Press(s, s.Tool.tbProjectProperties)
+            s.Press(s.Tool.tbProjectProperties)
             s.OpenProject("CSApp")
             s.OpenProject("VBApp")
             Assert.Equal({"Good morning, dear customer.", "Hello!", "See you soon."}, Texts(s, "Greeting.vb"))
@@ -130,10 +106,10 @@ Public Class SourceTests
     Public Sub MarkTranslateHideAndUnmarkAVbString()
         Using s As New AddInSession
             s.OpenProject("VBApp")
-            AddGerman(s)
+            s.AddLanguage()
             Mark(s, "Hello!")
             Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(5, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
+            Assert.Equal(5, ControlsTests.Scalar("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Edit(s, "Hello!", 4, "Hallo!")
             Assert.Equal("Hallo!", Text(5, 7))
             Assert.True(CurrentProject.Dirty)
@@ -141,10 +117,10 @@ Public Class SourceTests
             Assert.Contains("        Return ml_string(5, ""Hello!"")".PadRight(70) & "'MLHIDE" & vbLf, Code(s, "VBApp/Greeting.vb"))
             s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 0, enumAreaType.atIndexIndicator)
             Mark(s, "Hello!")
-            AddGerman(s, 12)
+            s.AddLanguage(12)
             Assert.Matches("\n        Return ""Hello!"" *\n", Code(s, "VBApp/Greeting.vb"))
             Assert.DoesNotContain("MLHIDE", Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(DBNull.Value, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
+            Assert.Equal(DBNull.Value, ControlsTests.Scalar("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Assert.Equal({"", ""}, {s.Tool.stSource.get_CellText(Row(s, "Hello!"), 1), s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4)})
             s.Check()
         End Using
@@ -163,11 +139,11 @@ Public Class SourceTests
             Assert.Contains(Marked & vbLf, After)
             Assert.Contains("//MLHIDE" & vbLf, After)
             Assert.Equal(Project = "CSApp", After.StartsWith("using MultiLang;"))
-            Press(s, s.Tool.tbHideHidden)
+            s.Press(s.Tool.tbHideHidden)
             Dim t = s.Tool.stSource, Group As Integer = Enumerable.Range(0, t.ListCount).Single(Function(i) t.get_ItemData(i) = enumNodeType.ntDummyParentOfHiddenItem)
             Assert.Equal({1, 2, enumNodeType.ntSourceCodeStringDisabled}, {t.get_ItemLevel(Group), t.get_ItemLevel(Group + 1), t.get_ItemData(Group + 1)})
             s.AnswerMessage("Remove ALL calls to ml_string()", DialogResult.Yes)
-            Choose(s, Sub() Press(s, s.Tool.tbToolsMenu), "Remove_ml_string")
+            Choose(s, Sub() s.Press(s.Tool.tbToolsMenu), "Remove_ml_string")
             Assert.DoesNotContain("ml_string", Code(s, Name), StringComparison.OrdinalIgnoreCase)
             s.Check()
         End Using
@@ -179,7 +155,7 @@ Public Class SourceTests
             Dim f As String = Path.Combine(s.Folder, "VBApp", "Greeting.vb")
             File.WriteAllText(f, File.ReadAllText(f).Replace("See you soon.", "Hello!"))
             s.OpenProject("VBApp")
-            AddGerman(s)
+            s.AddLanguage()
             Dim t = s.Tool.stSource
             t.PerformItemClick(4, 0, enumAreaType.atCollapsedSection)
             t.PerformItemClick(5, 0, enumAreaType.atCollapsedSection)
@@ -209,7 +185,7 @@ Public Class SourceTests
     Public Sub DifferentIdAndRemovedTranslation()
         Using s As New AddInSession
             s.OpenProject("VBApp")
-            AddGerman(s)
+            s.AddLanguage()
             Mark(s, "Good morning, dear customer.", "Hello!", "See you soon.")
             s.Answer(Of frmSelectDifferentString)(Sub(d)
                                                       d.lvStrings.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag = 5).Selected = True
@@ -217,7 +193,7 @@ Public Class SourceTests
                                                   End Sub)
             Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "Select_Different_String")
             Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
-            Assert.Equal(5, Query("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
+            Assert.Equal(5, ControlsTests.Scalar("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Edit(s, "See you soon.", 4, "Bis bald")
             Assert.Equal("Bis bald", Text(7, 7))
             Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "See you soon."), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
@@ -231,7 +207,7 @@ Public Class SourceTests
     Public Sub ChangedCurrentTextIsAConflictAndGermanIsMissing()
         Using s As New AddInSession
             s.OpenProject("VBApp")
-            AddGerman(s)
+            s.AddLanguage()
             Mark(s, "Hello!")
             Edit(s, "Hello!", 2, "Hello there!")
             Assert.Contains("        Return ml_string(5, ""Hello there!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
@@ -252,10 +228,10 @@ Public Class SourceTests
     Public Sub UnlicensedTranslationStopsAtFifty()
         Using s As New AddInSession
             s.OpenProject("VBApp")
-            AddGerman(s)
+            s.AddLanguage()
             Mark(s, "Hello!")
             For i As Integer = 100 To 148
-                Query("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", i, 7, "x")
+                ControlsTests.Scalar("INSERT INTO GeneralTexts (StringID, LanguageID, LanguageText) VALUES (?, ?, ?)", i, 7, "x")
             Next
             Edit(s, "Hello!", 4, "Hallo")
             s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
@@ -277,14 +253,14 @@ Public Class SourceTests
             Dim Sel As EnvDTE.TextSelection = s.Dte.ActiveDocument.Selection
             Assert.Equal({"Greeting.vb", "        Return ""Hello!"""}, {Path.GetFileName(s.Dte.ActiveDocument.FullName), Sel.Text})
             Sel.MoveToLineAndOffset(5, 25)
-            Press(s, s.Tool.tbGotoLine)
+            s.Press(s.Tool.tbGotoLine)
             Assert.Equal(Row(s, "Good morning, dear customer."), t.ListIndex)
             Sel.MoveToLineAndOffset(1, 3)
             s.AnswerMessage("Selected line does not contain a string", DialogResult.OK)
-            Press(s, s.Tool.tbGotoLine)
+            s.Press(s.Tool.tbGotoLine)
             s.Dte.ItemOperations.OpenFile(Path.Combine(s.Folder, "CSApp", "Messages.cs"))
             s.AnswerMessage("different project", DialogResult.OK)
-            Press(s, s.Tool.tbGotoLine)
+            s.Press(s.Tool.tbGotoLine)
             s.Check()
         End Using
     End Sub
@@ -299,19 +275,19 @@ Public Class SourceTests
                                        f.rbSourceCode.Checked = True
                                        f.btOk.PerformClick()
                                    End Sub)
-            Press(s, s.Tool.tbSearch)
+            s.Press(s.Tool.tbSearch)
             Assert.Equal({1, 3}, {s.Tool.Tabber.SelectedIndex, t.ListIndex})
-            Press(s, s.Tool.tbSearchNext)
-            Press(s, s.Tool.tbSearchNext)
+            s.Press(s.Tool.tbSearchNext)
+            s.Press(s.Tool.tbSearchNext)
             Assert.Equal("See you soon.", t.get_CellText(t.ListIndex, 2))
-            Press(s, s.Tool.tbSearchPrev)
+            s.Press(s.Tool.tbSearchPrev)
             Assert.Equal("Hello!", t.get_CellText(t.ListIndex, 2))
             s.Answer(Of frmSearch)(Sub(f)
                                        f.cboText.Text = "zzz"
                                        f.btOk.PerformClick()
                                    End Sub)
             s.AnswerMessage("Text not found", DialogResult.OK)
-            Press(s, s.Tool.tbSearch)
+            s.Press(s.Tool.tbSearch)
             s.Check()
         End Using
     End Sub
@@ -322,9 +298,9 @@ Public Class SourceTests
             s.OpenProject("VBApp")
             Dim t = s.Tool.stSource
             s.Tool.Tabber.SelectedIndex = 1
-            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "CollapseAll")
+            Choose(s, Sub() s.Press(s.Tool.tbPlusMinus), "CollapseAll")
             Assert.False(t.get_ItemExpand(Row(s, "Hello!") - 2))
-            Choose(s, Sub() Press(s, s.Tool.tbPlusMinus), "ExpandAll")
+            Choose(s, Sub() s.Press(s.Tool.tbPlusMinus), "ExpandAll")
             Assert.True(t.get_ItemExpand(Row(s, "Hello!") - 2))
             s.Check()
         End Using
