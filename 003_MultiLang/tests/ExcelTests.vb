@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.IO
-Imports System.Reflection
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 

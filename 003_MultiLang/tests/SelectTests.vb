@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 
 ' Selecting a project in the tool window, and the dialogs for its settings (jobs.md B2–B6).
 Public Class SelectTests
