@@ -5,7 +5,7 @@ Imports System.Reflection
 Public Class LanguageTests
 
     ''' <summary>Runs Trigger, which pops up a context menu, and clicks the menu's item with the given key.</summary>
-    Private Shared Sub Menu(ByVal s As AddInSession, ByVal Key As String, ByVal Trigger As Action)
+    Friend Shared Sub Menu(ByVal s As AddInSession, ByVal Key As String, ByVal Trigger As Action)
         Dim Item As ImageMenuItem = Nothing
         ' The menu is taken empty as it pops up, so Show returns at once, and its item is clicked then.
         Dim Popup As EventHandler = Sub(o, e)

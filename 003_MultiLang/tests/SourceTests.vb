@@ -10,23 +10,6 @@ Public Class SourceTests
         Return p.GetType().GetField("Text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p).ToString()
     End Function
 
-    ''' <summary>Opens the tool window's menu by Click, closes it as Escape does, then clicks its item Key.</summary>
-    Private Shared Sub Choose(ByVal s As AddInSession, ByVal Click As Action, ByVal Key As String)
-        Dim Wnd As FieldInfo = GetType(Menu).GetField("Wnd", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim Closer As New Threading.Thread(Sub()
-                                               Dim w As Control = Nothing
-                                               Do Until w IsNot Nothing AndAlso w.IsHandleCreated
-                                                   Threading.Thread.Sleep(50)
-                                                   If s.Tool.ContextMenu IsNot Nothing Then w = Wnd.GetValue(s.Tool.ContextMenu)
-                                               Loop
-                                               w.BeginInvoke(New Action(AddressOf w.Hide))
-                                           End Sub)
-        Closer.Start()
-        Click()
-        Closer.Join()
-        s.Tool.ContextMenu.MenuItems.Cast(Of ImageMenuItem)().First(Function(m) m.Key = Key).PerformClick()
-    End Sub
-
     Private Shared Function Code(ByVal s As AddInSession, ByVal Name As String) As String
         s.Dte.ExecuteCommand("File.SaveAll")
         Return File.ReadAllText(Path.Combine(s.Folder, Name))
@@ -78,7 +61,7 @@ Public Class SourceTests
             Dim d As EnvDTE.TextDocument = s.Dte.ActiveDocument.Object("TextDocument"), ep = d.StartPoint.CreateEditPoint(), e As EnvDTE.EditPoint = Nothing
             Assert.True(ep.FindPattern("See you soon.", 0, e))
             ep.ReplaceText(e, "Bye now."" & ""!", 0)
-            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "RescanSourceSingleModule")
+            LanguageTests.Menu(s, "RescanSourceSingleModule", Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2))
             Assert.Equal({"Good morning, dear customer.", "Hello!", "Bye now.", "!"}, Texts(s, "Greeting.vb"))
             Assert.Equal(1, Pane(s).Split({"Scan source in Form1.vb"}, StringSplitOptions.None).Length - 1)
             s.Check()
@@ -134,7 +117,7 @@ Public Class SourceTests
             s.OpenProject(Project)
             Dim Before As String = Code(s, Name)
             s.Tool.stSource.PerformItemClick(Hidden, 0, enumAreaType.atIndexIndicator)
-            Choose(s, Sub() s.Tool.stSource.PerformItemClick(1, 2, enumAreaType.atTextArea, 2), "SelectNonHiddenStrings")
+            LanguageTests.Menu(s, "SelectNonHiddenStrings", Sub() s.Tool.stSource.PerformItemClick(1, 2, enumAreaType.atTextArea, 2))
             Dim After As String = Code(s, Name)
             Assert.Contains(Marked & vbLf, After)
             Assert.Contains("//MLHIDE" & vbLf, After)
@@ -143,7 +126,7 @@ Public Class SourceTests
             Dim t = s.Tool.stSource, Group As Integer = Enumerable.Range(0, t.ListCount).Single(Function(i) t.get_ItemData(i) = enumNodeType.ntDummyParentOfHiddenItem)
             Assert.Equal({1, 2, enumNodeType.ntSourceCodeStringDisabled}, {t.get_ItemLevel(Group), t.get_ItemLevel(Group + 1), t.get_ItemData(Group + 1)})
             s.AnswerMessage("Remove ALL calls to ml_string()", DialogResult.Yes)
-            Choose(s, Sub() s.Press(s.Tool.tbToolsMenu), "Remove_ml_string")
+            LanguageTests.Menu(s, "Remove_ml_string", Sub() s.Press(s.Tool.tbToolsMenu))
             Assert.DoesNotContain("ml_string", Code(s, Name), StringComparison.OrdinalIgnoreCase)
             s.Check()
         End Using
@@ -191,12 +174,12 @@ Public Class SourceTests
                                                       d.lvStrings.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag = 5).Selected = True
                                                       d.btOk.PerformClick()
                                                   End Sub)
-            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2), "Select_Different_String")
+            LanguageTests.Menu(s, "Select_Different_String", Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2))
             Assert.Contains("        Return ml_string(5, ""Hello!"")" & vbLf, Code(s, "VBApp/Greeting.vb"))
             Assert.Equal(5, ControlsTests.Scalar("SELECT StringID FROM SourceScanResults WHERE OriginalText = ?", "Hello!"))
             Edit(s, "See you soon.", 4, "Bis bald")
             Assert.Equal("Bis bald", Text(7, 7))
-            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "See you soon."), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
+            LanguageTests.Menu(s, "Remove_Translation", Sub() s.Tool.stSource.PerformItemClick(Row(s, "See you soon."), 4, enumAreaType.atTextArea, 2))
             Assert.Null(Text(7, 7))
             Assert.Equal("See you soon.", s.Tool.stSource.get_CellText(Row(s, "See you soon."), 4))
             s.Check()
@@ -215,11 +198,11 @@ Public Class SourceTests
             Dim t = s.Tool.stSource
             For Each k In {"NextConflictSourceCode", "NextMissingSourceCode"}
                 t.ListIndex = 0
-                Choose(s, Sub() t.PerformItemClick(0, 2, enumAreaType.atTextArea, 2), k)
+                LanguageTests.Menu(s, k, Sub() t.PerformItemClick(0, 2, enumAreaType.atTextArea, 2))
                 Assert.Equal("Hello there!", t.get_CellText(t.ListIndex, 2))
             Next
             s.AnswerMessage("No (more) missing translations found.", DialogResult.OK)
-            Choose(s, Sub() t.PerformItemClick(t.ListIndex, 2, enumAreaType.atTextArea, 2), "NextMissingSourceCode")
+            LanguageTests.Menu(s, "NextMissingSourceCode", Sub() t.PerformItemClick(t.ListIndex, 2, enumAreaType.atTextArea, 2))
             s.Check()
         End Using
     End Sub
@@ -237,7 +220,7 @@ Public Class SourceTests
             s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
             Edit(s, "Hello!", 4, "Hallo!")
             s.AnswerMessage("Unlicensed version is limited to 50 translations", DialogResult.OK)
-            Choose(s, Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 4, enumAreaType.atTextArea, 2), "Remove_Translation")
+            LanguageTests.Menu(s, "Remove_Translation", Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 4, enumAreaType.atTextArea, 2))
             Assert.Equal("Hallo", Text(5, 7))
             Assert.Equal("Hallo", s.Tool.stSource.get_CellText(Row(s, "Hello!"), 4))
             s.Check()
@@ -298,9 +281,9 @@ Public Class SourceTests
             s.OpenProject("VBApp")
             Dim t = s.Tool.stSource
             s.Tool.Tabber.SelectedIndex = 1
-            Choose(s, Sub() s.Press(s.Tool.tbPlusMinus), "CollapseAll")
+            LanguageTests.Menu(s, "CollapseAll", Sub() s.Press(s.Tool.tbPlusMinus))
             Assert.False(t.get_ItemExpand(Row(s, "Hello!") - 2))
-            Choose(s, Sub() s.Press(s.Tool.tbPlusMinus), "ExpandAll")
+            LanguageTests.Menu(s, "ExpandAll", Sub() s.Press(s.Tool.tbPlusMinus))
             Assert.True(t.get_ItemExpand(Row(s, "Hello!") - 2))
             s.Check()
         End Using
