@@ -10,6 +10,7 @@ using System.IO;
 using System.Linq;
 using System.Resources;
 using System.Windows.Forms;
+using System.Xml.Linq;
 
 namespace VSHost
 {
@@ -151,7 +152,12 @@ namespace VSHost
             }
             Changes.Clear();
             if (!changed) return;
-            using (var w = new ResXResourceWriter(file))
+            // Mono's writer fails on a file without entries: that one gets the headers alone.
+            if (entries.Count + meta.Count == 0)
+                new XElement("root", new[] { ("resmimetype", ResXResourceWriter.ResMimeType), ("version", "2.0"),
+                    ("reader", typeof(ResXResourceReader).AssemblyQualifiedName), ("writer", typeof(ResXResourceWriter).AssemblyQualifiedName) }
+                    .Select(h => new XElement("resheader", new XAttribute("name", h.Item1), new XElement("value", h.Item2)))).Save(file);
+            else using (var w = new ResXResourceWriter(file))
             {
                 foreach (var m in meta) w.AddMetadata((string)m.Key, m.Value);
                 foreach (var e in entries)

@@ -19,6 +19,7 @@ namespace VSHost
         readonly ComboBox panes = new ComboBox { Dock = DockStyle.Top, DropDownStyle = ComboBoxStyle.DropDownList };
         readonly ToolStripMenuItem toolsMenu = new ToolStripMenuItem("&Tools");
         readonly Dictionary<Window, TabPage> pages = new Dictionary<Window, TabPage>();
+        bool closing;
 
         public MainForm(DteImpl dte)
         {
@@ -161,9 +162,16 @@ namespace VSHost
             docs.SelectedTab = page;
         }
 
+        /// <summary>Marked before the add-in disconnects: the windows it closes then go with the form, whose emptied tab controls Mono can't paint.</summary>
+        protected override void OnFormClosing(FormClosingEventArgs e)
+        {
+            closing = true;
+            base.OnFormClosing(e);
+        }
+
         void Drop(Window w, TabControl tabs)
         {
-            if (!pages.TryGetValue(w, out var page)) return;
+            if (closing || !pages.TryGetValue(w, out var page)) return;
             pages.Remove(w);
             tabs.TabPages.Remove(page);
         }
