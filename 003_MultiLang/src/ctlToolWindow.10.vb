@@ -511,6 +511,7 @@ Partial Public Class ctlToolWindow
 
 
                 CurrentProject.StoreText(SourceInfo.StringID, CultureInfo.CultureInfo.LCID, NewText, True)
+                .CellForeColor(Index, CultureInfo.SourceColumn) = OLECvt.ToOleColor(System.Drawing.Color.Black)
 
                 If CultureInfo Is CurrentProject.OriginalLanguage Then
                     match = (NewText = .CellText(Index, 2))

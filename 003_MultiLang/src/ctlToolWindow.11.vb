@@ -527,6 +527,7 @@ Partial Public Class ctlToolWindow
         Dim AddOnIndex As Boolean
         Dim nic, nic3, nic4 As SourceNodeInfo
         Dim Index2 As Integer
+        Dim cmd As ADODB.Command
 
         With stSource
 
@@ -564,6 +565,12 @@ Partial Public Class ctlToolWindow
                                 AddOnIndex = True
                                 nic3.IsHidden = nic.IsHidden
                                 SetItemLevelForHiddenMode(Index2, False)
+                                cmd = New ADODB.Command
+                                cmd.ActiveConnection = CurrentProject.Pdb
+                                cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
+                                cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(nic3.IsHidden, 1, 0)))
+                                cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nic3.SourceScanID))
+                                cmd.Execute()
                             End If
                         End If
                     Loop While AddOnIndex
@@ -586,6 +593,12 @@ Partial Public Class ctlToolWindow
                                     AddOnIndex = True
                                     nic4.IsHidden = nic.IsHidden
                                     SetItemLevelForHiddenMode(Index2, False)
+                                    cmd = New ADODB.Command
+                                    cmd.ActiveConnection = CurrentProject.Pdb
+                                    cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
+                                    cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(nic4.IsHidden, 1, 0)))
+                                    cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nic4.SourceScanID))
+                                    cmd.Execute()
                                 End If
                             End If
                         End If

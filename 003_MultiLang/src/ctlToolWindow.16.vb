@@ -474,6 +474,7 @@ Partial Public Class ctlToolWindow
                         If AddInSettings.ShowCheckBoxesInControlsTab Then
                             .set_CellPicture(iRow, 0, mPicChecked)
                         End If
+                        .set_LabelPicture(iRow, IIf(cni.IsHidden, mPicMoon, mPicSun))
                         ' -1 means no string ID, so the ID column stays empty.
                         If cni.StringID <> -1 Then
                             .set_CellText(iRow, 2, CStr(cni.StringID))
@@ -485,6 +486,7 @@ Partial Public Class ctlToolWindow
                         If AddInSettings.ShowCheckBoxesInControlsTab Then
                             .set_CellPicture(iRow, 0, mPicUnchecked)
                         End If
+                        .set_LabelPicture(iRow, IIf(cni.IsHidden, mPicMoon, mPicSun))
                         If cni.StringID <> -1 Then
                             .set_CellText(iRow, 2, CStr(cni.StringID))
                         End If

@@ -400,6 +400,7 @@ Partial Public Class ctlToolWindow
                         '*** NOW the define the NewString in all languages,and update the designer if necessary
                         For Each LanguageObj In CurrentProject.Languages
                             CurrentProject.StoreText(StringID, LanguageObj.CultureInfo.LCID, NewText, True)
+                            .set_CellForeColor(Index, CType(LanguageObj.ControlsColumn, Short), OLECvt.ToOleColor(System.Drawing.Color.Black))
 
                             If LanguageObj Is CurrentProject.OriginalLanguage Then
                                 ' Black when the new text equals the original text column, and red

@@ -32,6 +32,13 @@ Partial Public Class ControlsTests
         Return -1
     End Function
 
+    ' What the tree stand-in keeps, with no getter, of a row (Part "RowAt") or a cell ("CellAt") at
+    ' Place: its field Field, such as a row's LabelPicture or a cell's ForeColor.
+    Friend Shared Function Kept(ByVal t As AxSftTree.SftTreeBase, ByVal Part As String, ByVal Field As String, ByVal ParamArray Place() As Object) As Object
+        Dim Found = GetType(AxSftTree.SftTreeBase).GetMethod(Part, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, Place)
+        Return Found.GetType().GetField(Field).GetValue(Found)
+    End Function
+
     ' Runs Show, which pops up a context menu (Mono tracks it in a loop of its own), and clicks the
     ' menu's item whose text holds Part as the mouse does: the menu closes, then the item is clicked.
     ' Gives the texts of the menu's items.
@@ -165,6 +172,8 @@ Partial Public Class ControlsTests
             Dim t = s.Tool.stControls
             t.PerformItemClick(Row(s, "Label1", "Text"), 0, enumAreaType.AreaHideShowColumn)
             Assert.True(CBool(Scalar("SELECT Hidden FROM Properties WHERE Name = ?", "Label1.Text")))
+            s.AddLanguage()
+            Assert.Same(GetType(ctlToolWindow).GetField("mPicMoon", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(s.Tool), Kept(t, "RowAt", "LabelPicture", Row(s, "Label1", "Text")))
             Choose(s, Sub() t.PerformItemClick(Row(s, "Button1", "AccessibleName"), 0, enumAreaType.AreaHideShowColumn, 2), "Hide everywhere")
             Assert.Equal(4, Scalar("SELECT COUNT(*) FROM Properties WHERE Name LIKE ? AND Hidden <> 0 AND StringID IS NULL AND Selected = ?", "%.AccessibleName", 0))
             s.Press(s.Tool.tbHideHidden)

@@ -295,12 +295,14 @@ Public Class LanguageTests
                                      Assert.True(f.rbFromCurrent.Checked AndAlso f.rbToSelected.Checked)
                                      f.rbScopeProject.Checked = True
                                      f.rbBoth.Checked = True
+                                     f.rbToAll.Checked = True
                                      f.btCopy.PerformClick()
                                  End Sub)
             Menu(s, s.Tool.stControls, 10, 5, "CopyTexts_Controls")
             Idle(s)
             s.Check()
             Assert.Equal(Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 1033 ORDER BY StringID", 2), Rows("SELECT StringID, LanguageText FROM GeneralTexts WHERE LanguageID = 7 ORDER BY StringID", 2))
+            Assert.Equal(Color.Black.ToArgb(), CType(ControlsTests.Kept(s.Tool.stControls, "CellAt", "ForeColor", 10, 5), Color).ToArgb())
             Dim Shown As String = Nothing
             s.Answer(Of frmCopy)(Sub(f)
                                      f.rbFromResources.Checked = True

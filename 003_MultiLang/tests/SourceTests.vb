@@ -64,6 +64,8 @@ Public Class SourceTests
             LanguageTests.Menu(s, "RescanSourceSingleModule", Sub() s.Tool.stSource.PerformItemClick(Row(s, "Hello!"), 2, enumAreaType.atTextArea, 2))
             Assert.Equal({"Good morning, dear customer.", "Hello!", "Bye now.", "!"}, Texts(s, "Greeting.vb"))
             Assert.Equal(1, Pane(s).Split({"Scan source in Form1.vb"}, StringSplitOptions.None).Length - 1)
+            s.Tool.stSource.PerformItemClick(Row(s, "Bye now."), 0, enumAreaType.atIndexIndicator)
+            Assert.True(CBool(ControlsTests.Scalar("SELECT IsHidden FROM SourceScanResults WHERE OriginalText = ?", "!")))
             s.Check()
         End Using
     End Sub
