@@ -68,19 +68,20 @@ Public Class RuntimeTests
         End Using
     End Sub
 
-    ' C++: the language-select dialog is added first; it has no controls-tree node to build
-    ' ml_UpdateControls from (the first row of the dialog is the project's Form1).
+    ' The language-select dialog is added first and the controls rescanned (the add-in scans them only
+    ' when asked): each form that gets the handler line gets its own ml_UpdateControls (the first
+    ' row of the dialog is the project's Form1).
     <Theory>
-    <InlineData("VBApp", "Form1.vb", "Button1.Text = ml_string(3, ""Say hello"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
-    <InlineData("CSApp", "Form1.cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
-    <InlineData("CppApp", "frmSelectLanguage.h", Nothing, "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Updated|Removed")>
-    Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Form As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
+    <InlineData("VBApp", ".vb", "Button1.Text = ml_string(3, ""Say hello"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
+    <InlineData("CSApp", ".cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
+    <InlineData("CppApp", ".h", "button1->Text = ML_STRING(3, ""Close"" ) ;", "MLRuntime::MLRuntime::LanguageChanged += new MLRuntime::MLRuntime::LanguageChangedDelegate ( this, ml_UpdateControls ) ;", "Updated|Removed")>
+    Public Sub RuntimeSwitchingIsAddedAndRemoved(ByVal Project As String, ByVal Ext As String, ByVal Update As String, ByVal Register As String, ByVal Method As String)
         Using s As New AddInSession(AddressOf Templates)
             s.OpenProject(Project)
-            If Update Is Nothing Then
-                s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
-                AddDialog(s)
-            End If
+            s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
+            AddDialog(s)
+            MenuItem(s, "ContextMenuRescan", "RescanControls")
+            s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled)
             Dim Done As New List(Of String)
             For Each Added As Boolean In {True, False}
                 s.Answer(Of frmLanguageSwitching)(Sub(f)
@@ -90,9 +91,13 @@ Public Class RuntimeTests
                                                  End Sub)
                 MenuItem(s, "ContextMenuResource", "RuntimeSwitching")
                 s.Check()
-                Dim Code As String = Saved(s, Project, Form), Prj As String = Saved(s, Project, Path.GetFileName(s.Dte.Solution.Item(Project).FullName))
-                Assert.Equal(Added AndAlso Update IsNot Nothing, Code.Contains(If(Update, "ml_UpdateControls()" & vbCrLf)))
-                Assert.Equal(Added, Code.Contains(Register))
+                For Each Form As String In {"Form1", "frmSelectLanguage"}
+                    Dim Code As String = Saved(s, Project, Form & Ext)
+                    Assert.Equal(Added, Code.Contains(Register))
+                    Assert.Equal(Added, Text.RegularExpressions.Regex.IsMatch(Code, "(Sub|void) ml_UpdateControls\(\)"))
+                Next
+                Dim Prj As String = Saved(s, Project, Path.GetFileName(s.Dte.Solution.Item(Project).FullName))
+                Assert.Equal(Added, Saved(s, Project, "Form1" & Ext).Contains(Update))
                 Assert.Equal(Added, Prj.Contains("MLRuntime"))
                 Assert.Equal(Added, Saved(s, "Sample.sln").Contains("""MLRuntime"""))
             Next

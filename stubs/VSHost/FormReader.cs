@@ -219,7 +219,9 @@ namespace VSHost
             var comp = host.Container.Components[path[0]];
             if (path.Count == 1 && comp == null && value is IComponent c && c.Site == null && GetProperty(root, path[0]) == null)
             {
+                string text = (c as System.Windows.Forms.Control)?.Text;
                 host.Container.Add(c, path[0]);
+                if (c is System.Windows.Forms.Control ctl) ctl.Text = text; // Mono's designer gives a new control its site's name as text
                 return;
             }
             object target = comp ?? root;

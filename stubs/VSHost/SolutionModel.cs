@@ -299,7 +299,7 @@ namespace VSHost
                 var ext = System.IO.Path.GetExtension(path).ToLower();
                 el = new XElement("File", new XAttribute("RelPath", Relative(Proj.Dir, path)),
                     new XAttribute("BuildAction", ext == ".vb" || ext == ".cs" ? "Compile" : ext == ".resx" ? "EmbeddedResource" : "Content"));
-                if (ext == ".vb" || ext == ".cs") el.SetAttributeValue("SubType", "Code");
+                if (ext == ".vb" || ext == ".cs") el.SetAttributeValue("SubType", Regex.IsMatch(File.ReadAllText(path), @"(Inherits|:)\s*(System\.Windows\.Forms\.)?Form\b") ? "Form" : "Code");
                 if (Owner is ItemImpl p && p.Kind == ItemImpl.File) el.SetAttributeValue("DependentUpon", p.Name);
                 var include = Proj.Lang.Element("Files")?.Element("Include");
                 if (include == null) Proj.Lang.Add(new XElement("Files", include = new XElement("Include")));
