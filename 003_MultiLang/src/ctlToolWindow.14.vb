@@ -358,6 +358,15 @@ Partial Public Class ctlToolWindow
             fal = New frmAddLanguageSelect
             With fal
                 .AddForm()
+                ' The added dialog is a form: the controls tree takes it in, as Rescan Controls does,
+                ' so that runtime support finds it there.
+                If .DialogResult = DialogResult.OK Then
+                    If CurrentProject.SmartDeviceProject Then
+                        ScanInitializeComponentsWrapper()
+                    Else
+                        ControlsScanAsync()
+                    End If
+                End If
             End With
         Finally
             ' The form is disposed whether AddForm returns or throws.

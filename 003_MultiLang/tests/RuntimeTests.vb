@@ -68,9 +68,9 @@ Public Class RuntimeTests
         End Using
     End Sub
 
-    ' The language-select dialog is added first and the controls rescanned (the add-in scans them only
-    ' when asked): each form that gets the handler line gets its own ml_UpdateControls (the first
-    ' row of the dialog is the project's Form1).
+    ' The language-select dialog is added first, and the controls tree takes it in: each form that
+    ' gets the handler line gets its own ml_UpdateControls (the first row of the dialog is the
+    ' project's Form1).
     <Theory>
     <InlineData("VBApp", ".vb", "Button1.Text = ml_string(3, ""Say hello"" )", "AddHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls", "Updated|Removed")>
     <InlineData("CSApp", ".cs", "this.Text = ml.ml_string(1, ""C# Sample"" ) ;", "MLRuntime.MLRuntime.LanguageChanged += new MLRuntime.MLRuntime.LanguageChangedDelegate ( ml_UpdateControls ) ;", "Updated|Removed")>
@@ -80,7 +80,6 @@ Public Class RuntimeTests
             s.OpenProject(Project)
             s.Answer(Of frmAddLanguageSelect)(Sub(f) f.btOk.PerformClick())
             AddDialog(s)
-            MenuItem(s, "ContextMenuRescan", "RescanControls")
             s.WaitUntil(Function() s.Tool.tbMain.Enabled AndAlso Not s.Tool.ActionTimer.Enabled)
             Dim Done As New List(Of String)
             For Each Added As Boolean In {True, False}
