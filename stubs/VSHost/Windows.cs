@@ -230,10 +230,10 @@ namespace VSHost
             dte.Changed();
         }
 
-        /// <summary>View.ViewDesigner is available for a selected file of a designable SubType or with a .resx beside it.</summary>
+        /// <summary>View.ViewDesigner is available for a selected file of a designable SubType or with a .resx beside it, a C++ source file excepted (its form is designed in the header).</summary>
         internal bool SelectedIsDesignable => Selected?.Target is ItemImpl i && i.Kind == ItemImpl.File
             && (new[] { "Form", "UserControl", "Component", "Designer" }.Contains(i.Properties.Item("SubType").Value as string)
-                || File.Exists(Path.ChangeExtension(i.Path, ".resx")));
+                || !i.Path.EndsWith(".cpp", StringComparison.OrdinalIgnoreCase) && File.Exists(Path.ChangeExtension(i.Path, ".resx")));
 
         public UIHierarchyItems UIHierarchyItems => new UIHierarchyItemsImpl(this, Roots, this);
         public Window Parent => Window;
