@@ -527,7 +527,6 @@ Partial Public Class ctlToolWindow
         Dim AddOnIndex As Boolean
         Dim nic, nic3, nic4 As SourceNodeInfo
         Dim Index2 As Integer
-        Dim cmd As ADODB.Command
 
         With stSource
 
@@ -565,12 +564,7 @@ Partial Public Class ctlToolWindow
                                 AddOnIndex = True
                                 nic3.IsHidden = nic.IsHidden
                                 SetItemLevelForHiddenMode(Index2, False)
-                                cmd = New ADODB.Command
-                                cmd.ActiveConnection = CurrentProject.Pdb
-                                cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
-                                cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(nic3.IsHidden, 1, 0)))
-                                cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nic3.SourceScanID))
-                                cmd.Execute()
+                                StoreSiblingHidden(nic3)
                             End If
                         End If
                     Loop While AddOnIndex
@@ -593,12 +587,7 @@ Partial Public Class ctlToolWindow
                                     AddOnIndex = True
                                     nic4.IsHidden = nic.IsHidden
                                     SetItemLevelForHiddenMode(Index2, False)
-                                    cmd = New ADODB.Command
-                                    cmd.ActiveConnection = CurrentProject.Pdb
-                                    cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
-                                    cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(nic4.IsHidden, 1, 0)))
-                                    cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nic4.SourceScanID))
-                                    cmd.Execute()
+                                    StoreSiblingHidden(nic4)
                                 End If
                             End If
                         End If
@@ -626,6 +615,18 @@ Partial Public Class ctlToolWindow
                 'Handled actual line in code
             End If
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Stores the hidden state that ToggleHidden gave another string of the clicked statement.
+    ''' </summary>
+    Private Sub StoreSiblingHidden(ByVal Sibling As SourceNodeInfo)
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = CurrentProject.Pdb
+        cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(Sibling.IsHidden, 1, 0)))
+        cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Sibling.SourceScanID))
+        cmd.Execute()
     End Sub
 
     ''' <summary>

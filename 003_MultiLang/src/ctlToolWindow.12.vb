@@ -413,12 +413,7 @@ Exit_Sub:
                     DoubleScanAsync(True, True)
 
                 Case "RescanControls"
-                    'Do not call ControlsScan directly because caching could take place
-                    If CurrentProject.SmartDeviceProject Then
-                        ScanInitializeComponentsWrapper()
-                    Else
-                        ControlsScanAsync()
-                    End If
+                    RescanControls()
 
                 Case "RescanSourceCode"
                     SourceScanAsync()
@@ -434,6 +429,15 @@ Exit_Sub:
             frmError.ShowError(e2, "Unhandled error")
 
         End Try
+    End Sub
+
+    Private Sub RescanControls()
+        'Do not call ControlsScan directly because caching could take place
+        If CurrentProject.SmartDeviceProject Then
+            ScanInitializeComponentsWrapper()
+        Else
+            ControlsScanAsync()
+        End If
     End Sub
 
     Private Sub RescanSourceSingleModule(ByVal sender As Object, ByVal e As System.EventArgs)

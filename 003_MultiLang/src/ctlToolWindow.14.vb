@@ -360,13 +360,7 @@ Partial Public Class ctlToolWindow
                 .AddForm()
                 ' The added dialog is a form: the controls tree takes it in, as Rescan Controls does,
                 ' so that runtime support finds it there.
-                If .DialogResult = DialogResult.OK Then
-                    If CurrentProject.SmartDeviceProject Then
-                        ScanInitializeComponentsWrapper()
-                    Else
-                        ControlsScanAsync()
-                    End If
-                End If
+                If .DialogResult = DialogResult.OK Then RescanControls()
             End With
         Finally
             ' The form is disposed whether AddForm returns or throws.
