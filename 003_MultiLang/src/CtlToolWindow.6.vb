@@ -39,6 +39,7 @@ Partial Public Class ctlToolWindow
         ' previous one through ll, so this order rebuilds the saved tree layout.
         rs = CurrentProject.Pdb.Execute("SELECT * FROM ControlsScanResults ORDER BY ControlsScanID")
         rsProperties = CurrentProject.Pdb.Execute("SELECT * FROM Properties")
+        Try
 
         With spProgress
             .Text = ml_string(401, "Loading results of previous controls scan")
@@ -219,6 +220,11 @@ Partial Public Class ctlToolWindow
 
         ' rsTexts is held only for the length of the load.
         rsTexts = Nothing
+
+        Finally
+            rsProperties.Close()
+            rs.Close()
+        End Try
 
     End Sub
 
