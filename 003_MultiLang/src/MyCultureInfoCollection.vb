@@ -119,6 +119,7 @@ Public Class MyCultureInfo
         ' The size is converted to a whole number, so a fractional point size is not kept.
         Dim FontSize As Integer = mFont.Size
         RegKey.SetValue(LangKey & "size", FontSize)
+        RegKey.Close()
     End Sub
 
     Private Function GetStoredLanguageFont()
@@ -143,6 +144,7 @@ Public Class MyCultureInfo
             mFont = New Drawing.Font(FontName, FontSize)
 
         End If
+        RegKey.Close()
 
     End Function
 
@@ -363,10 +365,14 @@ Public Class MyCultureInfoCollection
         ' read from database
         Dim Rs As ADODB.Recordset
         Rs = pdb.Execute("SELECT * FROM Languages")
-        While Not Rs.EOF
-            AddLCID(Rs.Fields("LanguageID").Value)
-            Rs.MoveNext()
-        End While
+        Try
+            While Not Rs.EOF
+                AddLCID(Rs.Fields("LanguageID").Value)
+                Rs.MoveNext()
+            End While
+        Finally
+            Rs.Close()
+        End Try
 
     End Sub
 End Class
