@@ -212,6 +212,11 @@ Public Class SmoothProgress
             objTextBrush.Color = Color.White
             'Draw the text again from the bar to the right side 
             objGraphics.DrawString(MyBase.Text, objFont, objTextBrush, Me.ClientRectangle.Width / 2, Me.ClientRectangle.Height / 2, objStringFormat)
+
+            objStringFormat.Dispose()
+            objTextBrush.Dispose()
+            objFont.Dispose()
+            objBrush.Dispose()
         Catch ex As Exception
             ' Paint errors go to the error form instead of propagating out of the paint handler.
             Dim frmE As New frmError
@@ -221,6 +226,10 @@ Public Class SmoothProgress
 
     Private Sub ml_UpdateControls()
 
+    End Sub
+
+    Private Sub SmoothProgress_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler MLRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
     End Sub
 
 
