@@ -371,6 +371,7 @@ Friend Class clsAddInSettings
         Dim regkey As Microsoft.Win32.RegistryKey
 
         regkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeySettings)
+        Try
 
         'Save my stuff
         regkey.SetValue("LicenseKey", mLicenseKey)
@@ -418,6 +419,9 @@ Friend Class clsAddInSettings
         regkey.SetValue("UiLanguage", mUiCulture.Name)
         ' Saved as the enum's underlying integer, so the member order in enumStartupMode matters.
         regkey.SetValue("UiLanguageMode", CInt(mUiLanguageMode))
+        Finally
+            regkey.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -439,6 +443,7 @@ Friend Class clsAddInSettings
         Dim sLanguageCode As String
 
         regkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeySettings)
+        Try
 
         ' A missing string value loads as an empty string, so these fields start out non-Nothing.
         mLicenseKey = CStr(regkey.GetValue("LicenseKey", ""))
@@ -493,5 +498,8 @@ Friend Class clsAddInSettings
         Else
             mUiCulture = System.Globalization.CultureInfo.CreateSpecificCulture(sLanguageCode)
         End If
+        Finally
+            regkey.Close()
+        End Try
     End Sub
 End Class
