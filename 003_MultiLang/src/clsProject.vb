@@ -801,7 +801,7 @@ Friend Class clsProject
                 If rs2.RecordCount > 1 Then
                     clsMessage.ShowMessage(String.Format(MLString.ml_string(381, "Multiple distinct texts for StringID={0} and LanguageID={1}"), StrID, LangID), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     bNoMoreDistinct = True
-                Else
+                ElseIf Not rs2.EOF Then
                     ExistingText = rs2.Fields("LanguageText").Value
 
                     ' get rid of them all
@@ -1207,7 +1207,7 @@ Friend Class clsProject
                 .Properties("Description").Value = "True if the property is hidden."
             End With
             t.Columns.Append(c)
-            mPdbConnection.Execute("UPDATE Properties SET Selected = 0")
+            mPdbConnection.Execute("UPDATE Properties SET Hidden = 0")
         End If
 
         c = Nothing

@@ -7,11 +7,18 @@ Public Class ProjectDatabaseTests
 
     ''' <summary>
     ''' Makes VBApp the current project with a copy of the shipped template as its database, opened and
-    ''' converted by clsProject as selecting the project does, without the scan.
+    ''' converted by clsProject as selecting the project does, without the scan. OldRows are written
+    ''' into the copy before it is opened.
     ''' </summary>
-    Friend Shared Sub OpenTemplateCopy(ByVal s As AddInSession)
+    Friend Shared Sub OpenTemplateCopy(ByVal s As AddInSession, ByVal ParamArray OldRows() As String)
         Dim Db As String = Path.Combine(s.Folder, "VBApp", "VBApp_ml.mdb")
         File.Copy(Path.Combine(AddInSession.Here, "Templates", "Template.mdb"), Db)
+        Dim Old As New ADODB.Connection
+        Old.Open(MakeConnectString(Db))
+        For Each Sql As String In OldRows
+            Old.Execute(Sql)
+        Next
+        Old.Close()
         CurrentProject = New clsProject(s.Dte.Solution.Projects.Item(1))
         CurrentProject.Project.ProjectItems.AddFromFile(Db)
         Assert.True(CurrentProject.OpenExistingDatabase())
@@ -44,6 +51,20 @@ Public Class ProjectDatabaseTests
             CurrentProject.CloseDatabase()
             Assert.True(CurrentProject.OpenExistingDatabase())
             Assert.True(CurrentProject.Dirty)
+            CurrentProject.CloseDatabase()
+        End Using
+    End Sub
+
+    ' A version 2 database with a property and, for German, two texts that each stand in another
+    ' language: opening drops both, and the conversion keeps the property selected.
+    <Fact>
+    Public Sub AnOldDatabaseOpensWithoutItsDuplicateTextsAndKeepsItsPropertySelected()
+        Using s As New AddInSession
+            OpenTemplateCopy(s, "INSERT INTO Properties VALUES ('Form1.vb', 'Button1.Text', 1)",
+                             "INSERT INTO GeneralTexts VALUES (1, 1031, 'A')", "INSERT INTO GeneralTexts VALUES (1, 1031, 'B')",
+                             "INSERT INTO GeneralTexts VALUES (1, 1033, 'A')", "INSERT INTO GeneralTexts VALUES (1, 1036, 'B')")
+            Assert.Equal(0, CInt(ControlsTests.Scalar("SELECT COUNT(*) FROM GeneralTexts WHERE LanguageID = 1031")))
+            Assert.True(CBool(ControlsTests.Scalar("SELECT Selected FROM Properties")))
             CurrentProject.CloseDatabase()
         End Using
     End Sub
