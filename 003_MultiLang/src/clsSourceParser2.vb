@@ -291,7 +291,7 @@ Public Class clsSourceParser2
                         End Select
                 End Select
             End If
-            If Not mEpCurrent.AtEndOfLine Then mEpCurrent.CharRight(1)
+            If Not mEpCurrent.AtEndOfLine AndAlso mEpCurrent.EqualTo(epNext) Then mEpCurrent.CharRight(1)
         Loop
         ' Everything scanned, which may span several lines.
         mOriginalString = mEpStart.GetText(mEpCurrent)
@@ -428,7 +428,7 @@ Public Class clsSourceParser2
                         End Select
                 End Select
             End If
-            If Not mEpCurrent.AtEndOfLine Then mEpCurrent.CharRight(1)
+            If Not mEpCurrent.AtEndOfLine AndAlso mEpCurrent.EqualTo(epNext) Then mEpCurrent.CharRight(1)
         Loop
         mOriginalString = mEpStart.GetText(mEpCurrent)
         mEndLine = epStart.Line
@@ -526,7 +526,7 @@ Public Class clsSourceParser2
                 End Select
             End If
 
-            If Not mEpCurrent.AtEndOfLine Then mEpCurrent.CharRight(1)
+            If Not mEpCurrent.AtEndOfLine AndAlso mEpCurrent.EqualTo(epNext) Then mEpCurrent.CharRight(1)
             If mParserLanguage = enumProgrammingLanguage.clVisualBasic AndAlso mEpCurrent.AtEndOfLine Then
                 'Check for continuation line.
                 Dim LineStr As String

@@ -292,7 +292,8 @@ Public Class SourceTests
     End Sub
 
     ' The add-in's parser on the host's text (issues 6 and 9): literals found with their places,
-    ' wrapped in the ml_string call of the language, unwrapped and rewritten.
+    ' wrapped in the ml_string call of the language, unwrapped and rewritten, and a hide marker seen
+    ' right after the closing quote.
     <Theory>
     <InlineData("VBApp/Greeting.vb", enumProgrammingLanguage.clVisualBasic, 7, "Hello!", 16, "Return ml_string(3, ""Hello!"")")>
     <InlineData("CSApp/Messages.cs", enumProgrammingLanguage.clCSharp, 14, "Nice to meet you, ", 11, "return ml.ml_string(3, ""Nice to meet you, "") + name")>
@@ -323,6 +324,12 @@ Public Class SourceTests
             Parser(0).QuickUpdateString("Hi you")
             s.Dte.ExecuteCommand("File.SaveAll")
             Assert.Contains("""Hi you""", File.ReadAllLines(Path.Combine(s.Folder, Name))(Line - 1))
+            Dim Edit As EnvDTE.EditPoint = Doc.StartPoint.CreateEditPoint()
+            Edit.MoveToLineAndOffset(Line, Edit.GetLines(Line, Line + 1).IndexOf("""Hi you""") + 9)
+            Edit.Insert(If(Language = enumProgrammingLanguage.clVisualBasic, "'", "//") & "MLHIDE")
+            ep.MoveToLineAndOffset(Line, 1)
+            Parser.Parse(ep)
+            Assert.True(Parser.IsHidden)
         End Using
     End Sub
 
