@@ -41,12 +41,14 @@ Public Class clsToolboxBitmapCache
             BlobLen = Rs.Fields("ToolboxBitmap").ActualSize
             BlobStr = New System.IO.MemoryStream
             BlobStr.Write(Rs.Fields("ToolboxBitmap").GetChunk(BlobLen), 0, BlobLen)
+            BlobStr.Position = 0
             Image = New System.Drawing.Bitmap(BlobStr)
             OlePic = OLECvt.ToOLEPic(Image)
             ' store in cache
             Cache.Add(ProgID, OlePic)
             Rs.MoveNext()
         End While
+        Rs.Close()
 
     End Sub
 
@@ -95,8 +97,10 @@ Public Class clsToolboxBitmapCache
                             Image.MakeTransparent(TransColor)
                             Grap.Clear(System.Drawing.Color.White)
                             Grap.DrawImage(Image, 1, 0)
+                            Image.Dispose()
                             Image = Bmp1716
                         End If
+                        ResStream.Dispose()
                     End If
                 Catch
                     ' Any failure while reading the resource means no picture. Nothing is cached
