@@ -460,7 +460,7 @@ Partial Public Class ctlToolWindow
 
     ''' <summary>
     ''' Same as UpdateLanguageStringSource, but NewText is stored for every project language. No
-    ''' stores the cloned ID in the source code, but the SourceScanResults row is not updated here.
+    ''' stores the cloned ID in the source code and in the SourceScanResults row.
     ''' </summary>
     Private Function UpdateAllLanguageStringsSource(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As DialogResult
         Dim CultureInfo As MyCultureInfo
@@ -490,6 +490,9 @@ Partial Public Class ctlToolWindow
                 SourceInfo.StringID = CurrentProject.CloneStringId(SourceInfo.StringID)
 
                 .CellText(Index, 1) = CStr(SourceInfo.StringID)
+
+                ' Update database
+                StoreSourceStringID(SourceInfo)
 
                 ' Update sourcelines database
                 Pit = GetPit(SourceInfo.ComponentName)

@@ -630,6 +630,18 @@ Partial Public Class ctlToolWindow
     End Sub
 
     ''' <summary>
+    ''' Stores the string ID that a source row was given in its SourceScanResults row.
+    ''' </summary>
+    Private Sub StoreSourceStringID(ByVal Info As SourceNodeInfo)
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = CurrentProject.Pdb
+        cmd.CommandText = "UPDATE SourceScanResults SET StringID = ? WHERE SourceScanID = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("StringID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Info.StringID))
+        cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Info.SourceScanID))
+        cmd.Execute()
+    End Sub
+
+    ''' <summary>
     ''' Toggles hidden for a property row in the controls tree and stores it in Properties. When no
     ''' row exists yet, one is created with no StringID and not selected.
     ''' </summary>
