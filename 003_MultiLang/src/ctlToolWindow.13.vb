@@ -108,6 +108,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -183,6 +184,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -390,6 +392,7 @@ Partial Public Class ctlToolWindow
 
                         If NewCtrl Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CI.FullPropName)
+                            Z = Z + .DependentCount(Z, 1)
                         Else
                             '*** now process the complex findexmanager ***
                             Me.ExportPropertyNodes(Z, LangColumn, NewCtrl)
@@ -685,6 +688,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -848,6 +852,7 @@ Partial Public Class ctlToolWindow
 
                         If NewCtrl Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CI.FullPropName)
+                            Z = Z + .DependentCount(Z, 1)
                         Else
                             '*** now process the complex findexmanager ***
                             Me.CompareResourcesForPropertyNodes(Z, LangColumn, NewCtrl)

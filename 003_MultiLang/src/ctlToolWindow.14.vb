@@ -219,6 +219,7 @@ Partial Public Class ctlToolWindow
                         Value = GetChildViaPropertyDescriptor(Ctrl, CNI.SimpleName)
                         If Value Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CNI.FullPropName)
+                            nChildIndex += .DependentCount(nChildIndex, 1)
 
                         Else
                             ImportPropertyNodes(nChildIndex, mci, Value, LicenseFailed)
