@@ -544,7 +544,7 @@ Partial Public Class ctlToolWindow
                             modControlsTreeUtil.IndexForComponentInControlsTree(CopyInfo.ComponentName, i)
 
                             If i = -1 Then
-                                StartIndex = -1
+                                StartIndex = 0
                                 EndIndex = -1
                             Else
                                 StartIndex = stControls.FirstDependent(i)
@@ -625,7 +625,7 @@ Partial Public Class ctlToolWindow
                                 IndexForComponentInSourceCodeTree(CopyInfo.ComponentName, i, j)
 
                                 If i = -1 Then
-                                    StartIndex = -1
+                                    StartIndex = 0
                                     EndIndex = -1
                                 Else
                                     StartIndex = stSource.FirstDependent(i)
@@ -834,7 +834,7 @@ Partial Public Class ctlToolWindow
                 .ColumnMinWidth(2) = 20
                 .ColumnWidth(2) = 30
             Else
-                .ColumnStyle(2) = .ColumnStyle(2) And SftTree.SftTreeColumnStyleConstants.sftColumnStyleColumnHidden
+                .ColumnStyle(2) = .ColumnStyle(2) Or SftTree.SftTreeColumnStyleConstants.sftColumnStyleColumnHidden
                 .ColumnMinWidth(2) = 0
                 .ColumnWidth(2) = 0
             End If
