@@ -127,6 +127,7 @@ Partial Public Class ctlToolWindow
                     StringID = CurrentProject.CloneStringId(StringID)
                     .set_CellText(MouseClickIndex, 1, CStr(StringID))
                     si.StringID = StringID
+                    StoreSourceStringID(si)
 
                     Dim pit As ProjectItem
                     pit = GetPit(si.ComponentName)
@@ -220,8 +221,8 @@ Partial Public Class ctlToolWindow
                         frm = Nothing
                     End Try
                     If Result = DialogResult.OK Then
-                        ' Nothing is swapped when the chosen ID equals the current one.
-                        If NewStringID <> StringID Then
+                        ' -1 means no entry was chosen. Nothing is swapped when the chosen ID equals the current one.
+                        If NewStringID <> -1 AndAlso NewStringID <> StringID Then
                             SwapStringIdInSourceCode(MouseClickIndex, NewStringID)
                         End If
                     End If
