@@ -62,6 +62,7 @@ Partial Public Class ctlToolWindow
 										i = i + 1
 										rs.MoveNext()
 									Loop
+									rs.Close()
 									rs = Nothing
 									Me.mFilterService = New clsFilterService(.oHost, SelectedPropNames)
 								End If
@@ -557,6 +558,8 @@ Partial Public Class ctlToolWindow
 		End With
 
 		' The recordsets opened for the scan are released here.
+		rsProjProps.Close()
+		rsTexts.Close()
 		rsProjProps = Nothing
 		rsTexts = Nothing
 

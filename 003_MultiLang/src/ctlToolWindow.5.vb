@@ -492,6 +492,8 @@ Partial Public Class ctlToolWindow
             .BulkUpdate = False
             .Refresh()
         End With
+        rsProjProps.Close()
+        rsTexts.Close()
         rsProjProps = Nothing
         rsTexts = Nothing
         ' Restore runs before the cache is rebuilt, so the stored Expanded flags reflect the
