@@ -127,6 +127,12 @@ Partial Public Class ctlToolWindow
     ''' -----------------------------------------------------------------------------
     Public Sub TermAddInWindow()
 
+        ' Release the active designer events:
+        If Not iCCS Is Nothing Then
+            RemoveHandler iCCS.ComponentChanged, AddressOf OnComponentChanged
+            iCCS = Nothing
+        End If
+
         ' Release Solutionevents and windowevents:
         SolutionEv = Nothing
         WindowEv = Nothing
@@ -422,10 +428,16 @@ Partial Public Class ctlToolWindow
             ' to it.
             If DlgRes = Windows.Forms.DialogResult.Yes Then
                 Call AddLanguageToProject(ci)
-                ' Apply the language to the active designer:
-                comp = GetFormOrControlComponent(iActiveDesigner)
-                PropDesc = System.ComponentModel.TypeDescriptor.GetProperties(comp).Item("Language")
-                PropDesc.SetValue(comp, ci)
+                ' If only the neutral parent was added, the designer takes the parent language:
+                If Not ci.IsNeutralCulture AndAlso Not CurrentProject.Languages.ExistsByLCID(ci.LCID) AndAlso CurrentProject.Languages.ExistsByLCID(ci.Parent.LCID) Then
+                    ci = ci.Parent
+                End If
+                ' Apply the language to the active designer, if it is now part of the project:
+                If CurrentProject.Languages.ExistsByLCID(ci.LCID) Then
+                    comp = GetFormOrControlComponent(iActiveDesigner)
+                    PropDesc = System.ComponentModel.TypeDescriptor.GetProperties(comp).Item("Language")
+                    PropDesc.SetValue(comp, ci)
+                End If
             Else
                 ' Declining leaves the designer in its language, but the combo switches to the
                 ' invariant entry. If there is no invariant entry, the selection stays unchanged.
