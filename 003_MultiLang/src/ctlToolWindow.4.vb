@@ -628,6 +628,7 @@ Partial Public Class ctlToolWindow
                 spProgress.Value += 1
                 rsDb.MoveNext()
             Loop
+            rsDb.Close()
         End With
     End Sub
 #End Region
