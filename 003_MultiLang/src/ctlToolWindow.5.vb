@@ -572,6 +572,8 @@ Partial Public Class ctlToolWindow
                 End If
             Next
         End With
+        rs.Close()
+        rs = Nothing
     End Sub
 
     Private Sub RestoreControlsExpandStatus()
@@ -595,6 +597,8 @@ Partial Public Class ctlToolWindow
                 End If
             Next
         End With
+        rs.Close()
+        rs = Nothing
     End Sub
 
 End Class
