@@ -412,6 +412,7 @@ Partial Public Class ctlToolWindow
     Private Sub DoubleReloadLanguageColumns()
 
         rsTexts = CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts")
+        Try
 
         Dim sp As AxSftTree.AxSftTree
         Dim nci As ControlsNodeInfo
@@ -461,7 +462,10 @@ Partial Public Class ctlToolWindow
 
         sp = Nothing
 
-        rsTexts = Nothing
+        Finally
+            If Not rsTexts Is Nothing Then rsTexts.Close()
+            rsTexts = Nothing
+        End Try
 
     End Sub
 
