@@ -526,7 +526,7 @@ Partial Public Class ctlToolWindow
 
         With rsTexts
             .Filter = "StringID = " & StringID & " AND LanguageID = " & LangId
-            If .EOF Then
+            If .EOF OrElse IsDBNull(.Fields("LanguageText").Value) Then
                 Return ""
             Else
                 Return .Fields("LanguageText").Value
