@@ -75,6 +75,7 @@ Partial Public Class ctlToolWindow
                 End If
                 rsGeneralTexts.MoveNext()
             Loop
+            rsGeneralTexts.Close()
         End If
         Return ExistingStringID
     End Function
