@@ -9,6 +9,7 @@ Friend Class frmAddLanguage
     Private Response As DialogResult
     Private Project As clsProject
     Private rsLang As Recordset
+    Private addedCulture As MyCultureInfo
 
     Public Sub New()
         MyBase.New()
@@ -57,7 +58,7 @@ Friend Class frmAddLanguage
         Dim copyCulture As MyCultureInfo
 
         ' get desired language
-        newCulture = LangList.SelectedMyCulture
+        newCulture = addedCulture
 
         ' this code is going to be a mess :-(
         If Response = DialogResult.OK Then
@@ -140,6 +141,7 @@ Friend Class frmAddLanguage
 
         If canLeave = True Then
             Project.Languages.AddToPdb(localCulture, Project.Pdb)
+            addedCulture = localCulture
             Response = DialogResult.OK
             Close()
         End If
