@@ -433,17 +433,22 @@ Public Class frmAlternativeRuntimeSupport
                 With stComponents
                     n = .FindStringExact(0, enumComponentsColumns.colName, CodeClass.Name)
                     If n <> -1 Then
+                        Constructor = Nothing
                         Select Case CurrentProject.Project.Kind
                             Case "{F184B08F-C81C-45F6-A57F-5ABD9991F28F}", "{CB4CE8C6-1BDB-4dc7-A4D3-65A1999772F8}"
                                 Constructor = FindFunctionRecursive2(ClassElement, "New")
                             Case "{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}", "{20D4826A-C6FA-45db-90F4-C717570B9F32}"
                                 Constructor = FindFunctionRecursive2(ClassElement, ClassElement.Name)
                         End Select
-                        StartPoint = Constructor.StartPoint.CreateEditPoint
-                        ' FindPattern searches forward past the constructor into the rest of the
-                        ' file, which is why the match position is checked against
-                        ' Constructor.EndPoint next.
-                        bFound = StartPoint.FindPattern("^[ \t]*ml_UpdateControls", vsFindOptions.vsFindOptionsRegularExpression, LastPoint)
+                        If Constructor Is Nothing Then
+                            bFound = False
+                        Else
+                            StartPoint = Constructor.StartPoint.CreateEditPoint
+                            ' FindPattern searches forward past the constructor into the rest of the
+                            ' file, which is why the match position is checked against
+                            ' Constructor.EndPoint next.
+                            bFound = StartPoint.FindPattern("^[ \t]*ml_UpdateControls", vsFindOptions.vsFindOptionsRegularExpression, LastPoint)
+                        End If
                         ' A match after the constructor's end belongs to other code and must be
                         ' left alone.
                         If bFound AndAlso LastPoint.LessThan(Constructor.EndPoint) Then 'do not remove outside constructor
