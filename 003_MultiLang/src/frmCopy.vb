@@ -84,14 +84,20 @@ Public Class frmCopy
         Select Case CopyInfo.Scope1
             Case enumCopyScope.csSingleText
                 ' Single-text scope needs a StringID, otherwise the component scope is used
-                ' instead.
+                ' instead, or the project scope when no component is given.
                 If StringID <> -1 Then
                     rbScopeSingle.Checked = True
+                ElseIf pit Is Nothing Then
+                    rbScopeProject.Checked = True
                 Else
                     rbScopeComponent.Checked = True
                 End If
             Case enumCopyScope.csComponent
-                rbScopeComponent.Checked = True
+                If pit Is Nothing Then
+                    rbScopeProject.Checked = True
+                Else
+                    rbScopeComponent.Checked = True
+                End If
             Case enumCopyScope.csProject
                 rbScopeProject.Checked = True
         End Select
@@ -177,6 +183,7 @@ Public Class frmCopy
         End If
         ' The recordset is released after the dialog closes. Later preview refreshes then show
         ' mCurrentText.
+        If Not (rsTexts Is Nothing) Then rsTexts.Close()
         rsTexts = Nothing
     End Function
 
