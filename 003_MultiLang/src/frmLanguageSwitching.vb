@@ -126,7 +126,7 @@ Public Class frmLanguageSwitching
 
         ' Show the form
 
-        ShowDialog()
+        AddSupport = ShowDialog()
 
         ' Release resources
 
@@ -721,6 +721,7 @@ Public Class frmLanguageSwitching
                 ' The loop ends right after the removal, so the Projects collection is not
                 ' enumerated after it has changed.
                 oDte.Solution.Remove(prjObj)
+                mMLRuntimeProject = Nothing
 
                 stActions.CellPicture(enumActionsRows.rowProjectMLRuntime, enumActionsColumns.colDone) = mGreenCheck
                 stActions.CellText(enumActionsRows.rowProjectMLRuntime, enumActionsColumns.colDone) = "Removed"
