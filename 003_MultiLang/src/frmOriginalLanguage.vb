@@ -70,7 +70,7 @@ Partial Public Class frmOriginalLanguage
         ' turned into Cancel here and no settings are saved.
         If ciOriginal Is Nothing Then
             Response = DialogResult.Cancel
-        Else
+        ElseIf Response = DialogResult.OK Then
             Dim bAlwaysSave As Boolean = chkAlwaysScanSourceCode.CheckState = CheckState.Checked
             CurrentProject.SaveBoolAttribute("AlwaysRescanSource", bAlwaysSave)
             Dim bAlwaysScanControls As Boolean = chkAlwaysScanControls.CheckState = CheckState.Checked
@@ -123,9 +123,9 @@ Partial Public Class frmOriginalLanguage
             .lblCommentTitle.Text = ml_string(444, "Comment for hidden lines")
             .lblOriginalLanguage.Text = ml_string(152, "Select the original language of the project")
             .tbCommentPrefix.Lines(0) = ml_string(442, "'")
-            .tbCommentPrefix.Text = ml_string(441, "'")
+            If String.IsNullOrEmpty(.tbCommentPrefix.Text) Then .tbCommentPrefix.Text = ml_string(441, "'")
             .tbMlHide.Lines(0) = ml_string(443, "MLHIDE")
-            .tbMlHide.Text = ml_string(443, "MLHIDE")
+            If String.IsNullOrEmpty(.tbMlHide.Text) Then .tbMlHide.Text = ml_string(443, "MLHIDE")
             .tpLanguage.Text = ml_string(396, "Language")
             .tpOptions.Text = ml_string(435, "Options")
         End With
