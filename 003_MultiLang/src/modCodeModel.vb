@@ -70,6 +70,7 @@ Module modCodeModel
                     FirstLine = FoundElement.StartPoint.Line
                     LastLine = FoundElement.EndPoint.Line
                     FindFunction = True
+                    Exit For
                 End If
             Next
         End If
@@ -314,12 +315,12 @@ Module modCodeModel
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ml_string(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ )" & vbCrLf)
                                 Case PrjKind2.prjKindSDECSharpProject, PrjKind.prjKindCSharpProject
                                     ResourceName = Replace(ResourceName, "$this", "this")
-                                    NewString = Replace(ResourceString, """", "\""")
+                                    NewString = Replace(Replace(ResourceString, "\", "\\"), """", "\""")
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ml.ml_string(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ ) ;" & vbCrLf)
                                 Case PrjKind2.prjKindCpp
                                     ResourceName = Replace(ResourceName, "$this", "this")
                                     ResourceName = Replace(ResourceName, ".", "->")
-                                    NewString = Replace(ResourceString, """", "\""")
+                                    NewString = Replace(Replace(ResourceString, "\", "\\"), """", "\""")
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ML_STRING(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ ) ;" & vbCrLf)
                             End Select
                         End If
