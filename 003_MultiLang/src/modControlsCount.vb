@@ -55,6 +55,7 @@ Module modControlsCount
     Public Sub SaveControlsCountTable()
         rsControlsCount.ActiveConnection = cn
         rsControlsCount.UpdateBatch()
+        rsControlsCount.Close()
         rsControlsCount = Nothing
         cn = Nothing
     End Sub
