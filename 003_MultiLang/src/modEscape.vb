@@ -43,9 +43,8 @@ Module modEscape
                         Case "0"c
                             Temp.Append(ControlChars.NullChar)
                         Case "x"c
-                            ' Hex digits are read in groups of up to 4, and further hex digits
-                            ' start another character. For example, "\x41424" gives U+4142
-                            ' followed by U+0004.
+                            ' Up to 4 hex digits form one character. For example, "\x41424"
+                            ' gives U+4142 then "4".
                             Do While I < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I))
                                 J = 1
                                 Do While J < 4 AndAlso I + J < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I + J))
@@ -54,6 +53,7 @@ Module modEscape
                                 Num = InputString.Substring(I, J)
                                 I = I + J
                                 Temp.Append(ChrW(CInt(CLng("&H" & Num))))
+                                Exit Do
                             Loop
                         Case "u"c
                             If I + 3 < InputString.Length Then
@@ -62,15 +62,12 @@ Module modEscape
                                 Temp.Append(ChrW(CInt(CLng("&H" & Num))))
                             End If
                         Case "U"c
-                            ' \U needs 8 characters, read as two 4-digit halves. Each half is
-                            ' appended as its own character.
+                            ' \U needs 8 characters, read as one code point and appended
+                            ' as a surrogate pair when it lies outside the basic plane.
                             If I + 7 < InputString.Length Then
-                                Num = InputString.Substring(I, 4)
-                                I = I + 4
-                                Temp.Append(Chr(CInt(CLng("&H" & Num))))
-                                Num = InputString.Substring(I, 4)
-                                I = I + 4
-                                Temp.Append(Chr(CInt(CLng("&H" & Num))))
+                                Num = InputString.Substring(I, 8)
+                                I = I + 8
+                                Temp.Append(Char.ConvertFromUtf32(CInt(CLng("&H" & Num))))
                             End If
                     End Select
                 End If
@@ -112,10 +109,12 @@ Module modEscape
                             Temp.Append(ControlChars.Tab)
                         Case "v"c
                             Temp.Append(ControlChars.VerticalTab)
+                        Case "?"c
+                            Temp.Append(C)
                         ' The first digit is stepped back onto so it counts as part of the number.
-                        ' Digits are read in groups of up to 3 octal digits. For example, "\101"
-                        ' gives "A", and "\1014" gives "A" then Chr(4).
-                        Case "0"c, "1"c, "2"c, "3"c
+                        ' Up to 3 octal digits form one character. For example, "\101"
+                        ' gives "A", and "\1014" gives "A" then "4".
+                        Case "0"c, "1"c, "2"c, "3"c, "4"c, "5"c, "6"c, "7"c
                             I = I - 1
                             Do While I < InputString.Length AndAlso "01234567".IndexOf(InputString.Chars(I)) <> -1
                                 J = 1
@@ -125,6 +124,7 @@ Module modEscape
                                 Num = InputString.Substring(I, J)
                                 I = I + J
                                 Temp.Append(Chr(CInt(CLng("&O" & Num))))
+                                Exit Do
                             Loop
                         ' \X and \x are decoded the same way, with up to 4 hex digits per
                         ' character.
@@ -136,7 +136,7 @@ Module modEscape
                                 Loop
                                 Num = InputString.Substring(I, J)
                                 I = I + J
-                                Temp.Append(Chr(CInt(CLng("&H" & Num))))
+                                Temp.Append(ChrW(CInt(CLng("&H" & Num))))
                             Loop
                         Case "x"c
                             Do While I < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I))
@@ -146,7 +146,7 @@ Module modEscape
                                 Loop
                                 Num = InputString.Substring(I, J)
                                 I = I + J
-                                Temp.Append(Chr(CInt(CLng("&H" & Num))))
+                                Temp.Append(ChrW(CInt(CLng("&H" & Num))))
                             Loop
                     End Select
                 End If

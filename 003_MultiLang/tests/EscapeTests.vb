@@ -15,8 +15,8 @@ Public Class EscapeTests
 
     <Fact>
     Public Sub NumericEscapesAreReadInGroups()
-        Assert.Equal(ChrW(&H4142) & ChrW(4), UnEscapeCS("\x41424"))
-        Assert.Equal("A" & Chr(4), UnEscapeCPP("\1014"))
+        Assert.Equal(ChrW(&H4142) & "4", UnEscapeCS("\x41424"))
+        Assert.Equal("A4", UnEscapeCPP("\1014"))
     End Sub
 
     <Fact>
