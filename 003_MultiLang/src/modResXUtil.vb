@@ -158,6 +158,7 @@ Module modResXUtil
             End If
         Next
 
+        SrcRs.Close()
         SrcRs = Nothing
     End Sub
 
