@@ -44,6 +44,7 @@ Module modVSNetUtil
                     If TypeOf (Wnd.Object) Is TextWindow Then
                         WasOpen = True
                         TW = Wnd.Object
+                        Exit For
                     End If
                 Next
             End If
@@ -56,6 +57,7 @@ Module modVSNetUtil
                 For Each Wnd In Doc.Windows
                     If TypeOf (Wnd.Object) Is TextWindow Then
                         TW = Wnd.Object
+                        Exit For
                     End If
                 Next
             End If
