@@ -291,7 +291,7 @@ Public Class SourceTests
         End Using
     End Sub
 
-    ' The add-in's parser on the host's text (issues 6 and 9): literals found with their places,
+    ' The add-in's parser on the host's text: literals found with their places,
     ' wrapped in the ml_string call of the language, unwrapped and rewritten, and a hide marker seen
     ' right after the closing quote.
     <Theory>
