@@ -175,10 +175,10 @@ Public Class frmAlternativeRuntimeSupport
                 If eventArgs.index <> -1 _
                     AndAlso eventArgs.button = 1 _
                         Then
-                    ' Only area type 10 in the select column toggles; other clicks on the row do
+                    ' Only the check box area in the select column toggles; other clicks on the row do
                     ' nothing.
                     Select Case eventArgs.areaType
-                        Case 10
+                        Case enumAreaType.AreaCheckboxLine
                             If eventArgs.colNum = enumActionsColumns.colSelect Then
                                 ' Any nonzero value counts as selected, so the click clears it to
                                 ' 0; only 0 turns into 1.

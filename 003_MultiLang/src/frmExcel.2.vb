@@ -437,7 +437,7 @@ Partial Public Class frmExcel
                 .ItemData(idx) = sicLang.CultureInfo.LCID
 
                 'Set the falg in the first column
-                .CellPicture(idx, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(1))
+                .CellPicture(idx, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(enumImages.imChecked))
 
                 'Initialze ItemDataTag to True
                 .ItemDataTag(idx) = True
@@ -486,7 +486,7 @@ Partial Public Class frmExcel
                             If hit = -1 Then
                                 hit = stLanguages.AddItem(langName)
                                 stLanguages.ItemData(hit) = lcid
-                                stLanguages.CellPicture(hit, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(1))
+                                stLanguages.CellPicture(hit, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(enumImages.imChecked))
 
                                 'Initialze ItemDataTag to True
                                 stLanguages.ItemDataTag(hit) = True

@@ -605,7 +605,7 @@ Partial Public Class frmExcel
                 If e.index <> -1 _
                 AndAlso e.button = 1 Then
                     Select Case e.areaType
-                        Case 10 ' Checkbox area
+                        Case enumAreaType.AreaCheckboxLine
                             If e.colNum = 0 Then
                                 ToggleLanguage(e.index)
                             End If

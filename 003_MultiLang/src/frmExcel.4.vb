@@ -22,9 +22,9 @@ Partial Public Class frmExcel
         Try
             With Me.stLanguages
                 Dim Index As Integer = .ListIndex
-                ' Key code 32 is the Space key, and a ListIndex of -1 means no row is selected, so
+                ' A ListIndex of -1 means no row is selected, so
                 ' Space only toggles when a row has focus.
-                If (Index <> -1 AndAlso e.keyCode = 32) Then
+                If (Index <> -1 AndAlso e.keyCode = Keys.Space) Then
                     Me.ToggleLanguage(Index)
                 End If
             End With

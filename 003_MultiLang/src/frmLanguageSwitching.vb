@@ -385,7 +385,7 @@ Public Class frmLanguageSwitching
 
                 Select Case e.areaType
 
-                    Case 10
+                    Case enumAreaType.AreaCheckboxLine
 
                         If e.colNum = enumActionsColumns.colSelect Then
 
