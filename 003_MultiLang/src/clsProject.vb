@@ -410,7 +410,7 @@ Friend Class clsProject
         Dim langid As Integer
         Dim dlg As frmOriginalLanguage
         Dim eResult As System.Windows.Forms.DialogResult
-        Dim newultrachar As MyCultureInfo
+        Dim ciOriginal As MyCultureInfo
         Dim info As System.Globalization.CultureInfo
 
 
@@ -429,11 +429,11 @@ Friend Class clsProject
 
         If Not bOk Then
             dlg = New frmOriginalLanguage
-            eResult = dlg.ShowLangDialog(newultrachar)
+            eResult = dlg.ShowLangDialog(ciOriginal)
             ' On Cancel, OriginalCulture keeps its previous value, which may be Nothing.
             If eResult = Windows.Forms.DialogResult.OK Then
-                mLanguages.AddToPdb(newultrachar, mPdbConnection)
-                OriginalCulture = newultrachar
+                mLanguages.AddToPdb(ciOriginal, mPdbConnection)
+                OriginalCulture = ciOriginal
                 info = OriginalCulture.CultureInfo()
                 ' The display name goes into TextValue for reading only. Lookups use the LCID from
                 ' NumValue.
@@ -731,7 +731,7 @@ Friend Class clsProject
     Private Sub CheckFor_UniqueLanguageString_Constraint()
 
         Dim bUniqueConstraintFound As Boolean
-        Dim bNoMoreDistinct As Boolean
+        Dim bDistinctTextsRemain As Boolean
         Dim cat As Catalog
         Dim k As Key
         Dim t As Table
@@ -741,7 +741,7 @@ Friend Class clsProject
         Dim StrID As Integer
 
         bUniqueConstraintFound = False
-        bNoMoreDistinct = False
+        bDistinctTextsRemain = False
 
         cat = New Catalog
         cat.ActiveConnection = mPdbConnection
@@ -800,7 +800,7 @@ Friend Class clsProject
                 ' created. The loop still goes on collapsing the other groups.
                 If rs2.RecordCount > 1 Then
                     clsMessage.ShowMessage(String.Format(MLString.ml_string(381, "Multiple distinct texts for StringID={0} and LanguageID={1}"), StrID, LangID), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    bNoMoreDistinct = True
+                    bDistinctTextsRemain = True
                 ElseIf Not rs2.EOF Then
                     ExistingText = rs2.Fields("LanguageText").Value
 
@@ -820,7 +820,7 @@ Friend Class clsProject
 
             ' The key is added only when every duplicate group was reduced to one row. Otherwise
             ' this check repeats on the next open.
-            If Not bNoMoreDistinct Then
+            If Not bDistinctTextsRemain Then
                 k = New Key
                 With k
                     .Name = "UniqueLanguageString"
