@@ -163,15 +163,11 @@ Public Class frmLanguageSwitching
 
         ' Loop through the VB classes
 
-        Dim clar As New clsProjectItemArray(CurrentProject.Project)
-
-        For Each pitCurr In clar
+        For Each pitCurr In New clsProjectItemArray(CurrentProject.Project)
 
             ' Loop through the VB controls
 
-            Dim cmea As New clsClassArray(pitCurr)
-
-            For Each cdeClass In cmea
+            For Each cdeClass In New clsClassArray(pitCurr)
 
                 ' Classes that are not forms or controls get no row, so the Add and Remove
                 ' routines, which look rows up by name, skip them as well.
@@ -481,8 +477,7 @@ Public Class frmLanguageSwitching
     ''' </summary>
     Private Sub AddMlUpdateControls()
         Dim pitCurr As EnvDTE.ProjectItem
-        Dim clar As New clsProjectItemArray(CurrentProject.Project)
-        For Each pitCurr In clar
+        For Each pitCurr In New clsProjectItemArray(CurrentProject.Project)
             AddMlUpdateControlsProjectItemEx(pitCurr, AddressOf ShowCheckMark)
         Next
         stActions.CellPicture(enumActionsRows.rowMlUpdateControls, enumActionsColumns.colDone) = mGreenCheck
@@ -553,8 +548,7 @@ Public Class frmLanguageSwitching
 
     Private Sub RemoveMlUpdateControls()
         Dim pitCurr As EnvDTE.ProjectItem
-        Dim clar As New clsProjectItemArray(CurrentProject.Project)
-        For Each pitCurr In clar
+        For Each pitCurr In New clsProjectItemArray(CurrentProject.Project)
             RemoveMlUpdateControlsProjectItem(pitCurr)
         Next
         stActions.CellPicture(enumActionsRows.rowMlUpdateControls, enumActionsColumns.colDone) = mGreenCheck
@@ -574,8 +568,7 @@ Public Class frmLanguageSwitching
         Dim eptMLUpdateControlsEnd As EnvDTE.EditPoint
         Dim eptMLUpdateControlsStart As EnvDTE.EditPoint
         Dim stComponents As AxSftTree.AxSftTree
-        Dim cmea As New clsClassArray(Pit)
-        For Each cdeClass In cmea
+        For Each cdeClass In New clsClassArray(Pit)
             If IsCodeElementFormOrControl(cdeClass) Then
                 If TypeOf cdeClass Is EnvDTE.CodeClass Then
                     cls = cdeClass
@@ -837,8 +830,7 @@ Public Class frmLanguageSwitching
     ''' </summary>
     Private Sub AddAddHandlerStatement()
         Dim pitCurr As EnvDTE.ProjectItem
-        Dim clar As New clsProjectItemArray(CurrentProject.Project)
-        For Each pitCurr In clar
+        For Each pitCurr In New clsProjectItemArray(CurrentProject.Project)
             AddAddHandlerStatementProjectItem(pitCurr)
         Next
         stActions.CellPicture(enumActionsRows.rowLanguageChangedHandler, enumActionsColumns.colDone) = mGreenCheck
@@ -867,8 +859,7 @@ Public Class frmLanguageSwitching
         Dim strTemp As String
         Dim mchIndent As System.Text.RegularExpressions.Match
         Dim regIndenter As New System.Text.RegularExpressions.Regex("^\s*")
-        Dim cmea As New clsClassArray(Pit)
-        For Each cdeClass In cmea
+        For Each cdeClass In New clsClassArray(Pit)
             If IsCodeElementFormOrControl(cdeClass) Then
                 If TypeOf cdeClass Is EnvDTE.CodeClass Then
                     ciClass = cdeClass
@@ -982,8 +973,7 @@ Public Class frmLanguageSwitching
     ''' </summary>
     Private Sub RemoveAddHandlerStatement()
         Dim pitCurr As EnvDTE.ProjectItem
-        Dim clar As New clsProjectItemArray(CurrentProject.Project)
-        For Each pitCurr In clar
+        For Each pitCurr In New clsProjectItemArray(CurrentProject.Project)
             RemoveAddHandlerStatementProjectItem(pitCurr)
         Next
         stActions.CellPicture(enumActionsRows.rowLanguageChangedHandler, enumActionsColumns.colDone) = mGreenCheck
@@ -1007,8 +997,7 @@ Public Class frmLanguageSwitching
         Dim epStart As EnvDTE.EditPoint
         Dim iIndex As Integer
         Dim stComponents As AxSftTree.AxSftTree
-        Dim cmea As New clsClassArray(Pit)
-        For Each cdeClass In cmea
+        For Each cdeClass In New clsClassArray(Pit)
             If IsCodeElementFormOrControl(cdeClass) Then
                 If TypeOf cdeClass Is EnvDTE.CodeClass Then
                     ciClass = cdeClass
