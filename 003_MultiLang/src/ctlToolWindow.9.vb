@@ -300,7 +300,7 @@ Partial Public Class ctlToolWindow
 						' Smart Device projects update resource files through StoreText's flag,
 						' and the designer is not written.
 						If CurrentProject.SmartDeviceProject Then
-							'Bug781 ' Update resource files for language updates for Smart Device projects
+							' Update resource files for language updates for Smart Device projects
 							CurrentProject.StoreText(StringID, LanguageObj.CultureInfo.LCID, NewText, True)
 						Else
 							CurrentProject.StoreText(StringID, LanguageObj.CultureInfo.LCID, NewText, False)
