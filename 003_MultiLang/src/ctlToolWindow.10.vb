@@ -644,7 +644,7 @@ Partial Public Class ctlToolWindow
                 ElseIf e.key = Keys.Tab Then
                     ' Bit 1 of Shift is the Shift key. Shift+Tab moves left but never before
                     ' column 2, because column 1 holds the string ID and is not edited.
-                    If (e.Shift And 1) <> 0 Then
+                    If (e.Shift And SHIFT_MASK) <> 0 Then
                         col = e.colNum - 1
                         If col >= 2 Then
                             [Continue] = True

@@ -217,7 +217,7 @@ Partial Public Class ctlToolWindow
                     Case System.Windows.Forms.Keys.Space
                         ' Bit 1 of the shift mask is the Shift key: Shift+Space toggles hidden,
                         ' and Space alone toggles translation.
-                        If (e.shift And 1) > 0 Then
+                        If (e.shift And SHIFT_MASK) > 0 Then
                             ToggleHidden(SelectedIndex)
                         Else
                             ToggleTranslate(SelectedIndex)

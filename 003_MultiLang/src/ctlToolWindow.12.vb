@@ -972,15 +972,15 @@ Exit_Sub:
     Private Sub ContextMenuTestFunction()
         EnableUserInterface(False)
         cboProjects.Visible = False
-        cboProjects.Dock = False
+        cboProjects.Dock = DockStyle.None
         spProgress.Visible = True
-        spProgress.Dock = 1
+        spProgress.Dock = DockStyle.Top
         StoreControlsExpandStatus()
         FromDbControls(True)
         spProgress.Visible = False
-        spProgress.Dock = 0
+        spProgress.Dock = DockStyle.None
         cboProjects.Visible = True
-        cboProjects.Dock = 1
+        cboProjects.Dock = DockStyle.Top
         EnableUserInterface(True)
     End Sub
     Private Sub ContextMenuTestFunction2()

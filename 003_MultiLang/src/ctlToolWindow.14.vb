@@ -576,7 +576,7 @@ Partial Public Class ctlToolWindow
                 SIA = SourceInfoArray.GetForIndex(i)
                 ' Rows with ItemData 6 are always searched. Other hidden rows are searched only
                 ' when SearchHidden is set.
-                If .ItemData(i) = 6 OrElse SearchInfo.SearchHidden Then
+                If .ItemData(i) = enumNodeType.ntSourceCodeStringEnabled OrElse SearchInfo.SearchHidden Then
                 Else
                     If SIA.IsHidden Then
                         Continue For

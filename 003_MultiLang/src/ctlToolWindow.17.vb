@@ -549,7 +549,7 @@ Partial Public Class ctlToolWindow
 			' Every node with more than one child gets its children sorted, then the top level is
 			' sorted. Sorting happens once, after all nodes exist.
 			For j = .ListCount - 1 To 0 Step -1
-				If .DependentCount(j, 0) > 1 Then .SortDependents(j, 0, CInt(SftTreeSortTypeConstants.sftDependentOnly))
+				If .DependentCount(j, 0) > 1 Then .SortDependents(j, 0, SftTreeSortTypeConstants.sftDependentOnly)
 			Next
 			.SortDependents(-1, 0, SftTreeSortTypeConstants.sftTopOnly)
 			.RecalcHorizontalExtent()

@@ -320,7 +320,7 @@ Partial Public Class ctlToolWindow
 
         With stSource
             Info = modGlobal.SourceInfoArray.GetForIndex(Index)
-            If .get_ItemData(Index) = 7 AndAlso Info.IsHidden Then
+            If .get_ItemData(Index) = enumNodeType.ntSourceCodeStringDisabled AndAlso Info.IsHidden Then
                 If ChangeLevel Then
                     .set_ItemLevel(Index, 2)
                 End If
@@ -351,7 +351,7 @@ Partial Public Class ctlToolWindow
                 Select Case .get_ItemData(I)
                     ' First pass: set levels and colours for every row of types 6 and 7, before
                     ' any group rows are added.
-                    Case 6, 7
+                    Case enumNodeType.ntSourceCodeStringEnabled, enumNodeType.ntSourceCodeStringDisabled
                         SetItemLevelForHiddenMode(I, True)
                 End Select
             Next
@@ -359,7 +359,7 @@ Partial Public Class ctlToolWindow
             ' Walk backwards so that inserting or removing a row never shifts rows still to be
             ' visited. The loop stops at 1 because each step reads the row at I - 1.
             For I = .ListCount - 1 To 1 Step -1
-                If .get_ItemData(I) = 11 Then
+                If .get_ItemData(I) = enumNodeType.ntDummyParentOfHiddenItem Then
                     ' A "Hidden" group row (data 11) stays only if it opens a run of level-2 rows.
                     ' If the row above is already level 2, or the row below is not, the group is
                     ' removed.
@@ -373,9 +373,9 @@ Partial Public Class ctlToolWindow
                     End If
                 ' This is the first level-2 row of a run. A "Hidden" group row is inserted above
                 ' it and collapsed so the run is out of sight.
-                ElseIf .get_ItemLevel(I) = 2 And .get_ItemLevel(I - 1) < 2 And Not (.get_ItemData(I - 1) = 11) Then
+                ElseIf .get_ItemLevel(I) = 2 And .get_ItemLevel(I - 1) < 2 And Not (.get_ItemData(I - 1) = enumNodeType.ntDummyParentOfHiddenItem) Then
                     NewIndex = .InsertItem(I, MLString.ml_string(243, "Hidden"))
-                    .set_ItemData(NewIndex, 11)
+                    .set_ItemData(NewIndex, enumNodeType.ntDummyParentOfHiddenItem)
                     .set_ItemLevel(NewIndex, 1)
                     .Collapse(NewIndex, False)
                     ' Keep the same row selected after the insert shifts it down by one.
@@ -484,10 +484,10 @@ Partial Public Class ctlToolWindow
             ' Sort the children of each node that has more than one, then sort the top level.
             For I = .ListCount - 1 To 0 Step -1
                 If .get_DependentCount(I, 0) > 1 Then
-                    .SortDependents(I, 0, CType(10, SftTree.SftTreeSortTypeConstants))
+                    .SortDependents(I, 0, SftTree.SftTreeSortTypeConstants.sftDependentOnly)
                 End If
             Next
-            .SortDependents(-1, 0, CType(0, SftTree.SftTreeSortTypeConstants))
+            .SortDependents(-1, 0, SftTree.SftTreeSortTypeConstants.sftTopOnly)
             .RecalcHorizontalExtent()
             .BulkUpdate = False
             .Refresh()

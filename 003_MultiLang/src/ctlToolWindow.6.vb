@@ -182,13 +182,13 @@ Partial Public Class ctlToolWindow
             ' skipped.
             Do While ll >= 0
                 If .get_DependentCount(ll, 0) > 1 Then
-                    .SortDependents(ll, 0, CType(10, SftTree.SftTreeSortTypeConstants))
+                    .SortDependents(ll, 0, SftTree.SftTreeSortTypeConstants.sftDependentOnly)
                 End If
                 ll = ll - 1
             Loop
             'Sort the main components
 
-            .SortDependents(-1, 0, CType(0, SftTree.SftTreeSortTypeConstants))
+            .SortDependents(-1, 0, SftTree.SftTreeSortTypeConstants.sftTopOnly)
 
             'Finally, expand nodes. This apparently random order is required to
             'prevent illegal operation exceptions in the tree... Don't ask me why.
