@@ -84,19 +84,18 @@ Partial Public Class ctlToolWindow
 										Dim LanguageCurrent As System.Globalization.CultureInfo = CType(LanguageProperty.GetValue(FormOrControl), System.Globalization.CultureInfo)
 
 										Dim CultureOfLanguage As System.Globalization.CultureInfo
-										Dim DoSwitch As Boolean
+										Dim AlreadyInCulture As Boolean
 										If .Current.Language Is Nothing Then
 											CultureOfLanguage = Nothing
-											' DoSwitch is True when the designer already shows the
-											' wanted culture. A Nothing language stands for the
-											' invariant (default) culture.
-											DoSwitch = LanguageCurrent.Equals(System.Globalization.CultureInfo.InvariantCulture)
+											' A Nothing language stands for the invariant (default)
+											' culture.
+											AlreadyInCulture = LanguageCurrent.Equals(System.Globalization.CultureInfo.InvariantCulture)
 										Else
 											CultureOfLanguage = .Language.CultureInfo
-											DoSwitch = LanguageCurrent.Equals(CultureOfLanguage)
+											AlreadyInCulture = LanguageCurrent.Equals(CultureOfLanguage)
 										End If
 
-										If Not DoSwitch Then
+										If Not AlreadyInCulture Then
 											If CultureOfLanguage Is Nothing Then
 												If AddInSettings.ShowDebugMessages Then oOutputPane.OutputString("Set language of " & .oPit.Name & " to Default " & vbCrLf)
 												' Setting Nothing returns the designer to its

@@ -320,10 +320,10 @@ Partial Public Class ctlToolWindow
     Private Sub ContextMenuChangeLanguage(ByVal sender As Object, ByVal e As EventArgs)
         Dim dlg As frmChangeLanguage = Nothing
         Try
-            Dim ProposedLanguage As CultureInfo
+            Dim PreviousCulture As CultureInfo
             ' Captured before the dialog runs, so DeleteResX below removes the ResX of the culture
             ' the column had before the change, not the new one.
-            ProposedLanguage = MouseClickLang.CultureInfo
+            PreviousCulture = MouseClickLang.CultureInfo
             Dim aDialogResult As System.Windows.Forms.DialogResult
             Try
                 dlg = New frmChangeLanguage
@@ -342,7 +342,7 @@ Partial Public Class ctlToolWindow
                 stSource.ColumnText(MouseClickLang.SourceColumn) = s
 
                 ' Delete previously created ResX file, if exist
-                DeleteResX(ProposedLanguage)
+                DeleteResX(PreviousCulture)
 
             End If
 
