@@ -351,7 +351,7 @@ Partial Public Class ctlToolWindow
     ''' Stores NewText as the translation of one language for the row's string ID. Cancel means
     ''' nothing was stored, and the caller restores the old cell text.
     ''' </summary>
-    Private Function UpdateLanguageStringSource(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As DialogResult
+    Private Function UpdateLanguageStringSource(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As DialogResult
         Dim CultureInfo As MyCultureInfo
         Dim res As DialogResult
         Dim SourceInfo As SourceNodeInfo
@@ -373,7 +373,7 @@ Partial Public Class ctlToolWindow
                 Return DialogResult.Cancel
             End If
 
-            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersitant, False)
+            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersistent, False)
 
             If AddInSettings.ShowDebugMessages Then
                 oOutputPane.OutputString("CheckForMultipleUse() returns " & res.ToString & vbCrLf)
@@ -462,7 +462,7 @@ Partial Public Class ctlToolWindow
     ''' Same as UpdateLanguageStringSource, but NewText is stored for every project language. No
     ''' stores the cloned ID in the source code and in the SourceScanResults row.
     ''' </summary>
-    Private Function UpdateAllLanguageStringsSource(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As DialogResult
+    Private Function UpdateAllLanguageStringsSource(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As DialogResult
         Dim CultureInfo As MyCultureInfo
         Dim res As DialogResult
         Dim SourceInfo As SourceNodeInfo
@@ -479,7 +479,7 @@ Partial Public Class ctlToolWindow
                 Return DialogResult.Cancel
             End If
 
-            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersitant, False)
+            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersistent, False)
 
             If res = DialogResult.Cancel Then
                 Return DialogResult.Cancel

@@ -295,7 +295,7 @@ Partial Public Class ctlToolWindow
 
         Dim sExComponent As String, cm As Integer
         Dim NTy As enumNodeType
-        Dim colRemoveTheeseChildObjects As ArrayList
+        Dim colRemoveTheseChildObjects As ArrayList
         Dim ctl As Integer
         Dim cBase As System.Type = GetType(System.Windows.Forms.Control)
         Dim cBaseU As System.Type = GetType(System.Windows.Forms.UserControl)
@@ -397,7 +397,7 @@ Partial Public Class ctlToolWindow
 
             'Now, clean up parasites: remove childobjects which also have
             'an associated .text property
-            colRemoveTheeseChildObjects = New ArrayList
+            colRemoveTheseChildObjects = New ArrayList
             ' Names are collected first and removed in a second pass, because removing rows while
             ' walking indices would shift the rows still to be visited.
             For ctl = 0 To .ListCount - 1
@@ -405,11 +405,11 @@ Partial Public Class ctlToolWindow
                 If NTy = enumNodeType.ntChildObject Then
                     cni = ControlsInfoArray.GetForIndex(ctl)
                     If cni.FullPropName <> cni.ResourceName Then
-                        colRemoveTheeseChildObjects.Add(cni.ResourceName)
+                        colRemoveTheseChildObjects.Add(cni.ResourceName)
                     End If
                 End If
             Next ctl
-            For Each sExComponent In colRemoveTheeseChildObjects
+            For Each sExComponent In colRemoveTheseChildObjects
                 For ctl = 0 To .ListCount - 1
                     NTy = .get_ItemData(ctl)
                     Select Case NTy

@@ -32,7 +32,7 @@ Partial Public Class ctlToolWindow
     Private Const stControls_COL_COMPONENT As Short = enumControlsColumns.ccName
     Private Const stControls_COL_CONTROLTYPE As Short = enumControlsColumns.ccClassName
     Private Const stControls_COL_STRINGID As Short = enumControlsColumns.ccId
-    Private Const stControls_COL_ORIGINIALTEXT As Short = enumControlsColumns.ccText
+    Private Const stControls_COL_ORIGINALTEXT As Short = enumControlsColumns.ccText
     ' Bit 1 of the shift mask is the Shift key.
     Private Const SHIFT_MASK As Short = 1
 
@@ -162,7 +162,7 @@ Partial Public Class ctlToolWindow
                     e.text = ml_string(262, "Class name of the Control")
                 Case stControls_COL_STRINGID
                     e.text = ml_string(263, "ID number used for this text string")
-                Case stControls_COL_ORIGINIALTEXT
+                Case stControls_COL_ORIGINALTEXT
                     e.text = ml_string(264, "Current text stored in the property")
 			End Select
 		Catch oError As Exception
@@ -191,7 +191,7 @@ Partial Public Class ctlToolWindow
 		'****************************************************************************************
 		Dim StringID As Integer
 		Dim ControlsNodeInfo As ControlsNodeInfo
-		Dim IsDirty As Boolean
+		Dim MatchesOriginal As Boolean
 		Dim Column As Integer
 
 		With stControls
@@ -203,9 +203,9 @@ Partial Public Class ctlToolWindow
 			Column = CurrentProject.OriginalLanguage.ControlsColumn
 			' Black when the new text equals what the original-language column already shows, and
 			' red when they differ.
-			IsDirty = (NewText = .get_CellText(Index, Column))
-			.set_CellForeColor(Index, Column, IIf(IsDirty, OLECvt.ToOleColor(System.Drawing.Color.Black), OLECvt.ToOleColor(System.Drawing.Color.Red)))
-			.set_CellText(Index, stControls_COL_ORIGINIALTEXT, NewText)
+			MatchesOriginal = (NewText = .get_CellText(Index, Column))
+			.set_CellForeColor(Index, Column, IIf(MatchesOriginal, OLECvt.ToOleColor(System.Drawing.Color.Black), OLECvt.ToOleColor(System.Drawing.Color.Red)))
+			.set_CellText(Index, stControls_COL_ORIGINALTEXT, NewText)
 			' Language columns start at 4. Cells whose item data is negative show the original
 			' text, and they get the new text as well.
 			For i As Integer = 4 To .Columns - 1
@@ -225,7 +225,7 @@ Partial Public Class ctlToolWindow
 	End Sub
 
 
-	Private Function UpdateLanguageStringControls(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As System.Windows.Forms.DialogResult
+	Private Function UpdateLanguageStringControls(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As System.Windows.Forms.DialogResult
 		'****************************************************************************************
 		'	Description	: Update the text for a translated language in a property
 		'	Parameters	: Index = the index of the string in the Language control
@@ -272,7 +272,7 @@ Partial Public Class ctlToolWindow
 						ReturnCode = MsgBoxResult.Ignore
 					Else
 						'// Check if the ID is used multiple times
-						ReturnCode = CheckForMultipleUse(StringID, True, Index, NewText, AllowPersitant, False)
+						ReturnCode = CheckForMultipleUse(StringID, True, Index, NewText, AllowPersistent, False)
 						If AddInSettings.ShowDebugMessages Then
 							oOutputPane.OutputString("CheckForMultipleUse() returns " & ReturnCode.ToString() & vbCrLf)
 						End If
@@ -322,7 +322,7 @@ Partial Public Class ctlToolWindow
 						' In the original-language column, red marks text that differs from the
 						' original text column.
 						If LanguageObj Is CurrentProject.OriginalLanguage Then
-							If NewText <> .get_CellText(Index, stControls_COL_ORIGINIALTEXT) Then
+							If NewText <> .get_CellText(Index, stControls_COL_ORIGINALTEXT) Then
 								.set_CellForeColor(Index, CType(Column, Short), OLECvt.ToOleColor(System.Drawing.Color.Red))
 							End If
 						End If
@@ -351,7 +351,7 @@ Partial Public Class ctlToolWindow
 
 	End Function
 
-    Private Function UpdateAllLanguageStringsControls(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As System.Windows.Forms.DialogResult
+    Private Function UpdateAllLanguageStringsControls(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As System.Windows.Forms.DialogResult
         '****************************************************************************************
         '	Description	: Update the text for a property in all languages (sourcecode changed)
         '	Parameters	: Index = the index of the string in the Source control
@@ -363,7 +363,7 @@ Partial Public Class ctlToolWindow
         Dim PropertyName As String
         Dim ResourceName As String
         Dim StringID As Integer
-        Dim IsDirty As Boolean
+        Dim MatchesOriginal As Boolean
 
         With stControls
             ControlsNodeInfo = ControlsInfoArray.GetForIndex(Index)
@@ -386,7 +386,7 @@ Partial Public Class ctlToolWindow
                         ReturnCode = MsgBoxResult.Ignore
 
                     Else
-                        ReturnCode = CheckForMultipleUse(StringID, True, Index, NewText, AllowPersitant, False)
+                        ReturnCode = CheckForMultipleUse(StringID, True, Index, NewText, AllowPersistent, False)
 
                         If ReturnCode = MsgBoxResult.No Then
                             StringID = CurrentProject.CloneStringId(StringID)
@@ -406,8 +406,8 @@ Partial Public Class ctlToolWindow
                             If LanguageObj Is CurrentProject.OriginalLanguage Then
                                 ' Black when the new text equals the original text column, and red
                                 ' otherwise.
-                                IsDirty = (NewText = .get_CellText(Index, stControls_COL_ORIGINIALTEXT))
-                                .set_CellForeColor(Index, CType(LanguageObj.ControlsColumn, Short), IIf(IsDirty, OLECvt.ToOleColor(System.Drawing.Color.Black), OLECvt.ToOleColor(System.Drawing.Color.Red)))
+                                MatchesOriginal = (NewText = .get_CellText(Index, stControls_COL_ORIGINALTEXT))
+                                .set_CellForeColor(Index, CType(LanguageObj.ControlsColumn, Short), IIf(MatchesOriginal, OLECvt.ToOleColor(System.Drawing.Color.Black), OLECvt.ToOleColor(System.Drawing.Color.Red)))
                             End If
 
                             If ReturnCode = MsgBoxResult.Yes OrElse ReturnCode = MsgBoxResult.Retry Then
@@ -577,9 +577,9 @@ Partial Public Class ctlToolWindow
                     Col = e.colNum - 1
                     ' Shift+Tab may move onto the original text column only outside Smart Device
                     ' projects, and never further left.
-                    If Col > stControls_COL_ORIGINIALTEXT Then 'modified from >3 because cannot hide source column
+                    If Col > stControls_COL_ORIGINALTEXT Then 'modified from >3 because cannot hide source column
                         WriteNewValue = True
-                    ElseIf Not CurrentProject.SmartDeviceProject And Col = stControls_COL_ORIGINIALTEXT Then
+                    ElseIf Not CurrentProject.SmartDeviceProject And Col = stControls_COL_ORIGINALTEXT Then
                         WriteNewValue = True
                     End If
                 Else
@@ -728,7 +728,7 @@ Partial Public Class ctlToolWindow
                                          ByVal IsProperty As Boolean, _
                                          ByVal EditedIndex As Integer, _
                                          ByVal NewText As String, _
-                                         Optional ByVal AllowPersitant As Boolean = False, _
+                                         Optional ByVal AllowPersistent As Boolean = False, _
                                          Optional ByVal TranslationRemoved As Boolean = False) As System.Windows.Forms.DialogResult
         '****************************************************************************************
 		'	Description	: Check if a stringID is used multiple times
@@ -755,7 +755,7 @@ Partial Public Class ctlToolWindow
 		If MultiUseInfo.UsageCount > 1 Then
 			'*** MANY usages - Prompt user for solution
 
-			If AllowPersitant AndAlso MultiUseInfo.ApplyToAll Then
+			If AllowPersistent AndAlso MultiUseInfo.ApplyToAll Then
 
 				'-------------------------------------------------------------
 				MultiUseInfo.Action = MultiUseInfo.StoredAction
@@ -823,7 +823,7 @@ Partial Public Class ctlToolWindow
 					'*** Execute the dialog and handle the result
 					'-------------------------------------------------------------
 					With frmMultipleUsage
-						.PersistEnable = AllowPersitant
+						.PersistEnable = AllowPersistent
 						.NewText = NewText
 						.TranslationRemoved = TranslationRemoved
 						ReturnCode = .ShowDialog(Me)
