@@ -334,7 +334,7 @@ Partial Public Class ctlToolWindow
             For i = 3 To .Columns - 1
                 ' A negative item data marks a cell that shows text taken from elsewhere rather
                 ' than its own translation. Such cells follow the new original text.
-                c = CInt(.CellItemData(Index, i))
+                c = .CellItemData(Index, i)
                 If c < 0 Then .CellText(Index, i) = NewText
             Next i
 
@@ -443,7 +443,7 @@ Partial Public Class ctlToolWindow
                 ' text, so they take the new text too. Both signs are stored back as +LCID.
                 LCID = CultureInfo.CultureInfo.LCID
                 For col = 3 To .Columns - 1
-                    i = CInt(.CellItemData(Index, col))
+                    i = .CellItemData(Index, col)
                     If i = LCID OrElse i = -LCID Then
                         ' in this cell we assigned text from CultureInfo to another column. Attention: this text may
                         ' originated from the specific language, or from an other neutral language!

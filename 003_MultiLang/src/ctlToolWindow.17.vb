@@ -49,10 +49,10 @@ Partial Public Class ctlToolWindow
 									Dim i As Long
 									' Single quotes in the item name are doubled so the name stays
 									' inside the SQL literal.
-									rs = CType(CurrentProject.Pdb.Execute("SELECT Name" & _
+									rs = CurrentProject.Pdb.Execute("SELECT Name" & _
 									  "  FROM Properties" & _
 									  " WHERE Component = '" & Replace(.oPit.Name, "'", "''") & "'" & _
-									  "   AND Selected <> 0"), Recordset)
+									  "   AND Selected <> 0")
 									' With no selected properties this gives an empty array, and
 									' the filter service gets no names.
 									ReDim SelectedPropNames(rs.RecordCount - 1)
@@ -521,8 +521,8 @@ Partial Public Class ctlToolWindow
 		' read-only recordset. Otherwise static, optimistic recordsets are opened so the scan can
 		' write.
 		If CurrentProject.PdbReadOnly Then
-			rsProjProps = CType(CurrentProject.Pdb.Execute("SELECT * FROM Properties"), Recordset)
-			rsTexts = CType(CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts"), Recordset)
+			rsProjProps = CurrentProject.Pdb.Execute("SELECT * FROM Properties")
+			rsTexts = CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts")
 		Else
 			rsProjProps = New Recordset
 			rsTexts = New Recordset

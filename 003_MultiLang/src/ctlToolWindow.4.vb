@@ -511,7 +511,7 @@ Partial Public Class ctlToolWindow
             HideHiddenLines()
             ' Only a fresh scan is sorted here. The database load relies on its query ordering by
             ' LineNumber, then ColumnNumber.
-            .SortDependents(-1, 0, 0)
+            .SortDependents(-1, 0, SftTree.SftTreeSortTypeConstants.sftTopOnly)
             .RecalcHorizontalExtent()
             .BulkUpdate = False
             .Refresh()
