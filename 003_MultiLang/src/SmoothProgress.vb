@@ -148,7 +148,7 @@ Public Class SmoothProgress
     ''' <summary>
     ''' The bar width is a fraction of the client width, so the whole control is redrawn on resize.
     ''' </summary>
-    Private Sub UserControl1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub SmoothProgress_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Invalidate()
     End Sub
 

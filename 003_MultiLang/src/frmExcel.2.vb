@@ -105,7 +105,7 @@ Partial Public Class frmExcel
         End Try
     End Sub
 
-    Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
+    Private Sub btFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
         'Here so we can get an enter event on the last page.
         Try
             Me.Close()

@@ -20,7 +20,7 @@ Module modCodeModel
         Dim Member As CodeElement
         Dim ret As CodeElement
         Dim cc As CodeClass
-        Dim RBNS As CodeNamespace
+        Dim cn As CodeNamespace
 
         ret = Nothing
         Select Case ce.Kind
@@ -41,9 +41,9 @@ Module modCodeModel
                         Next
                     End If
                 Case vsCMElement.vsCMElementNamespace
-                    RBNS = CType(ce, CodeNamespace)
-                    If Not RBNS.Members Is Nothing Then
-                        For Each Member In RBNS.Members
+                    cn = CType(ce, CodeNamespace)
+                    If Not cn.Members Is Nothing Then
+                        For Each Member In cn.Members
                             ret = FindFunctionRecursive2(Member, Name)
                             If Not ret Is Nothing Then Exit For
                         Next
