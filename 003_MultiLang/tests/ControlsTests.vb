@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 
-' The Controls tab: the forms' controls scanned through the designer and translated (jobs.md C1–C4, D1–D4, F2, G4).
+' The Controls tab: the forms' controls scanned through the designer and translated.
 Partial Public Class ControlsTests
 
     ' A session with the setup options these tests read set as a new installation has them.

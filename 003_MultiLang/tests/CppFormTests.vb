@@ -1,4 +1,4 @@
-' The Controls tab on a C++ project: its form is scanned through the designer View Designer opens (jobs.md 2.2).
+' The Controls tab on a C++ project: its form is scanned through the designer View Designer opens.
 Public Class CppFormTests
 
     <Fact>

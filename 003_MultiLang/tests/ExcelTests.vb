@@ -3,7 +3,7 @@ Imports System.IO
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 
-' Excel export and import (jobs.md H5, H6) through frmExcel as the tool window's Excel button opens
+' Excel export and import through frmExcel as the tool window's Excel button opens
 ' it, on .xls files in the session's folder; the tests write and read those files with NPOI.
 Public Class ExcelTests
 
@@ -103,8 +103,8 @@ Public Class ExcelTests
             RunWizard(s, True, Xls, Sub(f)
                                         With f.stLanguages
                                             Rows = Enumerable.Range(0, .ListCount).Select(Function(i) .CellText(i, 0) & " " & .ItemData(i)).ToArray()
-                                            .PerformItemClick(1, 0, 10)
-                                            .PerformItemClick(2, 0, 10)
+                                            .PerformItemClick(1, 0, enumAreaType.AreaCheckboxLine)
+                                            .PerformItemClick(2, 0, enumAreaType.AreaCheckboxLine)
                                             Ticks = Enumerable.Range(0, .ListCount).Select(Function(i) CBool(.ItemDataTag(i))).ToArray()
                                         End With
                                     End Sub)

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Reflection
 
-' Languages, resources export/compare/import, copy and the build prompt (jobs.md F4, G1-G3, H1-H4).
+' Languages, resources export/compare/import, copy and the build prompt.
 Public Class LanguageTests
 
     ''' <summary>Runs Trigger, which pops up a context menu, and clicks the menu's item with the given key.</summary>

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Reflection
 
-' Runtime support in the user's project (jobs.md I1-I3; the Smart Device variant on the VB project)
-' and the Help menu (J1).
+' Runtime support in the user's project (the Smart Device variant on the VB project)
+' and the Help menu.
 Public Class RuntimeTests
 
     ' The language-select and MLRuntime templates, which AddInSession leaves unset; and no project
@@ -174,7 +174,7 @@ Public Class RuntimeTests
         End Using
     End Sub
 
-    ' The hub the built program's forms subscribe to (jobs.md I4); the add-in's own dialogs are set
+    ' The hub the built program's forms subscribe to; the add-in's own dialogs are set
     ' aside while it runs.
     <Fact>
     Public Sub BroadcastCallsEverySubscriberInOrder()

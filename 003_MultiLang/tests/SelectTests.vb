@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Selecting a project in the tool window, and the dialogs for its settings (jobs.md B2–B6).
+' Selecting a project in the tool window, and the dialogs for its settings.
 Public Class SelectTests
 
     Private Shared Function Items() As String()
@@ -64,20 +64,20 @@ Public Class SelectTests
     <Fact>
     Public Sub AModuleFileAlreadyOnDiskIsUsedRecreatedOrCancels()
         Using s As New AddInSession
-            Dim Module1 As String = Path.Combine(s.Folder, "CSApp", "MlString.cs")
-            File.WriteAllText(Module1, "// old")
+            Dim ModuleFile As String = Path.Combine(s.Folder, "CSApp", "MlString.cs")
+            File.WriteAllText(ModuleFile, "// old")
             s.AnswerMessage("Do you want to use this file?", DialogResult.No)
             s.OpenProject("CSApp")
             Assert.Contains("MlString.cs", Items())
-            Assert.Equal(File.ReadAllText(Path.Combine(AddInSession.Here, "Templates", "MlString.cs")), File.ReadAllText(Module1))
+            Assert.Equal(File.ReadAllText(Path.Combine(AddInSession.Here, "Templates", "MlString.cs")), File.ReadAllText(ModuleFile))
         End Using
         Using s As New AddInSession
-            Dim Module1 As String = Path.Combine(s.Folder, "VBApp", "MlString.vb")
-            File.WriteAllText(Module1, "' old")
+            Dim ModuleFile As String = Path.Combine(s.Folder, "VBApp", "MlString.vb")
+            File.WriteAllText(ModuleFile, "' old")
             s.AnswerMessage("Do you want to use this file?", DialogResult.Cancel)
             s.OpenProject("VBApp")
             Assert.Null(CurrentProject)
-            Assert.Equal("' old", File.ReadAllText(Module1))
+            Assert.Equal("' old", File.ReadAllText(ModuleFile))
         End Using
     End Sub
 

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 
-' The Source Code tab (jobs.md C3, C4, E1-E4, F1-F3, F5-F7 for source rows).
+' The Source Code tab.
 Public Class SourceTests
 
     Private Shared Function Pane(ByVal s As AddInSession) As String

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 ' The add-in's start, licence, UI language, Tools command, shutdown and project list in the Visual
-' Studio stand-in (jobs.md A1-A5, B1).
+' Studio stand-in.
 Public Class StartupTests
 
     ''' <summary>Opening a project shows no properties dialog whatever the user's settings say.</summary>
