@@ -18,8 +18,7 @@ namespace ADOX
 
         internal List<object[]> Query(string sql, params object[] args)
         {
-            string[] names;
-            return Cn.Query(sql, new List<object>(args), out names);
+            return Cn.Query(sql, new List<object>(args), out _);
         }
     }
 
