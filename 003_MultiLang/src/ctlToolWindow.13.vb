@@ -542,9 +542,9 @@ Partial Public Class ctlToolWindow
         Dim Designerhost As IDesignerHost
         Dim Doc As EnvDTE.Document
         Dim win As Window
-        Dim StringsWasLoaded, IsNew As Boolean
+        Dim HasDesigner, WasOpen As Boolean
         'Retrieve the designer window for the dialog
-        GetCultureSpecificDesignerWindow(VBPITem, Designerhost, Doc, win, StringsWasLoaded, IsNew, Culture, True)
+        GetCultureSpecificDesignerWindow(VBPITem, Designerhost, Doc, win, HasDesigner, WasOpen, Culture, True)
 
         'Ensure visibility of window
         win.Visible = True
