@@ -334,7 +334,7 @@ Partial Public Class ctlToolWindow
             For i = 3 To .Columns - 1
                 ' A negative item data marks a cell that shows text taken from elsewhere rather
                 ' than its own translation. Such cells follow the new original text.
-                c = CInt(.CellItemData(Index, i))
+                c = .CellItemData(Index, i)
                 If c < 0 Then .CellText(Index, i) = NewText
             Next i
 
@@ -351,7 +351,7 @@ Partial Public Class ctlToolWindow
     ''' Stores NewText as the translation of one language for the row's string ID. Cancel means
     ''' nothing was stored, and the caller restores the old cell text.
     ''' </summary>
-    Private Function UpdateLanguageStringSource(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As DialogResult
+    Private Function UpdateLanguageStringSource(ByVal Index As Integer, ByVal Column As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As DialogResult
         Dim CultureInfo As MyCultureInfo
         Dim res As DialogResult
         Dim SourceInfo As SourceNodeInfo
@@ -373,7 +373,7 @@ Partial Public Class ctlToolWindow
                 Return DialogResult.Cancel
             End If
 
-            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersitant, False)
+            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersistent, False)
 
             If AddInSettings.ShowDebugMessages Then
                 oOutputPane.OutputString("CheckForMultipleUse() returns " & res.ToString & vbCrLf)
@@ -443,7 +443,7 @@ Partial Public Class ctlToolWindow
                 ' text, so they take the new text too. Both signs are stored back as +LCID.
                 LCID = CultureInfo.CultureInfo.LCID
                 For col = 3 To .Columns - 1
-                    i = CInt(.CellItemData(Index, col))
+                    i = .CellItemData(Index, col)
                     If i = LCID OrElse i = -LCID Then
                         ' in this cell we assigned text from CultureInfo to another column. Attention: this text may
                         ' originated from the specific language, or from an other neutral language!
@@ -460,9 +460,9 @@ Partial Public Class ctlToolWindow
 
     ''' <summary>
     ''' Same as UpdateLanguageStringSource, but NewText is stored for every project language. No
-    ''' stores the cloned ID in the source code, but the SourceScanResults row is not updated here.
+    ''' stores the cloned ID in the source code and in the SourceScanResults row.
     ''' </summary>
-    Private Function UpdateAllLanguageStringsSource(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersitant As Boolean = False) As DialogResult
+    Private Function UpdateAllLanguageStringsSource(ByVal Index As Integer, ByVal NewText As String, Optional ByVal AllowPersistent As Boolean = False) As DialogResult
         Dim CultureInfo As MyCultureInfo
         Dim res As DialogResult
         Dim SourceInfo As SourceNodeInfo
@@ -479,7 +479,7 @@ Partial Public Class ctlToolWindow
                 Return DialogResult.Cancel
             End If
 
-            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersitant, False)
+            res = CheckForMultipleUse(SourceInfo.StringID, False, Index, NewText, AllowPersistent, False)
 
             If res = DialogResult.Cancel Then
                 Return DialogResult.Cancel
@@ -490,6 +490,9 @@ Partial Public Class ctlToolWindow
                 SourceInfo.StringID = CurrentProject.CloneStringId(SourceInfo.StringID)
 
                 .CellText(Index, 1) = CStr(SourceInfo.StringID)
+
+                ' Update database
+                StoreSourceStringID(SourceInfo)
 
                 ' Update sourcelines database
                 Pit = GetPit(SourceInfo.ComponentName)
@@ -641,7 +644,7 @@ Partial Public Class ctlToolWindow
                 ElseIf e.key = Keys.Tab Then
                     ' Bit 1 of Shift is the Shift key. Shift+Tab moves left but never before
                     ' column 2, because column 1 holds the string ID and is not edited.
-                    If (e.Shift And 1) <> 0 Then
+                    If (e.Shift And SHIFT_MASK) <> 0 Then
                         col = e.colNum - 1
                         If col >= 2 Then
                             [Continue] = True

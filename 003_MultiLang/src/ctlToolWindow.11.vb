@@ -217,7 +217,7 @@ Partial Public Class ctlToolWindow
                     Case System.Windows.Forms.Keys.Space
                         ' Bit 1 of the shift mask is the Shift key: Shift+Space toggles hidden,
                         ' and Space alone toggles translation.
-                        If (e.shift And 1) > 0 Then
+                        If (e.shift And SHIFT_MASK) > 0 Then
                             ToggleHidden(SelectedIndex)
                         Else
                             ToggleTranslate(SelectedIndex)
@@ -626,6 +626,18 @@ Partial Public Class ctlToolWindow
         cmd.CommandText = "UPDATE SourceScanResults SET IsHidden = ? WHERE SourceScanID = ?"
         cmd.Parameters.Append(cmd.CreateParameter("IsHidden", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, IIf(Sibling.IsHidden, 1, 0)))
         cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Sibling.SourceScanID))
+        cmd.Execute()
+    End Sub
+
+    ''' <summary>
+    ''' Stores the string ID that a source row was given in its SourceScanResults row.
+    ''' </summary>
+    Private Sub StoreSourceStringID(ByVal Info As SourceNodeInfo)
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = CurrentProject.Pdb
+        cmd.CommandText = "UPDATE SourceScanResults SET StringID = ? WHERE SourceScanID = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("StringID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Info.StringID))
+        cmd.Parameters.Append(cmd.CreateParameter("SourceScanID", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Info.SourceScanID))
         cmd.Execute()
     End Sub
 

@@ -108,6 +108,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -183,6 +184,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -390,6 +392,7 @@ Partial Public Class ctlToolWindow
 
                         If NewCtrl Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CI.FullPropName)
+                            Z = Z + .DependentCount(Z, 1)
                         Else
                             '*** now process the complex findexmanager ***
                             Me.ExportPropertyNodes(Z, LangColumn, NewCtrl)
@@ -539,9 +542,9 @@ Partial Public Class ctlToolWindow
         Dim Designerhost As IDesignerHost
         Dim Doc As EnvDTE.Document
         Dim win As Window
-        Dim StringsWasLoaded, IsNew As Boolean
+        Dim HasDesigner, WasOpen As Boolean
         'Retrieve the designer window for the dialog
-        GetCultureSpecificDesignerWindow(VBPITem, Designerhost, Doc, win, StringsWasLoaded, IsNew, Culture, True)
+        GetCultureSpecificDesignerWindow(VBPITem, Designerhost, Doc, win, HasDesigner, WasOpen, Culture, True)
 
         'Ensure visibility of window
         win.Visible = True
@@ -685,6 +688,7 @@ Partial Public Class ctlToolWindow
                 rsComponents.MoveNext()
             Loop
         End If
+        rsComponents.Close()
 
         'Do the job
         Me.DoNextAction()
@@ -848,6 +852,7 @@ Partial Public Class ctlToolWindow
 
                         If NewCtrl Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CI.FullPropName)
+                            Z = Z + .DependentCount(Z, 1)
                         Else
                             '*** now process the complex findexmanager ***
                             Me.CompareResourcesForPropertyNodes(Z, LangColumn, NewCtrl)

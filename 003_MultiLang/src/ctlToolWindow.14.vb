@@ -219,6 +219,7 @@ Partial Public Class ctlToolWindow
                         Value = GetChildViaPropertyDescriptor(Ctrl, CNI.SimpleName)
                         If Value Is Nothing Then
                             AddError(ml_string(280, "Failed to get child object") & CNI.FullPropName)
+                            nChildIndex += .DependentCount(nChildIndex, 1)
 
                         Else
                             ImportPropertyNodes(nChildIndex, mci, Value, LicenseFailed)
@@ -575,7 +576,7 @@ Partial Public Class ctlToolWindow
                 SIA = SourceInfoArray.GetForIndex(i)
                 ' Rows with ItemData 6 are always searched. Other hidden rows are searched only
                 ' when SearchHidden is set.
-                If .ItemData(i) = 6 OrElse SearchInfo.SearchHidden Then
+                If .ItemData(i) = enumNodeType.ntSourceCodeStringEnabled OrElse SearchInfo.SearchHidden Then
                 Else
                     If SIA.IsHidden Then
                         Continue For

@@ -49,10 +49,10 @@ Partial Public Class ctlToolWindow
 									Dim i As Long
 									' Single quotes in the item name are doubled so the name stays
 									' inside the SQL literal.
-									rs = CType(CurrentProject.Pdb.Execute("SELECT Name" & _
+									rs = CurrentProject.Pdb.Execute("SELECT Name" & _
 									  "  FROM Properties" & _
 									  " WHERE Component = '" & Replace(.oPit.Name, "'", "''") & "'" & _
-									  "   AND Selected <> 0"), Recordset)
+									  "   AND Selected <> 0")
 									' With no selected properties this gives an empty array, and
 									' the filter service gets no names.
 									ReDim SelectedPropNames(rs.RecordCount - 1)
@@ -62,6 +62,7 @@ Partial Public Class ctlToolWindow
 										i = i + 1
 										rs.MoveNext()
 									Loop
+									rs.Close()
 									rs = Nothing
 									Me.mFilterService = New clsFilterService(.oHost, SelectedPropNames)
 								End If
@@ -83,19 +84,18 @@ Partial Public Class ctlToolWindow
 										Dim LanguageCurrent As System.Globalization.CultureInfo = CType(LanguageProperty.GetValue(FormOrControl), System.Globalization.CultureInfo)
 
 										Dim CultureOfLanguage As System.Globalization.CultureInfo
-										Dim DoSwitch As Boolean
+										Dim AlreadyInCulture As Boolean
 										If .Current.Language Is Nothing Then
 											CultureOfLanguage = Nothing
-											' DoSwitch is True when the designer already shows the
-											' wanted culture. A Nothing language stands for the
-											' invariant (default) culture.
-											DoSwitch = LanguageCurrent.Equals(System.Globalization.CultureInfo.InvariantCulture)
+											' A Nothing language stands for the invariant (default)
+											' culture.
+											AlreadyInCulture = LanguageCurrent.Equals(System.Globalization.CultureInfo.InvariantCulture)
 										Else
 											CultureOfLanguage = .Language.CultureInfo
-											DoSwitch = LanguageCurrent.Equals(CultureOfLanguage)
+											AlreadyInCulture = LanguageCurrent.Equals(CultureOfLanguage)
 										End If
 
-										If Not DoSwitch Then
+										If Not AlreadyInCulture Then
 											If CultureOfLanguage Is Nothing Then
 												If AddInSettings.ShowDebugMessages Then oOutputPane.OutputString("Set language of " & .oPit.Name & " to Default " & vbCrLf)
 												' Setting Nothing returns the designer to its
@@ -521,8 +521,8 @@ Partial Public Class ctlToolWindow
 		' read-only recordset. Otherwise static, optimistic recordsets are opened so the scan can
 		' write.
 		If CurrentProject.PdbReadOnly Then
-			rsProjProps = CType(CurrentProject.Pdb.Execute("SELECT * FROM Properties"), Recordset)
-			rsTexts = CType(CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts"), Recordset)
+			rsProjProps = CurrentProject.Pdb.Execute("SELECT * FROM Properties")
+			rsTexts = CurrentProject.Pdb.Execute("SELECT * FROM GeneralTexts")
 		Else
 			rsProjProps = New Recordset
 			rsTexts = New Recordset
@@ -548,7 +548,7 @@ Partial Public Class ctlToolWindow
 			' Every node with more than one child gets its children sorted, then the top level is
 			' sorted. Sorting happens once, after all nodes exist.
 			For j = .ListCount - 1 To 0 Step -1
-				If .DependentCount(j, 0) > 1 Then .SortDependents(j, 0, CInt(SftTreeSortTypeConstants.sftDependentOnly))
+				If .DependentCount(j, 0) > 1 Then .SortDependents(j, 0, SftTreeSortTypeConstants.sftDependentOnly)
 			Next
 			.SortDependents(-1, 0, SftTreeSortTypeConstants.sftTopOnly)
 			.RecalcHorizontalExtent()
@@ -557,6 +557,8 @@ Partial Public Class ctlToolWindow
 		End With
 
 		' The recordsets opened for the scan are released here.
+		rsProjProps.Close()
+		rsTexts.Close()
 		rsProjProps = Nothing
 		rsTexts = Nothing
 

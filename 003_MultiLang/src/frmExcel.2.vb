@@ -105,7 +105,7 @@ Partial Public Class frmExcel
         End Try
     End Sub
 
-    Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
+    Private Sub btFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
         'Here so we can get an enter event on the last page.
         Try
             Me.Close()
@@ -437,7 +437,7 @@ Partial Public Class frmExcel
                 .ItemData(idx) = sicLang.CultureInfo.LCID
 
                 'Set the falg in the first column
-                .CellPicture(idx, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(1))
+                .CellPicture(idx, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(enumImages.imChecked))
 
                 'Initialze ItemDataTag to True
                 .ItemDataTag(idx) = True
@@ -486,7 +486,7 @@ Partial Public Class frmExcel
                             If hit = -1 Then
                                 hit = stLanguages.AddItem(langName)
                                 stLanguages.ItemData(hit) = lcid
-                                stLanguages.CellPicture(hit, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(1))
+                                stLanguages.CellPicture(hit, 0) = OLECvt.ToOLEPic(ilForStWorksheet.Images(enumImages.imChecked))
 
                                 'Initialze ItemDataTag to True
                                 stLanguages.ItemDataTag(hit) = True

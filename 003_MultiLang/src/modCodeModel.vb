@@ -20,7 +20,7 @@ Module modCodeModel
         Dim Member As CodeElement
         Dim ret As CodeElement
         Dim cc As CodeClass
-        Dim RBNS As CodeNamespace
+        Dim cn As CodeNamespace
 
         ret = Nothing
         Select Case ce.Kind
@@ -41,9 +41,9 @@ Module modCodeModel
                         Next
                     End If
                 Case vsCMElement.vsCMElementNamespace
-                    RBNS = CType(ce, CodeNamespace)
-                    If Not RBNS.Members Is Nothing Then
-                        For Each Member In RBNS.Members
+                    cn = CType(ce, CodeNamespace)
+                    If Not cn.Members Is Nothing Then
+                        For Each Member In cn.Members
                             ret = FindFunctionRecursive2(Member, Name)
                             If Not ret Is Nothing Then Exit For
                         Next
@@ -70,6 +70,7 @@ Module modCodeModel
                     FirstLine = FoundElement.StartPoint.Line
                     LastLine = FoundElement.EndPoint.Line
                     FindFunction = True
+                    Exit For
                 End If
             Next
         End If
@@ -314,12 +315,12 @@ Module modCodeModel
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ml_string(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ )" & vbCrLf)
                                 Case PrjKind2.prjKindSDECSharpProject, PrjKind.prjKindCSharpProject
                                     ResourceName = Replace(ResourceName, "$this", "this")
-                                    NewString = Replace(ResourceString, """", "\""")
+                                    NewString = Replace(Replace(ResourceString, "\", "\\"), """", "\""")
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ml.ml_string(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ ) ;" & vbCrLf)
                                 Case PrjKind2.prjKindCpp
                                     ResourceName = Replace(ResourceName, "$this", "this")
                                     ResourceName = Replace(ResourceName, ".", "->")
-                                    NewString = Replace(ResourceString, """", "\""")
+                                    NewString = Replace(Replace(ResourceString, "\", "\\"), """", "\""")
                                     EpStart.Insert(Spaces & "  " & ResourceName & " = ML_STRING(" & CStr(NodeInfo.StringID) & ", """ & NewString & """ ) ;" & vbCrLf)
                             End Select
                         End If

@@ -39,6 +39,7 @@ Partial Public Class ctlToolWindow
         ' previous one through ll, so this order rebuilds the saved tree layout.
         rs = CurrentProject.Pdb.Execute("SELECT * FROM ControlsScanResults ORDER BY ControlsScanID")
         rsProperties = CurrentProject.Pdb.Execute("SELECT * FROM Properties")
+        Try
 
         With spProgress
             .Text = ml_string(401, "Loading results of previous controls scan")
@@ -181,13 +182,13 @@ Partial Public Class ctlToolWindow
             ' skipped.
             Do While ll >= 0
                 If .get_DependentCount(ll, 0) > 1 Then
-                    .SortDependents(ll, 0, CType(10, SftTree.SftTreeSortTypeConstants))
+                    .SortDependents(ll, 0, SftTree.SftTreeSortTypeConstants.sftDependentOnly)
                 End If
                 ll = ll - 1
             Loop
             'Sort the main components
 
-            .SortDependents(-1, 0, CType(0, SftTree.SftTreeSortTypeConstants))
+            .SortDependents(-1, 0, SftTree.SftTreeSortTypeConstants.sftTopOnly)
 
             'Finally, expand nodes. This apparently random order is required to
             'prevent illegal operation exceptions in the tree... Don't ask me why.
@@ -219,6 +220,11 @@ Partial Public Class ctlToolWindow
 
         ' rsTexts is held only for the length of the load.
         rsTexts = Nothing
+
+        Finally
+            rsProperties.Close()
+            rs.Close()
+        End Try
 
     End Sub
 
@@ -289,7 +295,7 @@ Partial Public Class ctlToolWindow
 
         Dim sExComponent As String, cm As Integer
         Dim NTy As enumNodeType
-        Dim colRemoveTheeseChildObjects As ArrayList
+        Dim colRemoveTheseChildObjects As ArrayList
         Dim ctl As Integer
         Dim cBase As System.Type = GetType(System.Windows.Forms.Control)
         Dim cBaseU As System.Type = GetType(System.Windows.Forms.UserControl)
@@ -391,7 +397,7 @@ Partial Public Class ctlToolWindow
 
             'Now, clean up parasites: remove childobjects which also have
             'an associated .text property
-            colRemoveTheeseChildObjects = New ArrayList
+            colRemoveTheseChildObjects = New ArrayList
             ' Names are collected first and removed in a second pass, because removing rows while
             ' walking indices would shift the rows still to be visited.
             For ctl = 0 To .ListCount - 1
@@ -399,11 +405,11 @@ Partial Public Class ctlToolWindow
                 If NTy = enumNodeType.ntChildObject Then
                     cni = ControlsInfoArray.GetForIndex(ctl)
                     If cni.FullPropName <> cni.ResourceName Then
-                        colRemoveTheeseChildObjects.Add(cni.ResourceName)
+                        colRemoveTheseChildObjects.Add(cni.ResourceName)
                     End If
                 End If
             Next ctl
-            For Each sExComponent In colRemoveTheeseChildObjects
+            For Each sExComponent In colRemoveTheseChildObjects
                 For ctl = 0 To .ListCount - 1
                     NTy = .get_ItemData(ctl)
                     Select Case NTy
