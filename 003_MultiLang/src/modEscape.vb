@@ -45,7 +45,7 @@ Module modEscape
                         Case "x"c
                             ' Up to 4 hex digits form one character. For example, "\x41424"
                             ' gives U+4142 then "4".
-                            Do While I < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I))
+                            If I < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I)) Then
                                 J = 1
                                 Do While J < 4 AndAlso I + J < InputString.Length AndAlso System.Uri.IsHexDigit(InputString.Chars(I + J))
                                     J = J + 1
@@ -53,8 +53,7 @@ Module modEscape
                                 Num = InputString.Substring(I, J)
                                 I = I + J
                                 Temp.Append(ChrW(CInt(CLng("&H" & Num))))
-                                Exit Do
-                            Loop
+                            End If
                         Case "u"c
                             If I + 3 < InputString.Length Then
                                 Num = InputString.Substring(I, 4)
@@ -116,7 +115,7 @@ Module modEscape
                         ' gives "A", and "\1014" gives "A" then "4".
                         Case "0"c, "1"c, "2"c, "3"c, "4"c, "5"c, "6"c, "7"c
                             I = I - 1
-                            Do While I < InputString.Length AndAlso "01234567".IndexOf(InputString.Chars(I)) <> -1
+                            If I < InputString.Length AndAlso "01234567".IndexOf(InputString.Chars(I)) <> -1 Then
                                 J = 1
                                 Do While J < 3 AndAlso I + J < InputString.Length AndAlso "01234567".IndexOf(InputString.Chars(I + J)) <> -1
                                     J = J + 1
@@ -124,8 +123,7 @@ Module modEscape
                                 Num = InputString.Substring(I, J)
                                 I = I + J
                                 Temp.Append(Chr(CInt(CLng("&O" & Num))))
-                                Exit Do
-                            Loop
+                            End If
                         ' \X and \x are decoded the same way, with up to 4 hex digits per
                         ' character.
                         Case "X"c
